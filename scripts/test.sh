@@ -1,0 +1,23 @@
+#!/bin/bash
+# Builds every project and runs the tests under Xvfb against the MariaDB that scripts/mariadb.sh starts.
+# The last line reads "N passed, N failed".
+set -eo pipefail
+cd "$(dirname "$0")/.."
+bash scripts/mariadb.sh
+dotnet build DBAdmin.sln -c Release -nologo -v q
+RUNNER=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe
+export MONO_IOMAP=all
+OUT=$(mktemp -d)
+set +e
+for dll in tests/*/bin/Release/net48/*Tests.dll; do
+  xvfb-run -a mono "$RUNNER" "$dll" -noshadow -xml "$OUT/$(basename "$dll").xml"
+done
+python3 - "$OUT" <<'PY'
+import glob, sys, xml.etree.ElementTree as ET
+p = f = 0
+for x in glob.glob(sys.argv[1] + '/*.xml'):
+    for a in ET.parse(x).getroot().iter('assembly'):
+        p += int(a.get('passed', 0)); f += int(a.get('failed', 0)) + int(a.get('errors', 0))
+print(f'{p} passed, {f} failed')
+sys.exit(1 if f or not p else 0)
+PY
