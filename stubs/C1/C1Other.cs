@@ -1,0 +1,27 @@
+// Stands in for the small ComponentOne pieces the program names besides the grid: the control border enum of
+// C1.Win.C1FlexGrid.Util.BaseControls, the grid language of C1.Util.Localization, C1.Win.C1Command
+// (C1Command, LookAndFeelEnum) and the C1.Win.C1Accordion namespace (only imported).
+namespace C1.Win.C1FlexGrid.Util.BaseControls
+{
+	public enum BorderStyleEnum { FixedSingle, Flat, Light3D }
+}
+
+namespace C1.Util.Localization
+{
+	/// <summary>Language of the grid's own texts; this stand-in has none, so the value is only kept.</summary>
+	public enum Language { ENGLISH }
+}
+
+namespace C1.Win.C1Command
+{
+	public enum LookAndFeelEnum { Classic }
+
+	/// <summary>Only declared as a field type by the program.</summary>
+	public class C1Command : System.ComponentModel.Component { }
+}
+
+namespace C1.Win.C1Accordion
+{
+	/// <summary>Exists so that the namespace can be imported; the program uses nothing from it.</summary>
+	public static class AccordionNamespace { }
+}
