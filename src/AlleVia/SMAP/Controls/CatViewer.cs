@@ -48,7 +48,7 @@ namespace AlleVia.SMAP.Controls
 		CatDictReport report;
 		VersionBranchesModeEnum mode;
 		bool checking, editing;
-		List<string> state;   // expanded paths, "S|" + the selected path
+		List<string> state;   // expanded paths, "S|" + the selected path, "I|" + the selected category
 
 		public CatViewer()
 		{
@@ -99,6 +99,7 @@ namespace AlleVia.SMAP.Controls
 		{
 			var keep = Nodes.Count > 0 ? CaptureState() : state ?? LoadState();
 			BeginUpdate();
+			base.SelectedNode = null;   // Mono keeps a cleared node selected
 			Nodes.Clear();
 			NodesHT.Clear();
 			if (report != null)
@@ -125,9 +126,7 @@ namespace AlleVia.SMAP.Controls
 			}
 			string name = levels[levels.Length - 1];
 			var last = cats[cats.Count - 1];
-			if (mode == VersionBranchesModeEnum.noBranchVersions)
-				Add(parent, Leaf(name, last, cats));
-			else if (cats.Count == 1 && mode != VersionBranchesModeEnum.allBranchVersions)
+			if (mode == VersionBranchesModeEnum.noBranchVersions || cats.Count == 1 && mode != VersionBranchesModeEnum.allBranchVersions)
 				Add(parent, Leaf(name, last, cats));
 			else if (mode == VersionBranchesModeEnum.noBranches)
 				foreach (var c in cats) Add(parent, Leaf(name + " (" + c.Version + ")", c, new List<repTable.CatRow> { c }));
@@ -166,18 +165,20 @@ namespace AlleVia.SMAP.Controls
 		{
 			var s = NodesHT.Values.Cast<CatNode>().Where(n => n.IsExpanded).Select(n => n.FullPath.ToUpper()).ToList();
 			if (SelectedNode != null) s.Add("S|" + SelectedNode.FullPath.ToUpper());
+			if (SelectedNode?.ID > 0) s.Add("I|" + SelectedNode.ID);
 			return s;
 		}
 
 		void RestoreState(List<string> s)
 		{
 			if (s == null) return;
-			foreach (string k in s)
-				if (k.StartsWith("S|"))
-				{
-					if (NodesHT[k.Substring(2)] is CatNode n) SelectedNode = n;
-				}
-				else (NodesHT[k] as CatNode)?.Expand();
+			foreach (string k in s.Where(k => k.Length < 2 || k[1] != '|')) (NodesHT[k] as CatNode)?.Expand();
+			// the selected node again; for a category, the end node that now holds it
+			string sel = s.FirstOrDefault(k => k.StartsWith("S|"))?.Substring(2), id = s.FirstOrDefault(k => k.StartsWith("I|"))?.Substring(2);
+			var n = sel != null ? NodesHT[sel] as CatNode : null;
+			if ((n == null || n.Nodes.Count > 0) && int.TryParse(id, out int cat))
+				n = NodesHT.Values.Cast<CatNode>().FirstOrDefault(c => c.Nodes.Count == 0 && c.Ids.Contains(cat)) ?? n;
+			if (n != null) { SelectedNode = n; n.EnsureVisible(); }
 		}
 
 		string StateFile => string.IsNullOrEmpty(SaveFileName) ? null : Path.Combine(Settings.SettingsFolder, SaveFileName);

@@ -101,7 +101,7 @@ namespace AlleVia.SMAP.Controls
 		protected virtual void SetGrid_NEW()
 		{
 			foreach (Column c in Cols)
-				if (HideColumns.Contains(c.Name)) c.Visible = false;
+				if (HideColumns?.Contains(c.Name) == true) c.Visible = false;
 			var shown = Cols.Where(c => c.Visible).ToList();
 			if (ExtendAllCollsIfLast && shown.Count > 0)
 				foreach (Column c in shown) c.Width = Math.Max(20, (ClientSize.Width - 4) / shown.Count);

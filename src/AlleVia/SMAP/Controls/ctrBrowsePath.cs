@@ -21,6 +21,10 @@ namespace AlleVia.SMAP.Controls
 		public SaveFileDialog sfdFile = new SaveFileDialog();
 
 		public browseStyle BrowseStyle { get; set; }
+		/// <summary>The VB dialogs' name of BrowseStyle.</summary>
+		public browseStyle bStyle { get => BrowseStyle; set => BrowseStyle = value; }
+		/// <summary>Whether the file dialogs accept only valid file names.</summary>
+		public bool bValdiateNames { get => ofdFile.ValidateNames; set => ofdFile.ValidateNames = sfdFile.ValidateNames = value; }
 		/// <summary>Folder the dialogs start in when the box holds no usable path and strStartPath is empty.</summary>
 		public string RootDir { get; set; }
 		/// <summary>Folder the dialogs start in first.</summary>

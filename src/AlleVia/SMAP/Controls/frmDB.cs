@@ -20,7 +20,7 @@ namespace AlleVia.SMAP.Controls
 	/// </summary>
 	public class DbSelect : UserControl
 	{
-		readonly TextBox txtServer = new TextBox { ReadOnly = true };
+		readonly TextBox txtServer = new TextBox { ReadOnly = true, TabStop = false };
 		readonly ListBox lstDB = new ListBox { IntegralHeight = false, DrawMode = DrawMode.OwnerDrawFixed };
 		readonly TextBox txtNew = new TextBox();
 		readonly Button btnCreate = new Button();
