@@ -1,7 +1,7 @@
 Namespace SMAP6.DBAdmin
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class PreviewTab
-    Inherits SMAP6.Controls.Visibility.TabControl
+    Inherits AlleVia.SMAP.Controls.Visibility.TabControl
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -9,7 +9,7 @@ Imports AlleVia.Common.Streams
 
 Namespace SMAP6.DBAdmin
 Public Class PreviewTab
-    Inherits SMAP6.Controls.Visibility.TabControl
+    Inherits AlleVia.SMAP.Controls.Visibility.TabControl
 
     Protected doc As DBDocument
     Protected cat As New Category
@@ -73,7 +73,7 @@ Public Class PreviewTab
             _hasDXF = aiv_path.Count > 0
 
             If Not _hasDXF Then
-                If cat.GUIDVer.GUID <> Guids.EMPTY_GUID Then
+                If cat.GUIDVer.GUID <> "" Then
                     ' 2 language characters plus 32 GUID characters gives a prefix of 34.
                     iNameLength = LANG_SYMBOL_LEN + GUID_LEN
                     Dim imgs() As String = FileServer.GetFiles(viewPath, LANG_SYMBOL_PATTERN & cat.GUIDVer.GUID & "*")

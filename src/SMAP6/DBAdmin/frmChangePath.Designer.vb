@@ -15,8 +15,8 @@ Partial Class frmChangePath
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents brsNew As SMAP6.Controls.ctrBrowsePath
-    Friend WithEvents cmbOld As System.Windows.Forms.ComboBox
+    Public WithEvents brsNew As AlleVia.SMAP.Controls.ctrBrowsePath
+    Public WithEvents cmbOld As System.Windows.Forms.ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents btnOk As System.Windows.Forms.Button
@@ -29,7 +29,7 @@ Partial Class frmChangePath
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmChangePath))
-        Me.brsNew = New SMAP6.Controls.ctrBrowsePath
+        Me.brsNew = New AlleVia.SMAP.Controls.ctrBrowsePath
         Me.cmbOld = New System.Windows.Forms.ComboBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
@@ -44,7 +44,7 @@ Partial Class frmChangePath
         '
         Me.brsNew.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.brsNew.bStyle = SMAP6.Controls.ctrBrowsePath.browseStyle.eDirectorySelect
+        Me.brsNew.bStyle = Me.brsNew.bStyle.eDirectorySelect ' through the instance: in VB the enum browseStyle clashes with the property BrowseStyle
         Me.brsNew.bValdiateNames = False
         Me.brsNew.Location = New System.Drawing.Point(13, 99)
         Me.lrChangePath.SetLRSable(Me.brsNew, AlleVia.Common.LRSOption.LRS_HASLANG)

@@ -16,7 +16,7 @@ Public Class frmChangePath
         InitializeComponent()
         loadPaths()
         AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance.Load(Me.lrChangePath)
-        SMAP6.Base.FormSet.GetSet(Me)
+        AlleVia.SMAP.Base.FormSet.GetSet(Me)
         Me.btnHelp.Text = AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("btnHelp", "#<btnHelp>")
     End Sub
 
@@ -24,23 +24,23 @@ Public Class frmChangePath
     Private Sub loadPaths()
         Dim xPaths As New DataSet
 
-        xPaths = SMAP6.Base.DB.Administrative.Get_table("paths")
+        xPaths = AlleVia.SMAP.Base.DB.Administrative.Get_table("paths")
         For i = 0 To xPaths.Tables(0).Rows.Count - 1
             If CBool(xPaths.Tables(0).Rows(i).Item("Type")) Then
                 Dim sPath As String = ""
 
                 ' A file system not listed here leaves sPath empty, and an empty item is added.
-                Select Case New SMAP6.Base.UriPath(xPaths.Tables(0).Rows(i).Item("Path").ToString).FileSystem
+                Select Case New AlleVia.SMAP.Base.UriPath(xPaths.Tables(0).Rows(i).Item("Path").ToString).FileSystem
 
-                    Case SMAP6.Base.FILE_SYSTEM.OS_FS
-                        sPath = SMAP6.Base.FileServer.GetLocalPath(xPaths.Tables(0).Rows(i).Item("Path").ToString)
-                    Case SMAP6.Base.FILE_SYSTEM.SMAP_FS
+                    Case AlleVia.SMAP.Base.FILE_SYSTEM.OS_FS
+                        sPath = AlleVia.SMAP.Base.FileServer.GetLocalPath(xPaths.Tables(0).Rows(i).Item("Path").ToString)
+                    Case AlleVia.SMAP.Base.FILE_SYSTEM.SMAP_FS
                         sPath = xPaths.Tables(0).Rows(i).Item("Path").ToString
-                    Case SMAP6.Base.FILE_SYSTEM.MANAGED_FS
+                    Case AlleVia.SMAP.Base.FILE_SYSTEM.MANAGED_FS
                         ' Managed paths are stored in the same local form shown in the list, so
                         ' btnOk can compare them by text.
                         xHasManagedPath = True
-                        sPath = SMAP6.Base.FileServer.GetLocalPath(xPaths.Tables(0).Rows(i).Item("Path").ToString)
+                        sPath = AlleVia.SMAP.Base.FileServer.GetLocalPath(xPaths.Tables(0).Rows(i).Item("Path").ToString)
                         collTCPaths.Add(sPath)
 
                 End Select
@@ -130,14 +130,14 @@ Public Class frmChangePath
 		Try
 			' The help object is created on first use and then reused.
 			If pHelp Is Nothing Then
-				pHelp = New SMAP6.Utilities.Help
+				pHelp = New AlleVia.SMAP.Utilities.Help
 			End If
             pHelp.ShowHelp(Me, "DBA_Change_paths.htm")
         Catch ex As Exception
 
 		End Try
 	End Sub
-	Private pHelp As SMAP6.Utilities.Help
+	Private pHelp As AlleVia.SMAP.Utilities.Help
 
 	Private Sub btnHelp_Click(sender As Object, e As EventArgs) Handles btnHelp.Click
 		ShowHelp()

@@ -3,7 +3,7 @@ Public Class frmPrior
     Inherits System.Windows.Forms.Form
 
     Private d As Document.TableReport
-    Private pHelp As SMAP6.Utilities.Help
+    Private pHelp As AlleVia.SMAP.Utilities.Help
 
 #Region " Windows Form Designer generated code "
 
@@ -13,7 +13,7 @@ Public Class frmPrior
         'This call is required by the Windows Form Designer
         InitializeComponent()
 
-        SMAP6.Base.FormSet.GetSet(Me)
+        AlleVia.SMAP.Base.FormSet.GetSet(Me)
         Me.chbUsePrior.Checked = Base.Settings.UsePriority
         btnHelp.Text = AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance.Item("btnHelp", "#<btnHelp>")
     End Sub
@@ -30,27 +30,27 @@ Public Class frmPrior
         C1FlexGrid1.DataSource = t
         C1FlexGrid1.Cols("HZ").Visible = False
         C1FlexGrid1.Cols("id").AllowEditing = False
-        For Each lg As AlleVia.Common.Language In SMAP6.Base.Settings.SupportedLanguages
+        For Each lg As AlleVia.Common.Language In AlleVia.SMAP.Base.Settings.SupportedLanguages
             C1FlexGrid1.Cols(CStr(lg)).Visible = (lg = lng)
         Next
     End Sub
 
     Public Sub UpdateToDB()
         ' The table is emptied before the loop, so only the rows written below remain.
-        SMAP6.Base.DB.Administrative.Truncate(Base.TBLNames.PrTab)
+        AlleVia.SMAP.Base.DB.Administrative.Truncate(Base.TBLNames.PrTab)
         For i As Integer = 0 To 9
             ' Starts at column 2, so the first two grid columns are never stored as priorities.
             ' Hidden language columns are still written.
             For j As Integer = 2 To C1FlexGrid1.Cols.Count - 1
-                SMAP6.Base.DB.Administrative.AddPriority(Me.C1FlexGrid1.Item(i, "id"), Me.C1FlexGrid1.Cols(j).Name, Me.C1FlexGrid1.Item(i, j))
+                AlleVia.SMAP.Base.DB.Administrative.AddPriority(Me.C1FlexGrid1.Item(i, "id"), Me.C1FlexGrid1.Cols(j).Name, Me.C1FlexGrid1.Item(i, j))
             Next
         Next
         ' Reloaded so PriorityDisp reflects the rows just written.
-        SMAP6.Document.PriorityDisp.Reload()
+        AlleVia.SMAP.Document.PriorityDisp.Reload()
     End Sub
 
     Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
-        SMAP6.Base.FormSet.SaveSet(Me)
+        AlleVia.SMAP.Base.FormSet.SaveSet(Me)
         ' The filter choice is kept only on OK. Cancel or closing the window leaves UsePriority
         ' unchanged, though the form settings are saved either way.
         If Me.DialogResult = Windows.Forms.DialogResult.OK Then
@@ -64,7 +64,7 @@ Public Class frmPrior
     Private Sub ShowHelp()
         ' Any exception while opening help is caught and ignored.
         Try
-            If pHelp Is Nothing Then pHelp = New SMAP6.Utilities.Help
+            If pHelp Is Nothing Then pHelp = New AlleVia.SMAP.Utilities.Help
             pHelp.ShowHelp(Me, "DBA_Priorities.htm")
         Catch ex As Exception
 

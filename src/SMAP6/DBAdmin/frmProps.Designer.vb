@@ -35,12 +35,12 @@ Partial Class frmProps
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmProps))
-        Me.chbUsePath = New SMAP6.Base.Controls.ToolTip.CheckBox()
-        Me.btnUpdate = New SMAP6.Base.Controls.ToolTip.Button()
+        Me.chbUsePath = New AlleVia.SMAP.Base.Controls.ToolTip.CheckBox()
+        Me.btnUpdate = New AlleVia.SMAP.Base.Controls.ToolTip.Button()
         Me.btnOk = New System.Windows.Forms.Button()
         Me.btnCancel = New System.Windows.Forms.Button()
         Me.grpFlex = New System.Windows.Forms.GroupBox()
-        Me.flexProp = New SMAP6.Controls.ReportGrid()
+        Me.flexProp = New AlleVia.SMAP.Controls.ReportGrid()
         Me.lrProps = New AlleVia.Common.LangRes(Me.components)
         Me.btnHelp = New System.Windows.Forms.Button()
         Me.grpFlex.SuspendLayout()
@@ -180,6 +180,6 @@ Partial Class frmProps
     End Sub
     Friend WithEvents lrProps As AlleVia.Common.LangRes
     Friend WithEvents btnHelp As System.Windows.Forms.Button
-    Friend WithEvents flexProp As SMAP6.Controls.ReportGrid
+    Friend WithEvents flexProp As AlleVia.SMAP.Controls.ReportGrid
 End Class
 End Namespace

@@ -1,8 +1,11 @@
 Namespace SMAP6.DBAdmin
 Public Class frmProps
     Inherits System.Windows.Forms.Form
-    Dim repprop As New SMAP6.Document.TableReportProps
-    Private pHelp As SMAP6.Utilities.Help
+    Dim repprop As New AlleVia.SMAP.Document.TableReportProps
+    Private pHelp As AlleVia.SMAP.Utilities.Help
+    ' The program's INI.PropList (GUIDs of the selected properties, edited in place) and INI.bShowFullPath: handed in before ShowDialog, read after.
+    Public PropList As New OrderedGuidSet
+    Public bShowFullPath As Boolean
 
     Sub New()
 
@@ -10,11 +13,11 @@ Public Class frmProps
         InitializeComponent()
         ' Добавьте код инициализации после вызова метода InitializeComponent.
         FormSet.GetSet(Me)
-        chbUsePath.Checked = Base.INI.bShowFullPath
         btnHelp.Text = AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("btnHelp", "#<btnHelp>")
     End Sub
 
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        chbUsePath.Checked = bShowFullPath
         repprop.Datasource = Document.DBCache.Properties
         INIT()
     End Sub
@@ -33,19 +36,18 @@ Public Class frmProps
             End Try
         Next
 
-        For Each wPropID As Integer In INI.PropList
-            proprow = repprop.Data.FindByid_prop(wPropID)
-            ' Ids in the saved list that are no longer among the properties are skipped.
-            If Not proprow Is Nothing Then proprow.Selected = True
+        ' GUIDs in the saved list that are no longer among the properties are skipped.
+        For Each proprow In repprop.Data
+            proprow.Selected = PropList.Contains(CStr(proprow("id_guid")))
         Next
         repprop.Data.DefaultView.Sort = "Smap_type , Name"
     End Sub
     Private Sub saveProps()
-        INI.PropList.Clear()
-        ' DefaultView carries the Smap_type, Name sort, so the ids are saved in that order.
+        PropList.Clear()
+        ' DefaultView carries the Smap_type, Name sort, so the GUIDs are saved in that order.
         For i As Integer = 0 To repprop.Data.DefaultView.Count - 1
             If CInt(repprop.Data.DefaultView(i)("Selected")) <> 0 Then
-                INI.PropList.Add(CInt(repprop.Data.DefaultView(i)("id_prop")))
+                PropList.Add(CStr(repprop.Data.DefaultView(i)("id_guid")))
             End If
         Next
 
@@ -53,7 +55,7 @@ Public Class frmProps
     Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
         ' The full-path choice is stored whether the dialog was confirmed or cancelled; the
         ' property list is stored only on OK.
-        Base.INI.bShowFullPath = chbUsePath.Checked
+        bShowFullPath = chbUsePath.Checked
         FormSet.SaveSet(Me)
         If Me.DialogResult = Windows.Forms.DialogResult.OK Then
             saveProps()
@@ -61,7 +63,7 @@ Public Class frmProps
     End Sub
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
-        ' The current ticks are written to INI.PropList first, because INIT re-selects rows from
+        ' The current ticks are written to PropList first, because INIT re-selects rows from
         ' that list after the rebind.
         saveProps()
         Base.DB.DBProp.CleanProperties()
@@ -79,7 +81,7 @@ Public Class frmProps
     End Sub
     Private Sub ShowHelp()
         Try
-            If pHelp Is Nothing Then pHelp = New SMAP6.Utilities.Help
+            If pHelp Is Nothing Then pHelp = New AlleVia.SMAP.Utilities.Help
             pHelp.ShowHelp(Me, "DBA_Selected_Properties.htm")
         Catch ex As Exception
 

@@ -5,15 +5,22 @@ Public Class frmShowList
         ' Keeps only the header row, dropping rows from an earlier load.
         flexList.Rows.Count = 1
         Dim vals() As String
-        For Each val In data.Values
+        For Each v As String In data.Values
             ' Keys are ignored; tabs split each value into cells, e.g. "a.db" & vbTab & "locked"
             ' fills Path and Message.
-            vals = val.Replace(vbNewLine, " ").Split(vbTab.ToCharArray)
+            vals = v.Replace(vbNewLine, " ").Split(vbTab.ToCharArray)
 
             flexList.AddItem(vals)
         Next
 
         flexList.AutoSizeCols()
+    End Sub
+    ' The program's call forms: frmProgress's error collection and a StringLogger's entries.
+    Public Sub m_LoadData(ByRef data As System.Collections.Specialized.StringDictionary)
+        LoadData(data.Cast(Of DictionaryEntry).ToDictionary(Function(e) CStr(e.Key), Function(e) CStr(e.Value)))
+    End Sub
+    Public Sub m_LoadData(ByRef data As AlleVia.SMAP.Base.StringLogger)
+        LoadData(data.Entries)
     End Sub
 
     Private Sub mnuCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopy.Click

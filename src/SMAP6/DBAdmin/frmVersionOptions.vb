@@ -13,7 +13,7 @@ Namespace SMAP6.DBAdmin
 ''' <remarks></remarks>
 Public Class frmVersionOptions
     Friend Const mergeCatsKey As String = "mergeCategories"
-    Public Const DEF_MERGE_CAT_BRANCH As Controls.CatViewer.VersionBranchesModeEnum = Controls.CatViewer.VersionBranchesModeEnum.noBranches
+    Public Const DEF_MERGE_CAT_BRANCH As Controls.CatViewer.VersionBranchesModeEnum = AlleVia.SMAP.Controls.CatViewer.VersionBranchesModeEnum.noBranches
     Public Sub New()
 
         ' Required by the Windows Form Designer
@@ -42,10 +42,10 @@ Public Class frmVersionOptions
         ' Order matters: each assignment fires a CheckedChanged handler that recomputes
         ' lastMergeCatBranch from the controls. The checkbox must be set before the merge radio,
         ' or the mode is rebuilt from a stale checkbox state.
-        rdbCatShowOriginal.Checked = (lastMergeCatBranch = SMAP6.Controls.CatViewer.VersionBranchesModeEnum.noBranches)
+        rdbCatShowOriginal.Checked = (lastMergeCatBranch = AlleVia.SMAP.Controls.CatViewer.VersionBranchesModeEnum.noBranches)
         ' This relies on the declared order of the enum values, not on their names.
-        chkShowCatVersions.Checked = lastMergeCatBranch < SMAP6.Controls.CatViewer.VersionBranchesModeEnum.noBranchVersions
-        rdbMergeCatBranches.Checked = (lastMergeCatBranch >= SMAP6.Controls.CatViewer.VersionBranchesModeEnum.allBranchVersions)
+        chkShowCatVersions.Checked = lastMergeCatBranch < AlleVia.SMAP.Controls.CatViewer.VersionBranchesModeEnum.noBranchVersions
+        rdbMergeCatBranches.Checked = (lastMergeCatBranch >= AlleVia.SMAP.Controls.CatViewer.VersionBranchesModeEnum.allBranchVersions)
     End Sub
 
     ''' <summary>
@@ -104,14 +104,14 @@ Public Class frmVersionOptions
     ''' </summary>
     Private Sub UpdateCatVersionBranches()
         If rdbCatShowOriginal.Checked Then
-            lastMergeCatBranch = SMAP6.Controls.CatViewer.VersionBranchesModeEnum.noBranches
+            lastMergeCatBranch = AlleVia.SMAP.Controls.CatViewer.VersionBranchesModeEnum.noBranches
             chkShowCatVersions.Enabled = False
         ElseIf rdbMergeCatBranches.Checked Then
             chkShowCatVersions.Enabled = True
             If chkShowCatVersions.Checked Then
-                lastMergeCatBranch = SMAP6.Controls.CatViewer.VersionBranchesModeEnum.allBranchVersions
+                lastMergeCatBranch = AlleVia.SMAP.Controls.CatViewer.VersionBranchesModeEnum.allBranchVersions
             Else
-                lastMergeCatBranch = SMAP6.Controls.CatViewer.VersionBranchesModeEnum.noBranchVersions
+                lastMergeCatBranch = AlleVia.SMAP.Controls.CatViewer.VersionBranchesModeEnum.noBranchVersions
             End If
         End If
     End Sub
@@ -143,7 +143,7 @@ Public Class frmVersionOptions
         End Try
     End Sub
 
-    Private pHelp As Help
+    Private pHelp As Utilities.Help
     Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
         ShowHelp()
     End Sub

@@ -81,10 +81,10 @@ namespace AlleVia.SMAP.Document
 			if (f != null) WriteXml(f);
 		}
 
-		/// <summary>A row for every catalogue property (new ones visible); rows of properties no longer there go.</summary>
+		/// <summary>A row for every catalogue property, read afresh (new ones visible); rows of properties no longer there go.</summary>
 		internal void Sync()
 		{
-			var props = DBCache.Properties.Values.OfType<PropDef>().OrderBy(p => p.ID).ToList();
+			var props = DBCache.Reload().Values.OrderBy(p => p.ID).ToList();
 			var ids = props.Select(p => p.ID).ToList();
 			foreach (var r in Prop.Where(r => !ids.Contains(r.ID_Prop)).ToList())
 				Prop.Rows.Remove(r);
