@@ -144,6 +144,9 @@ Public Class PreviewTab
         End Get
         Set(ByVal Value As DBDocument)
             doc = Value
+            ' The document's own preview: the first "<lang><document GUID>*" image in viewPath.
+            _preview.Fit(True)
+            _preview.Filepath = If(doc Is Nothing OrElse Core.IsDBEmpty(doc.GUID), Nothing, FileServer.GetFiles(viewPath, LANG_SYMBOL_PATTERN & doc.GUID & "*").FirstOrDefault())
 
             Dim prevID As Integer = 0
 
@@ -164,6 +167,15 @@ Public Class PreviewTab
         End Set
     End Property
 
+
+    Private ReadOnly _preview As New Base.Cad.ctrScrollPict()
+
+    ''' <summary>Shows the preview image of the current Document (empty when it has none).</summary>
+    Public ReadOnly Property PreviewControl As Control
+        Get
+            Return _preview
+        End Get
+    End Property
 
     ''' <summary>
     ''' Reflects the last rebuild only.
