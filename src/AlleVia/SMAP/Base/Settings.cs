@@ -141,6 +141,9 @@ namespace AlleVia.SMAP.Base
 
 		public static BaseSettings Instance { get; } = new BaseSettings();
 
+		/// <summary>The instance stands for the user settings store.</summary>
+		public static implicit operator SettingsManager(BaseSettings b) => SettingsManagerRoaming;
+
 		/// <summary>The file "user.settings" in the settings folder; reopened when the folder changes.</summary>
 		public static SettingsManager SettingsManagerRoaming
 		{
