@@ -30,6 +30,9 @@ namespace AlleVia.Common.UserInterfaces.Controls
 
 		public LRS LRS => Singleton<LRS>.Instance;
 
+		/// <summary>Whether the caption shows the form's icon.</summary>
+		public bool RenderFormIcon { get => ShowIcon; set => ShowIcon = value; }
+
 		public string HelpNamespace
 		{
 			get => helpProvider1.HelpNamespace;
