@@ -1,6 +1,6 @@
 // Stands in for the small ComponentOne pieces the program names besides the grid: the control border enum of
 // C1.Win.C1FlexGrid.Util.BaseControls, the grid language of C1.Util.Localization, C1.Win.C1Command
-// (C1Command, LookAndFeelEnum) and the C1.Win.C1Accordion namespace (only imported).
+// (C1Command, LookAndFeelEnum).
 namespace C1.Win.C1FlexGrid.Util.BaseControls
 {
 	public enum BorderStyleEnum { FixedSingle, Flat, Light3D }
@@ -18,10 +18,4 @@ namespace C1.Win.C1Command
 
 	/// <summary>Only declared as a field type by the program.</summary>
 	public class C1Command : System.ComponentModel.Component { }
-}
-
-namespace C1.Win.C1Accordion
-{
-	/// <summary>Exists so that the namespace can be imported; the program uses nothing from it.</summary>
-	public static class AccordionNamespace { }
 }

@@ -85,7 +85,7 @@ namespace DevComponents.DotNetBar
 	public class Bar : Control, ISupportInitialize, IItemHost
 	{
 		internal readonly ToolStrip Strip = ItemViews.NewStrip();
-		public Bar() { Items = new SubItemsCollection(this); Controls.Add(Strip); ItemViews.HookShortcuts(this); }
+		public Bar() { SetStyle(ControlStyles.SupportsTransparentBackColor, true); Items = new SubItemsCollection(this); Controls.Add(Strip); ItemViews.HookShortcuts(this); }
 
 		public SubItemsCollection Items { get; }
 		public bool AntiAlias { get; set; }

@@ -7,7 +7,6 @@ using AlleVia.SMAP.Base.Controls;
 using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.Base.PDMCad;
 using AlleVia.SMAP.Document;
-using AlleVia.SMAP.Document.SketchMgmt;
 using AlleVia.SMAP.PartEditor;
 using AlleVia.SMAP.Utilities;
 using C1.Win.C1FlexGrid;

@@ -30,6 +30,26 @@ namespace AlleVia.SMAP.DBAdmin
 		internal Common.UserInterfaces.Controls.SplitterC Splitter2;
 		private readonly bool __Design;
 
+		public STD()
+		{
+			InitializeComponent();
+			DocAttPN = new[] { DOCATTRIB.id_doc, DOCATTRIB.DOC_partname };
+			DocAttFP = new[] { DOCATTRIB.id_doc, DOCATTRIB.DOC_filepath };
+			StdDocs = new MultiDocArray();
+			DocGroupReport1.DataSource = StdDocs;
+			flexSTD.setUpDocs(StdDocs, null);
+			previewTab = new PreviewTab();
+			tvwCat.CatNodeSelected += tvwCats_CatNodeSelected;
+			tvwCat.EndCategorySelected += tvwCats_EndCategorySelected;
+			flexSTD.AllCountChanged += flexSTD_AllCountChanged;
+			flexSTD.ListCountChanged += flexSTD_ListCountChanged;
+			flexSTD.DocumentSelected += flexSTD_DocumentSelected;
+			flexSTD.AfterRowColChange += flexSTD_RowColChange;
+			Load += STD_Load;
+			pnlPreviews.SizeChanged += pnlPreviews_SizeChanged;
+			pnlPreviews.Resize += pnlPreviews_Resize;
+		}
+
 		#region " Component Designer generated code "
 
 		protected override void Dispose(bool disposing)
@@ -1325,7 +1345,7 @@ namespace AlleVia.SMAP.DBAdmin
 			this.grpPreview.Controls.Clear();
 			this.grpPreview1.Controls.Clear();
 			previewTab.Document = default(DBDocument);
-			previewTab.Tabs.Clear();
+			previewTab.TabPages.Clear();
 		}
 
 		/// <summary>
@@ -1346,14 +1366,14 @@ namespace AlleVia.SMAP.DBAdmin
 
 				// With a single tab, its content is moved into the second box directly, so no tab
 				// strip is shown; with more than one, the whole tab control is used.
-				if (this.previewTab.Tabs.Count == 1)
+				if (this.previewTab.TabPages.Count == 1)
 				{
-					var ctl = this.previewTab.Tabs[0].AttachedControl.Controls[0];
+					var ctl = this.previewTab.TabPages[0].Controls[0];
 					grpPreview1.Controls.Add(ctl);
 					ctl.Dock = DockStyle.Fill;
 					ctl.Visible = true;
 				}
-				else if (this.previewTab.Tabs.Count > 1)
+				else if (this.previewTab.TabPages.Count > 1)
 				{
 					grpPreview1.Controls.Add(previewTab);
 					previewTab.Dock = DockStyle.Fill;
@@ -1361,7 +1381,7 @@ namespace AlleVia.SMAP.DBAdmin
 			}
 		}
 
-		private PartFinderLib.PreviewTab previewTab;
+		private PreviewTab previewTab;
 		private DBDocument _lastPrevDoc = null;
 
 		#endregion

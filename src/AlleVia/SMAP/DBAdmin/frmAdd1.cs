@@ -5,7 +5,7 @@ namespace AlleVia.SMAP.DBAdmin
     using AlleVia.Common.UserInterfaces.Controls;
     using AlleVia.SMAP.Base;
     using AlleVia.SMAP.Base.Cad;
-    using AlleVia.SMAP.Base.Cad.CadServer;
+    using static AlleVia.SMAP.Base.Cad.CadServer;
     using AlleVia.SMAP.Base.PDMCad;
     using AlleVia.SMAP.Controls;
     using DevComponents.DotNetBar.Controls;
@@ -165,7 +165,7 @@ namespace AlleVia.SMAP.DBAdmin
             {
                 string str = data.GetValue(0).ToString();
                 this.dropFile = new FileInfo(str).FullName;
-                if (CADMaster.CADSlave.GetDocumentType(this.dropFile) != Unicad.UNICAD_OBJECT_TYPE.uiUnknown)
+                if (CADMaster.CADSlave.GetDocumentType(this.dropFile) != CAD_Doc_Type.Unknown)
                 {
                     e.Effect = DragDropEffects.Link;
                 }

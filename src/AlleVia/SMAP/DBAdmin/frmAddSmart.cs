@@ -3,7 +3,6 @@ using AlleVia.Common.UserInterfaces.Controls;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.Controls;
 using AlleVia.SMAP.Base.DB.Executive;
-using AlleVia.SMAP.Base.Extensions;
 using AlleVia.SMAP.Document;
 using System;
 using System.Collections.Generic;

@@ -6,7 +6,6 @@ using System.Threading.Tasks;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.Base.DB.Executive;
-using AlleVia.SMAP.PartFinder;
 using AlleVia.SMAP.PartEditor;
 using AlleVia.Common;
 using Microsoft.VisualBasic;
@@ -16,7 +15,6 @@ using System.Linq;
 using System.Collections.Generic;
 using AlleVia.SMAP.Base.Cad;
 using AlleVia.SMAP.Base.Controls;
-using AlleVia.SMAP.Base.Files;
 
 namespace AlleVia.SMAP.DBAdmin
 {
@@ -95,7 +93,7 @@ namespace AlleVia.SMAP.DBAdmin
                 btnHelp.Image = Resources._16_Help.ToBitmap();
                 mnuAppearance.Image = Resources._16_Options.ToBitmap();
                 mnuAppearance.Tooltip = LocalLRS.GetStr("strOptions");
-                btnHelp.Click += (sender, e) => Help.ShowHelp(this, this.HelpNamespace, this.HelpKeyword);
+                btnHelp.Click += (sender, e) => System.Windows.Forms.Help.ShowHelp(this, this.HelpNamespace, this.HelpKeyword);
                 btnAbout.Text = Singleton<LRS>.Instance["AlleVia.SMAP.Controls", "btnAbout", "#About"];
                 btnAbout.Tooltip = Singleton<LRS>.Instance["AlleVia.SMAP.Controls", "btnAbout.ToolTip", "#About tooltip"];
                 mnuAppearance.Text = Singleton<LRS>.Instance["AlleVia.SMAP.Controls", "btnOptions", "#Options"];
@@ -278,11 +276,9 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     if (IsItFolder(item))
                     {
-                        // The top folder's own files are listed separately from those of the
-                        // subfolders collected by bg.
-                        allFiles.AddRange(FileServer.GetFiles(item, "*", false));
+                        // CollectSubdirectories lists the folder itself and all its subfolders.
                         List<string> subFolderList = null;
-                        bg(item, ref subFolderList);
+                        CollectSubdirectories(item, ref subFolderList);
                         foreach (var folder in subFolderList)
                         {
                             allFiles.AddRange(FileServer.GetFiles(folder, "*", false));

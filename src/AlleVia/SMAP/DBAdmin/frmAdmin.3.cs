@@ -383,7 +383,7 @@ namespace AlleVia.SMAP.DBAdmin
 
                     // Result 1 registers the chosen folder directly. Results 4 to 7 first create a
                     // single part of the matching PART_TYPE in the part editor. That part is
-                    // registered only when AddByPE succeeds and the dialog state is REGISTER_ALL.
+                    // registered only when AddByPE succeeds and the dialog state is STD.
                     // Any other result value registers nothing.
                     switch (dialog.Result)
                     {
@@ -411,7 +411,7 @@ namespace AlleVia.SMAP.DBAdmin
                                 // AddByPE can change path by reference, so the registered path is
                                 // the one the part editor actually used.
                                 if (AddByPE(ref path, PART_TYPE.PART_PENG_N, Count))
-                                    if (dialog.State == frmAdd1.SCAN_STATES.REGISTER_ALL)
+                                    if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
                                         Application.DoEvents();
@@ -429,7 +429,7 @@ namespace AlleVia.SMAP.DBAdmin
                             try
                             {
                                 if (AddByPE(ref path, PART_TYPE.STRUCT_N, Count))
-                                    if (dialog.State == frmAdd1.SCAN_STATES.REGISTER_ALL)
+                                    if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
                                         Application.DoEvents();
@@ -447,7 +447,7 @@ namespace AlleVia.SMAP.DBAdmin
                             try
                             {
                                 if (AddByPE(ref path, PART_TYPE.PIPE_N, Count))
-                                    if (dialog.State == frmAdd1.SCAN_STATES.REGISTER_ALL)
+                                    if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
                                         Application.DoEvents();
@@ -465,7 +465,7 @@ namespace AlleVia.SMAP.DBAdmin
                             try
                             {
                                 if (AddByPE(ref path, PART_TYPE.BUNCH_OF_PARTS_N, Count))
-                                    if (dialog.State == frmAdd1.SCAN_STATES.REGISTER_ALL)
+                                    if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
                                         Application.DoEvents();
@@ -548,7 +548,7 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     ctrSTD.tvwCat.SaveExpansion();
                     ctrSTD.StdDocs.EventRememberStart();
-                    prg.Register_STD_resume(new Base.CountableWrapStringDict(files), true, false, INI.bLog, true);
+                    prg.Register_STD_resume(new Base.CountableWrapStringDict(files), true, false, INI.bLog, true, false);
                     ctrSTD.StdDocs.EventRememberEnd();
                     Application.DoEvents();
                 }

@@ -26,7 +26,6 @@ using AlleVia.SMAP.Controls;
 using AlleVia.SMAP.BulkPartAdder;
 using AlleVia.SMAP.Utilities.Importing;
 using AlleVia.SMAP.Document;
-using AlleVia.SMAP.API;
 using AlleVia.SMAP.PartEditor;
 using AlleVia.SMAP.Utilities;
 
@@ -69,7 +68,7 @@ namespace AlleVia.SMAP.DBAdmin
                 switch (MsgBox.Create().Show(LRS["dbaExtendNotGenerQuestion"], Branding.AppName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, null, HelpNavigator.Index, true, null))
                 {
                     case DialogResult.Yes:
-                        this.ActivePage.Grid.Generate(ngenerate);
+                        ((StdListView)this.ActivePage.Grid).Generate(ngenerate);
                         return true;
                     case DialogResult.Cancel:
                         return false;
@@ -171,8 +170,11 @@ namespace AlleVia.SMAP.DBAdmin
 
         private void ShowPropDial()
         {
-            var newForm = new frmProps();
-            if (newForm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
+            // The dialog edits INI.PropList in place and hands back its full-path choice.
+            var newForm = new frmProps { PropList = INI.PropList, bShowFullPath = INI.bShowFullPath };
+            var result = newForm.ShowDialog();
+            INI.bShowFullPath = newForm.bShowFullPath;
+            if (result == System.Windows.Forms.DialogResult.OK)
             {
                 Application.DoEvents();
                 ctrSTD.RebindProps();

@@ -17,6 +17,7 @@ using AlleVia.SMAP.Document;
 using AlleVia.SMAP.DBAdmin.Classes;
 using AlleVia.SMAP.Controls;
 using AlleVia.SMAP.Utilities.Importing;
+using DevComponents.DotNetBar;
 
 namespace AlleVia.SMAP.DBAdmin
 {
@@ -640,7 +641,7 @@ namespace AlleVia.SMAP.DBAdmin
                             files.Add(f, f);
                     }
                 }
-                fr.NumericProgress(LocalLRS.GetStr("TCMigrationMovingFiles", "#<TCMigrationMovingFiles>"), files.Count);
+                fr.NumericProgress(LocalLRS.GetStr("TCMigrationMovingFiles", "#<TCMigrationMovingFiles>"), files.Count, false);
                 fr.TopMost = true;
                 fr.Show();
                 int i = 0;

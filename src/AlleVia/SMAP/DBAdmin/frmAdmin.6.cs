@@ -1,22 +1,14 @@
 using AlleVia.Common.UserInterfaces.Controls;
-using AlleVia.MSExcel;
 using System.Collections.Generic;
 using System.Drawing.Drawing2D;
 using System.Windows.Forms;
 using C1.Win.C1FlexGrid;
 using System.Data.SqlClient;
-using AlleVia.SMAP.Otls;
 using AlleVia.SMAP.Base.Controls;
-using AlleVia.Common.SQL.Attribs;
 using AlleVia.SMAP.Base;
-using AlleVia.SMAP.Base.Attribs;
-using C1.Win.C1Accordion;
 using AlleVia.SMAP.Utilities;
 using AlleVia.SMAP.Document;
 using AlleVia.Common.Streams;
-using AlleVia.SMAP.RTT;
-using AlleVia.SMAP.PF;
-using AlleVia.SMAP.DBA;
 
 namespace AlleVia.SMAP.DBAdmin
 {

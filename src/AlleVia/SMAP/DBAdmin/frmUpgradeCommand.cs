@@ -7,7 +7,6 @@ using System.Windows.Forms;
 using AlleVia.Common.UserInterfaces.Controls;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Utilities.UpgradeCommandN;
-using AlleVia.SMAP.DBAdmin.Properties;
 using AlleVia.Common;
 
 namespace AlleVia.SMAP.DBAdmin
