@@ -17,21 +17,8 @@ namespace Tests
 {
 	/// <summary>The program behind the licence check: what Main does after it (Mode, INI.Read, new frmAdmin()).</summary>
 	[Collection("Catalogue database")]
-	public class ProgramTests : IDisposable
+	public class ProgramTests
 	{
-		readonly string dir = Path.Combine(Path.GetTempPath(), "programtests", Path.GetRandomFileName());
-		readonly string oldStd = Settings.StandardFolder, oldWork = Settings.WorkingFolder, oldSmap = Settings.SMAPFolder, oldSet = Settings.SettingsFolder;
-		readonly IEnumerable<string> oldAll = Settings.StandardFoldersAll;
-
-		public void Dispose()
-		{
-			Settings.StandardFolder = oldStd;
-			Settings.StandardFoldersAll = oldAll;
-			Settings.WorkingFolder = oldWork;
-			Settings.SMAPFolder = oldSmap;
-			Settings.SettingsFolder = oldSet;
-		}
-
 		static string[] PartNames(frmAdmin f)
 		{
 			var g = f.ctrSTD.flexSTD;
@@ -41,27 +28,8 @@ namespace Tests
 		[Fact]
 		public void MainWindowShowsTheCategoryTreeAndThePartsOfTheSelectedCategory()
 		{
-			Settings.DBName = "dbadmin_programtests";
-			DbSettingsFromCmdInfo.dbSettingsFromCmd = false;
-			using (var c = new MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None"))
-			{
-				c.Open();
-				new MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS dbadmin_programtests", c).ExecuteNonQuery();
-			}
-			BaseDB.CreateCatalogue(Settings.DBName);
-			string std = Path.Combine(dir, "Standard");
-			Settings.StandardFolder = std;
-			Settings.StandardFoldersAll = new[] { std };
-			Settings.WorkingFolder = Path.Combine(dir, "Working");
-			Settings.SMAPFolder = dir;
-			Settings.SettingsFolder = Path.Combine(dir, "Settings");
-			var files = new[] { "Bolts/M8x20", "Bolts/M8x30", "Nuts/M8" }.Select(p => Path.Combine(std, p + ".prt")).ToArray();
-			foreach (string p in files)
-			{
-				string cat = Path.GetFileName(Path.GetDirectoryName(p));
-				CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = cat, GUID = "g-" + cat, Version = 1 }, null, "Steel");
-			}
-			new Import().Import_STD(new CountableWrapStringDict(files), false, false, "Adding", false, 1);
+			using var cat = new TestCatalogue("dbadmin_programtests");
+			cat.Register("Bolts/M8x20", "Bolts/M8x30", "Nuts/M8");
 
 			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
 			INI.Read();

@@ -1,0 +1,102 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using AlleVia.Common.Streams;
+using AlleVia.SMAP.Base;
+using AlleVia.SMAP.Base.Cad;
+using AlleVia.SMAP.Base.DB;
+using AlleVia.SMAP.Base.DB.Executive;
+using AlleVia.SMAP.Utilities.Importing;
+
+namespace Tests
+{
+	/// <summary>
+	/// A fresh catalogue database of the given name and fresh folders (standard, working, SMAP, settings) in a
+	/// temporary directory; Dispose puts the settings back.
+	/// </summary>
+	public class TestCatalogue : IDisposable
+	{
+		public readonly string Dir = Path.Combine(Path.GetTempPath(), "dbadmintests", Path.GetRandomFileName());
+		readonly string oldDb = Settings.DBName, oldStd = Settings.StandardFolder, oldWork = Settings.WorkingFolder,
+			oldSmap = Settings.SMAPFolder, oldSet = Settings.SettingsFolder;
+		readonly IEnumerable<string> oldAll = Settings.StandardFoldersAll;
+
+		public TestCatalogue(string dbName)
+		{
+			Settings.DBName = dbName;
+			DbSettingsFromCmdInfo.dbSettingsFromCmd = false;
+			using (var c = new MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None"))
+			{
+				c.Open();
+				new MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS `" + dbName + "`", c).ExecuteNonQuery();
+			}
+			BaseDB.CreateCatalogue(dbName);
+			Settings.StandardFolder = Std;
+			Settings.StandardFoldersAll = new[] { Std };
+			Settings.WorkingFolder = Path.Combine(Dir, "Working");
+			Settings.SMAPFolder = Dir;
+			Settings.SettingsFolder = Path.Combine(Dir, "Settings");
+		}
+
+		public string Std => Path.Combine(Dir, "Standard");
+
+		/// <summary>Makes part files "Branch/Name" (one category per branch, GUID "g-Branch", version 1) through the CAD stand-in.</summary>
+		public string[] MakeParts(params string[] parts)
+		{
+			var files = parts.Select(p => Path.Combine(Std, p + ".prt")).ToArray();
+			foreach (string p in files)
+			{
+				string cat = Path.GetFileName(Path.GetDirectoryName(p));
+				CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = cat, GUID = "g-" + cat, Version = 1 }, null, "Steel");
+			}
+			return files;
+		}
+
+		/// <summary>Makes the part files and registers them as the program does.</summary>
+		public string[] Register(params string[] parts)
+		{
+			var files = MakeParts(parts);
+			new Import().Import_STD(new CountableWrapStringDict(files), false, false, "Adding", false, 1);
+			return files;
+		}
+
+		public void Dispose()
+		{
+			Settings.DBName = oldDb;
+			Settings.StandardFolder = oldStd;
+			Settings.StandardFoldersAll = oldAll;
+			Settings.WorkingFolder = oldWork;
+			Settings.SMAPFolder = oldSmap;
+			Settings.SettingsFolder = oldSet;
+		}
+	}
+
+	/// <summary>
+	/// Answers modal dialogs for a test: while armed, a UI-thread timer hands every newly opened form
+	/// (message boxes included) to the handler, which fills it in and closes it.
+	/// </summary>
+	public sealed class Dialogs : IDisposable
+	{
+		readonly Timer timer = new Timer { Interval = 50 };
+		readonly HashSet<Form> seen = new HashSet<Form>();
+		public readonly List<string> Seen = new List<string>();
+
+		public Dialogs(Action<Form> handler)
+		{
+			foreach (Form f in Application.OpenForms) seen.Add(f);
+			timer.Tick += (s, e) =>
+			{
+				foreach (Form f in Application.OpenForms.Cast<Form>().ToList())
+					if (f.Visible && seen.Add(f)) { Seen.Add(f.GetType().Name + ": " + f.Text); handler(f); }
+			};
+			timer.Start();
+		}
+
+		/// <summary>Closes the form with the given result.</summary>
+		public static void Close(Form f, DialogResult r) { f.DialogResult = r; f.Close(); }
+
+		public void Dispose() => timer.Dispose();
+	}
+}
