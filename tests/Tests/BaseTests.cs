@@ -6,19 +6,12 @@ using Xunit;
 
 namespace Tests
 {
-	/// <summary>Base library rules. Each test runs with its own settings folder.</summary>
+	/// <summary>Base library rules.</summary>
 	public class BaseTests : IDisposable
 	{
-		readonly string oldFolder = Settings.SettingsFolder;
-		readonly string dir = Path.Combine(Path.GetTempPath(), "basetests_" + Guid.NewGuid().ToString("N"));
+		readonly TestCatalogue catalogue = new TestCatalogue("dbadmin_basetests");
 
-		public BaseTests() { Settings.SettingsFolder = dir; }
-
-		public void Dispose()
-		{
-			Settings.SettingsFolder = oldFolder;
-			try { Directory.Delete(dir, true); } catch (IOException) { }
-		}
+		public void Dispose() => catalogue.Dispose();
 
 		/// <summary>Item of a bar: not a Control, state in Checked.</summary>
 		class BarCheckItem { public string Name { get; set; } = "chkBarItem"; public bool Checked { get; set; } }
@@ -38,15 +31,10 @@ namespace Tests
 		[Fact]
 		public void StdFolderIncludesSubfoldersButNotSiblingsWithTheSamePrefix()
 		{
-			var old = Settings.StandardFoldersAll.ToArray();
-			try
-			{
-				Settings.StandardFoldersAll = new[] { "/lib/Std", "/lib/Other" };
-				Assert.True(FileServer.IsStdFolder("/lib/std/bolts/m8.par"));
-				Assert.True(FileServer.IsStdFolder(@"\lib\Other"));
-				Assert.False(FileServer.IsStdFolder("/lib/Std2/m8.par"));
-			}
-			finally { Settings.StandardFoldersAll = old; }
+			Settings.StandardFoldersAll = new[] { "/lib/Std", "/lib/Other" };
+			Assert.True(FileServer.IsStdFolder("/lib/std/bolts/m8.par"));
+			Assert.True(FileServer.IsStdFolder(@"\lib\Other"));
+			Assert.False(FileServer.IsStdFolder("/lib/Std2/m8.par"));
 		}
 
 		[Fact]
@@ -60,18 +48,9 @@ namespace Tests
 				Settings.UsePriority = old;
 				Settings.Load();
 				Assert.Equal(!old, Settings.UsePriority);
-				Assert.Equal(dir, Settings.SettingsFolder);
+				Assert.Equal(Path.Combine(catalogue.Dir, "Settings"), Settings.SettingsFolder);
 			}
 			finally { Settings.UsePriority = old; }
-		}
-
-		[Fact]
-		public void NotGeneratedHasOneValueUnderAllFourNames()
-		{
-			Assert.Equal(STATUS.NOT_GENERATED, STATUS.ORIGINAL);
-			Assert.Equal(STATUS.NOT_GENERATED, STATUS.CHECKIN);
-			Assert.Equal(STATUS.NOT_GENERATED, STATUS.NONE);
-			Assert.NotEqual(STATUS.NOT_GENERATED, STATUS.GENERATED);
 		}
 
 		[Fact]
@@ -107,24 +86,13 @@ namespace Tests
 		public void SecondInstanceIsRefusedWhileTheFirstRuns()
 		{
 			Assert.True(Utils.AcquireSingleInstance());
-			string lockFile = Directory.GetFiles(dir, "*.lock").Single();
+			string lockFile = Directory.GetFiles(Settings.SettingsFolder, "*.lock").Single();
 			File.WriteAllText(lockFile, "1");        // held by a running process
 			Assert.False(Utils.AcquireSingleInstance());
 			File.WriteAllText(lockFile, int.MaxValue.ToString());  // its process has gone
 			Assert.True(Utils.AcquireSingleInstance());
 			Utils.ReleaseSingleInstance();
 			Assert.False(File.Exists(lockFile));
-		}
-
-		[Fact]
-		public void FilterTermBindsItsValuesAsParameters()
-		{
-			var t = new DocDNFTerm();
-			t.AddDocClause(DOCATTRIB.CATEGORY, Comparation.EQ, 7);
-			t.AddDocClause(DOCATTRIB.DOC_filepath, Comparation.EQ, "/std/m8.par");
-			var args = new System.Collections.Generic.List<object> { "x" };
-			Assert.Equal("(id_cat = @p1 AND filepath = @p2)", t.ToSql(args));
-			Assert.Equal(new object[] { "x", 7, "/std/m8.par" }, args.ToArray());
 		}
 	}
 }

@@ -1,47 +1,24 @@
 using System;
 using System.Linq;
 using AlleVia.Common.Streams;
-using AlleVia.SMAP.Base;
-using AlleVia.SMAP.Base.DB;
-using AlleVia.SMAP.Base.DB.Executive;
 using AlleVia.SMAP.Controls;
 using AlleVia.SMAP.Document;
 using Xunit;
+using static Tests.CatalogueRows;
 
 namespace Tests
 {
-	/// <summary>A fresh catalogue "dbadmin_ctltests" for the control tests.</summary>
-	public class CtlTestCatalogue
+	public class ControlsTests : IDisposable
 	{
-		public CtlTestCatalogue()
-		{
-			Settings.DBName = "dbadmin_ctltests";
-			DbSettingsFromCmdInfo.dbSettingsFromCmd = false;
-			using (var c = new MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None"))
-			{
-				c.Open();
-				new MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS dbadmin_ctltests", c).ExecuteNonQuery();
-			}
-			BaseDB.CreateCatalogue(Settings.DBName);
-		}
-	}
+		readonly TestCatalogue catalogue = new TestCatalogue("dbadmin_ctltests");
 
-	[Collection("Catalogue database")]
-	public class ControlsTests : IClassFixture<CtlTestCatalogue>
-	{
-		public ControlsTests(CtlTestCatalogue db) { Settings.DBName = "dbadmin_ctltests"; }
-
-		static int Cat(string branch, int version) =>
-			BaseDB.Insert("INSERT INTO categories (branch, specification, aGUID, version) VALUES (@p0, @p1, @p2, @p3)",
-				branch, branch.Substring(branch.LastIndexOf('\\') + 1), "guid-" + branch, version);
-		static int Doc(int cat, string fp, string name) =>
-			BaseDB.Insert("INSERT INTO documents (id_cat, filepath, partname) VALUES (@p0, @p1, @p2)", cat, fp, name);
+		public void Dispose() => catalogue.Dispose();
 
 		[Fact]
-		public void TreeShowsEveryBranchWithItsVersions()
+		public void TreeShowsEveryBranchWithItsVersionsAndDocumentCounts()
 		{
 			int v1 = Cat("Tree\\Screws\\ISO 4017", 1), v2 = Cat("Tree\\Screws\\ISO 4017", 2), din = Cat("Tree\\Screws\\DIN 933", 1);
-			Doc(v1, "/std/tree/a.prt", "a"); Doc(v2, "/std/tree/b.prt", "b"); Doc(v2, "/std/tree/c.prt", "c"); Doc(din, "/std/tree/d.prt", "d");
+			Doc(v1, "/std/tree/a.prt"); Doc(v2, "/std/tree/b.prt"); Doc(v2, "/std/tree/c.prt");
 			var dict = new CatDict { LoadDocCounts = true };
 			var rep = new CatDictReport { DataSource = dict };
 			using (var tree = new CatViewer { Datasource_NEW = rep })
@@ -52,10 +29,11 @@ namespace Tests
 				Assert.True(iso.Nodes.Cast<CatNode>().All(n => n.IsVersionNode && n.Nodes.Count == 0));
 				Assert.Equal(new[] { v2 }, ((CatNode)iso.Nodes[1]).Ids);
 				Assert.Equal(3, iso.DocCount);
-				Assert.Equal(4, ((CatNode)tree.NodesHT["TREE\\SCREWS"]).DocCount);
+				Assert.Equal(3, ((CatNode)tree.NodesHT["TREE\\SCREWS"]).DocCount);
 				var dinNode = (CatNode)tree.NodesHT["TREE\\SCREWS\\DIN 933"];
 				Assert.Equal(din, dinNode.ID);
-				Assert.Equal(0, dinNode.Nodes.Count);
+				Assert.Empty(dinNode.Nodes);
+				Assert.Equal(0, dinNode.DocCount);
 
 				CatNode ended = null;
 				tree.EndCategorySelected += n => ended = n;
@@ -65,7 +43,7 @@ namespace Tests
 				// one node per branch, standing for all its versions
 				tree.VersionBranchesMode = CatViewer.VersionBranchesModeEnum.noBranchVersions;
 				iso = (CatNode)tree.NodesHT["TREE\\SCREWS\\ISO 4017"];
-				Assert.Equal(0, iso.Nodes.Count);
+				Assert.Empty(iso.Nodes);
 				Assert.Equal(new[] { v1, v2 }, iso.Ids);
 				Assert.Equal(2, iso.nPartVersion);
 			}
@@ -77,8 +55,7 @@ namespace Tests
 			int bolts = Cat("Find\\Bolts", 3), nuts = Cat("Find\\Nuts", 1);
 			int bolt = Doc(bolts, "/std/find/hexbolt-m8.prt", "Hex bolt"), nut = Doc(nuts, "/std/find/nut1.prt", "Nut M8"),
 				nut80 = Doc(nuts, "/std/find/nut2.prt", "Nut M80"), stud = Doc(bolts, "/std/find/stud.prt", "Stud"), other = Doc(nuts, "/std/find/washer.prt", "Washer");
-			int prop = BaseDB.Insert("INSERT INTO properties (name, id_guid, smap_type) VALUES ('Thread', 'guid-find-thread', @p0)", (int)PROP_CLASS.INPUT);
-			BaseDB.Execute("INSERT INTO docpropvalues (id_doc, id_prop, value) VALUES (@p0, @p1, 'thread m8')", stud, prop);
+			Val(stud, Prop("Thread", PROP_CLASS.INPUT), "thread m8");
 			FindManagerItem.GetCatBranch = null;
 
 			var found = FindManagerItem.FindDocumentsInDB("m8", true, false);

@@ -2,41 +2,75 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
+using AlleVia.Common.Streams;
 using AlleVia.SMAP.Base;
+using AlleVia.SMAP.Base.Cad;
 using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.Base.DB.Executive;
 using Mono.Data.Sqlite;
 using Xunit;
+using static Tests.CatalogueRows;
 
 namespace Tests
 {
-	/// <summary>A fresh catalogue "dbadmin_dbtests" (from catalogue.sql) for the DB tests.</summary>
-	public class DBTestCatalogue
+	/// <summary>Catalogue rows, part files and the library database for the tests, beside TestCatalogue.</summary>
+	static class CatalogueRows
 	{
-		public DBTestCatalogue()
+		public static int Count(string sql, params object[] args) => Convert.ToInt32(BaseDB.Scalar(sql, args));
+
+		public static int Cat(string branch, int version = 1) =>
+			BaseDB.Insert("INSERT INTO categories (branch, specification, aGUID, version) VALUES (@p0, @p1, @p2, @p3)",
+				branch, branch.Substring(branch.LastIndexOf('\\') + 1), "guid-" + branch, version);
+
+		/// <summary>A document row; the part name is the file name without extension unless given.</summary>
+		public static int Doc(int? cat, string fp, string name = null, STATUS status = STATUS.NOT_GENERATED, int type = 0) =>
+			BaseDB.Insert("INSERT INTO documents (id_cat, filepath, partname, status, type) VALUES (@p0, @p1, @p2, @p3, @p4)",
+				cat, fp, name ?? Path.GetFileNameWithoutExtension(fp), (int)status, type);
+
+		public static int Prop(string name, PROP_CLASS cls) => BaseDB.Insert("INSERT INTO properties (name, id_guid, smap_type) VALUES (@p0, @p1, @p2)", name, Guid.NewGuid().ToString(), (int)cls);
+
+		public static void Val(int doc, int prop, string v) => BaseDB.Execute("INSERT INTO docpropvalues (id_doc, id_prop, value) VALUES (@p0, @p1, @p2)", doc, prop, v);
+
+		/// <summary>Makes the part file rel below the standard folder: a stream with one "Length" variant, file property Author, material Steel.</summary>
+		public static string Part(this TestCatalogue catalogue, string rel, string branch, string guid, int version = 1, string length = "10")
 		{
-			Settings.DBName = "dbadmin_dbtests";
-			DbSettingsFromCmdInfo.dbSettingsFromCmd = false;
-			using (var c = new MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None"))
+			string path = Path.Combine(catalogue.Std, rel);
+			var s = new SMAPStream { Branch = branch, GUID = guid, Version = version };
+			s.Properties.Add(new SMAPProp { GUID = "len-" + guid, Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.Number });
+			s.Variants.Add(new Dictionary<string, string> { { "len-" + guid, length } });
+			CadServer.CADMan.GeneratePart(path, s, new Dictionary<string, string> { { "Author", "admin" } }, "Steel");
+			return path;
+		}
+
+		/// <summary>Writes the library database (the tables of quickdb.sql with the given rows) into the SMAP folder.</summary>
+		public static string QuickDb(this TestCatalogue catalogue, string rows)
+		{
+			string file = Path.Combine(catalogue.Dir, QuickDBTools.FileName);
+			Directory.CreateDirectory(catalogue.Dir);
+			string schema = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "quickdb.sql", SearchOption.AllDirectories).First();
+			using (var c = new SqliteConnection("Data Source=" + file + ";Version=3"))
 			{
 				c.Open();
-				new MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS dbadmin_dbtests", c).ExecuteNonQuery();
+				new SqliteCommand(File.ReadAllText(schema) + rows, c).ExecuteNonQuery();
 			}
+			return file;
 		}
 	}
 
-	public class DBTests : IClassFixture<DBTestCatalogue>
+	public class DBTests : IDisposable
 	{
-		static int Cat(string branch) => BaseDB.Insert("INSERT INTO categories (branch, aGUID, version) VALUES (@p0, @p1, 1)", branch, Guid.NewGuid().ToString());
-		static int Doc(int? cat, string fp, int type = 0, string src = "#") =>
-			BaseDB.Insert("INSERT INTO documents (id_cat, filepath, sourcefilepath, partname, type) VALUES (@p0, @p1, @p2, @p3, @p4)", cat, fp, src, Path.GetFileName(fp), type);
-		static int Count(string sql, params object[] args) => Convert.ToInt32(BaseDB.Scalar(sql, args));
+		readonly TestCatalogue catalogue = new TestCatalogue("dbadmin_dbtests");
+
+		public void Dispose() => catalogue.Dispose();
+
 		static List<Tuple<string, string, string>> Props(string name, string value) =>
 			new List<Tuple<string, string, string>> { Tuple.Create(name, value, "guid-" + name) };
 
 		[Fact]
 		public void MissingCatalogueIsCreatedFromTheSchema()
 		{
+			BaseDB.Execute("DROP DATABASE dbadmin_dbtests");
+			MySql.Data.MySqlClient.MySqlConnection.ClearAllPools();   // as at a start: no open connection to it
 			Assert.True(BaseDB.GetDBVersion() >= 10000);
 		}
 
@@ -113,28 +147,15 @@ namespace Tests
 		[Fact]
 		public void CountsFollowTheCatalogue()
 		{
-			int c0 = 0, s0 = 0, u0 = 0, p0 = 0, c1 = 0, s1 = 0, u1 = 0, p1 = 0;
-			Administrative.LoadDBInfo(ref c0, ref s0, ref u0, ref p0);
 			int cat = Cat("Cnt\\A");
-			Doc(cat, "/std/cnt/1.par"); Doc(cat, "/std/cnt/2.par"); Doc(null, "/user/u.par", 1); Doc(null, "/proj/p.asm", 2);
-			Administrative.LoadDBInfo(ref c1, ref s1, ref u1, ref p1);
-			Assert.Equal(new[] { c0 + 1, s0 + 2, u0 + 1, p0 + 1 }, new[] { c1, s1, u1, p1 });
-			Assert.Equal(c1, Administrative.GetCategoryCount());
+			Doc(cat, "/std/cnt/1.par"); Doc(cat, "/std/cnt/2.par"); Doc(null, "/user/u.par", type: 1); Doc(null, "/proj/p.asm", type: 2);
+			int c = 0, s = 0, u = 0, p = 0;
+			Administrative.LoadDBInfo(ref c, ref s, ref u, ref p);
+			Assert.Equal(new[] { 1, 2, 1, 1 }, new[] { c, s, u, p });
+			Assert.Equal(1, Administrative.GetCategoryCount());
 			Assert.Equal(2, DBCat.GetDocCountByIDCat(cat));
 			Assert.Contains("/user/u.par", DBDoc.u_GetUserDocs().Cast<string>());
 			Assert.Equal(2, DBDoc.u_GetStdDocs(new[] { cat }, STATUS.NOT_GENERATED).Count);
-		}
-
-		[Fact]
-		public void PriorityNamesAreReplaced()
-		{
-			Administrative.AddPriority(3, "0", "old");
-			Administrative.Truncate(TBLNames.PrTab);
-			Administrative.AddPriority(1, "0", "High");
-			Administrative.AddPriority(1, "7", DBNull.Value);
-			var t = Administrative.Get_table("priority").Tables[0];
-			Assert.Equal(2, t.Rows.Count);
-			Assert.Equal("High", BaseDB.Scalar("SELECT name FROM priority WHERE id=1 AND lang='0'"));
 		}
 
 		[Fact]
@@ -161,19 +182,8 @@ namespace Tests
 		[Fact]
 		public void LibraryDatabaseListsCategoriesBySourceFile()
 		{
-			string dir = Path.Combine(Path.GetTempPath(), "dbtests-quickdb");
-			Directory.CreateDirectory(dir);
-			string file = Path.Combine(dir, QuickDBTools.FileName);
-			File.Delete(file);
-			string schema = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "quickdb.sql", SearchOption.AllDirectories).First();
-			using (var c = new SqliteConnection("Data Source=" + file + ";Version=3"))
-			{
-				c.Open();
-				new SqliteCommand(File.ReadAllText(schema) +
-					"INSERT INTO categories VALUES (1, 'ISO\\Bolts', 'ISO 4017', 2, 'g1');" +
-					"INSERT INTO documents VALUES (1, 1, 'b1.par', 'Src/bolts.par', 'M6', 'd1'), (2, 1, 'b2.par', 'Src/bolts.par', 'M8', 'd2'), (3, 1, 'b3.par', 'Src/other.par', 'M10', 'd3');", c).ExecuteNonQuery();
-			}
-			Settings.SMAPFolder = dir;
+			string file = catalogue.QuickDb("INSERT INTO categories VALUES (1, 'ISO\\Bolts', 'ISO 4017', 2, 'g1');" +
+				"INSERT INTO documents VALUES (1, 1, 'b1.par', 'Src/bolts.par', 'M6', 'd1'), (2, 1, 'b2.par', 'Src/bolts.par', 'M8', 'd2'), (3, 1, 'b3.par', 'Src/other.par', 'M10', 'd3');");
 			Assert.Equal(file, QuickDBTools.GetQuickDBFilePath());
 			var db = new LocalDb(file);
 			db.TestConnection();

@@ -1,96 +1,46 @@
 using System;
-using System.Collections;
 using System.Collections.Generic;
 using System.Data;
 using System.IO;
 using System.Linq;
 using System.Windows.Forms;
-using AlleVia.Common.Streams;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.Cad;
 using AlleVia.SMAP.Base.DB;
-using AlleVia.SMAP.Base.DB.Executive;
 using AlleVia.SMAP.Controls;
 using AlleVia.SMAP.Document;
 using AlleVia.SMAP.GUIDS;
 using AlleVia.SMAP.PartEditor;
 using AlleVia.SMAP.Utilities.Importing;
 using Xunit;
+using static Tests.CatalogueRows;
 
 namespace Tests
 {
-	/// <summary>A fresh catalogue "dbadmin_partappstests" for the part editor and GUID tests.</summary>
-	public class PartAppsCatalogue
+	public class PartAppsTests : IDisposable
 	{
-		public PartAppsCatalogue()
-		{
-			Settings.DBName = "dbadmin_partappstests";
-			DbSettingsFromCmdInfo.dbSettingsFromCmd = false;
-			using (var c = new MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None"))
-			{
-				c.Open();
-				new MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS dbadmin_partappstests", c).ExecuteNonQuery();
-			}
-			BaseDB.CreateCatalogue(Settings.DBName);
-		}
-	}
+		readonly TestCatalogue catalogue = new TestCatalogue("dbadmin_partappstests");
 
-	[Collection("Catalogue database")]
-	public class PartAppsTests : IClassFixture<PartAppsCatalogue>, IDisposable
-	{
-		readonly string dir = Path.Combine(Path.GetTempPath(), "partappstests", Path.GetRandomFileName());
-		readonly string std;
-		readonly IEnumerable<string> oldAll = Settings.StandardFoldersAll;
-		readonly string oldStd = Settings.StandardFolder;
+		public void Dispose() => catalogue.Dispose();
 
-		public PartAppsTests(PartAppsCatalogue db)
-		{
-			Settings.DBName = "dbadmin_partappstests";
-			std = Path.Combine(dir, "Standard");
-			Directory.CreateDirectory(std);
-			Settings.StandardFolder = std;
-			Settings.StandardFoldersAll = new[] { std };
-		}
-
-		public void Dispose()
-		{
-			Settings.StandardFolder = oldStd;
-			Settings.StandardFoldersAll = oldAll;
-		}
-
-		static int Count(string sql, params object[] args) => Convert.ToInt32(BaseDB.Scalar(sql, args));
-
-		/// <summary>Runs the job; every dialog it opens is first given to fill (if any) and then closed with OK.</summary>
-		static T Answer<T>(Func<T> job, Action<Form> fill = null)
-		{
-			EventHandler idle = (s, e) =>
-			{
-				foreach (Form f in new ArrayList(Application.OpenForms))
-					if (f.Modal && f.DialogResult == DialogResult.None)
-					{
-						fill?.Invoke(f);
-						f.DialogResult = DialogResult.OK;
-					}
-			};
-			Application.Idle += idle;
-			try { return job(); }
-			finally { Application.Idle -= idle; }
-		}
+		/// <summary>Answers every dialog: fills it in, then closes it with OK.</summary>
+		static Dialogs Answer(Action<Form> fill) => new Dialogs(f => { fill(f); Dialogs.Close(f, DialogResult.OK); });
 
 		static T Find<T>(Form f, string name) where T : Control => (T)f.Controls.Find(name, true).Single();
 
 		[Fact]
 		public void AddSinglePartWritesAPartThatRegisters()
 		{
-			string path = Path.Combine(dir, "Assembly", "Hex bolt.prt");
+			string path = Path.Combine(catalogue.Dir, "Assembly", "Hex bolt.prt");
 			CadServer.CADMan.GeneratePart(path, null, new Dictionary<string, string> { { "Supplier", "ACME" } }, "Steel");
 
-			bool ok = Answer(() => new PartEditorApp(null).AddSinglePart(ref path, PART_TYPE.PART_PENG_N, 0),
-				f => ((DataTable)Find<DataGridView>(f, "grid").DataSource).Rows.Add("Length", "INPUT", "", "40"));
+			bool ok;
+			using (Answer(f => ((DataTable)Find<DataGridView>(f, "grid").DataSource).Rows.Add("Length", "INPUT", "", "40")))
+				ok = new PartEditorApp(null).AddSinglePart(ref path, PART_TYPE.PART_PENG_N, 0);
 			new Import().Import_STD(new CountableWrapStringDict(new[] { path }), false, false, "Adding", false, 1);
 
 			Assert.True(ok);
-			Assert.Equal(Path.Combine(std, "Hex bolt", "Hex bolt.prt"), path);
+			Assert.Equal(Path.Combine(catalogue.Std, "Hex bolt", "Hex bolt.prt"), path);
 			Assert.Equal(1, Count("SELECT COUNT(*) FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE d.filepath=@p0 AND c.branch='Hex bolt'", path));
 			string guid = "";
 			DataGuide.dg.AssignCustomGUID("Length", ref guid);
@@ -102,13 +52,13 @@ namespace Tests
 		[Fact]
 		public void EditingTheBranchMovesTheDocumentToThatCategory()
 		{
-			string path = Path.Combine(std, "Old", "nut.prt");
-			CadServer.CADMan.GeneratePart(path, new SMAPStream { Branch = "Old", GUID = "g-old", Version = 1 }, null, "Brass");
-			new Import().Import_STD(new CountableWrapStringDict(new[] { path }), false, false, "Adding", false, 1);
+			string path = catalogue.Register("Old/nut")[0];
 			var doc = new StdDocument(path);
 			var app = new PartEditorApp(null);
 
-			var res = Answer(() => app.Edit(doc, EDIT_MODE.DB_EDIT, PART_TYPE.UNDEFINED, ""), f => Find<TextBox>(f, "txtBranch").Text = @"New\Nuts");
+			EDIT_RESULT res;
+			using (Answer(f => Find<TextBox>(f, "txtBranch").Text = @"New\Nuts"))
+				res = app.Edit(doc, EDIT_MODE.DB_EDIT, PART_TYPE.UNDEFINED, "");
 
 			Assert.Equal(EDIT_RESULT.eOk, res);
 			Assert.Equal(@"New\Nuts", Convert.ToString(BaseDB.Scalar("SELECT c.branch FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE d.filepath=@p0", path)));
@@ -119,9 +69,7 @@ namespace Tests
 		[Fact]
 		public void MultiEditWritesChangedFilePropertiesToFileAndCatalogue()
 		{
-			string a = Path.Combine(std, "Multi", "a.prt"), b = Path.Combine(std, "Multi", "b.prt");
-			foreach (string p in new[] { a, b })
-				CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = "Multi", GUID = "g-multi", Version = 1 }, new Dictionary<string, string> { { "Author", "ann" } }, "Steel");
+			string a = catalogue.Part("Multi/a.prt", "Multi", "g-multi"), b = catalogue.Part("Multi/b.prt", "Multi", "g-multi");
 			new Import().Import_STD(new CountableWrapStringDict(new[] { a, b }), false, false, "Adding", false, 1);
 			var docs = new MultiDocArray();
 			docs.Filter.DocFilter.Add(new DocDNFTerm());
@@ -129,18 +77,20 @@ namespace Tests
 			var grid = new DocumentListView { DataSource_NEW = new DocGroupReport { DataSource = docs } };
 			var me = new MultiEdit();
 
-			var edited = Answer(() => me.RunEditor(grid, false, true, CheckState.Indeterminate), f =>
+			MultiDocArray edited;
+			using (Answer(f =>
 			{
 				var t = (DataTable)Find<DataGridView>(f, "grid").DataSource;
 				t.Select("[#part]='a'")[0]["Author"] = "bob";
 				t.Select("[#part]='a'")[0]["#material"] = "Copper";
-			});
+			}))
+				edited = me.RunEditor(grid, false, true, CheckState.Indeterminate);
 			me.Update(edited, new Dictionary<string, string> { { a, "Steel" }, { b, "Steel" } });
 
 			Assert.Single(edited);
 			Assert.Equal("bob", CadServer.CADMan.GetFileProperties(a)["Author"]);
 			Assert.Equal("Copper", CadServer.CADMan.GetMaterial(a));
-			Assert.Equal("ann", CadServer.CADMan.GetFileProperties(b)["Author"]);
+			Assert.Equal("admin", CadServer.CADMan.GetFileProperties(b)["Author"]);
 			Assert.Equal("bob", new StdDocument(a).Properties.GetCustom("Author"));
 		}
 

@@ -1,81 +1,27 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
-using System.Linq;
-using AlleVia.Common.Streams;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.Cad;
 using AlleVia.SMAP.Base.DB;
-using AlleVia.SMAP.Base.DB.Executive;
 using AlleVia.SMAP.Document;
 using AlleVia.SMAP.Utilities.Importing;
 using AlleVia.SMAP.Utilities.UpgradeCommandN;
-using Mono.Data.Sqlite;
 using Xunit;
+using static Tests.CatalogueRows;
 
 namespace Tests
 {
-	/// <summary>A fresh catalogue "dbadmin_utiltests" for the registration and upgrade tests.</summary>
-	public class UtilTestCatalogue
+	public class UtilitiesTests : IDisposable
 	{
-		public UtilTestCatalogue()
-		{
-			Settings.DBName = "dbadmin_utiltests";
-			DbSettingsFromCmdInfo.dbSettingsFromCmd = false;
-			using (var c = new MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None"))
-			{
-				c.Open();
-				new MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS dbadmin_utiltests", c).ExecuteNonQuery();
-			}
-			BaseDB.CreateCatalogue(Settings.DBName);
-		}
-	}
+		readonly TestCatalogue catalogue = new TestCatalogue("dbadmin_utiltests");
 
-	[Collection("Catalogue database")]
-	public class UtilitiesTests : IClassFixture<UtilTestCatalogue>, IDisposable
-	{
-		readonly string dir = Path.Combine(Path.GetTempPath(), "utiltests", Path.GetRandomFileName());
-		readonly string std, settings, smap;
-		readonly IEnumerable<string> oldAll = Settings.StandardFoldersAll;
-		readonly string oldStd = Settings.StandardFolder, oldSettings = Settings.SettingsFolder, oldSmap = Settings.SMAPFolder;
-
-		public UtilitiesTests(UtilTestCatalogue db)
-		{
-			Settings.DBName = "dbadmin_utiltests";
-			std = Path.Combine(dir, "Standard");
-			settings = Path.Combine(dir, "Settings");
-			smap = Path.Combine(dir, "SMAP");
-			Directory.CreateDirectory(std);
-			Settings.StandardFolder = std;
-			Settings.StandardFoldersAll = new[] { std };
-			Settings.SettingsFolder = settings;
-			Settings.SMAPFolder = smap;
-		}
-
-		public void Dispose()
-		{
-			Settings.StandardFolder = oldStd;
-			Settings.StandardFoldersAll = oldAll;
-			Settings.SettingsFolder = oldSettings;
-			Settings.SMAPFolder = oldSmap;
-		}
-
-		string Part(string rel, string branch, string guid, bool stream = true)
-		{
-			string path = Path.Combine(std, rel);
-			var s = new SMAPStream { Branch = branch, GUID = guid, Version = 1 };
-			s.Properties.Add(new SMAPProp { GUID = "len-" + guid, Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.Number });
-			s.Variants.Add(new Dictionary<string, string> { { "len-" + guid, "10" } });
-			CadServer.CADMan.GeneratePart(path, stream ? s : null, null, "Steel");
-			return path;
-		}
-
-		static int Count(string sql, params object[] args) => Convert.ToInt32(BaseDB.Scalar(sql, args));
+		public void Dispose() => catalogue.Dispose();
 
 		[Fact]
 		public void RegisteringAFolderOfPartFilesFillsTheCatalogue()
 		{
-			string a = Part("Reg/Bolts/b1.prt", "Reg/Bolts", "g-bolts"), b = Part("Reg/Nuts/n1.prt", "Reg/Nuts", "g-nuts");
+			string a = catalogue.Part("Reg/Bolts/b1.prt", "Reg/Bolts", "g-bolts"), b = catalogue.Part("Reg/Nuts/n1.prt", "Reg/Nuts", "g-nuts"), std = catalogue.Std;
 			File.WriteAllText(Path.Combine(std, "Reg", "notes.txt"), "not a CAD document");
 			var imp = new Import();
 			var log = new StringLogger();
@@ -100,7 +46,8 @@ namespace Tests
 		[Fact]
 		public void APartFileWithoutStreamAsksForThePartEditor()
 		{
-			string path = Part("NoStream/p.prt", null, null, false);
+			string path = Path.Combine(catalogue.Std, "NoStream", "p.prt");
+			CadServer.CADMan.GeneratePart(path, null, null, "Steel");
 			var imp = new Import();
 			var asked = new List<string>();
 			imp.PartEditNeeded += (ref Category c, string p, string msg) => { asked.Add(p); c = null; };
@@ -114,7 +61,7 @@ namespace Tests
 		[Fact]
 		public void ResumeOptionsRoundTripAndAStoppedRunKeepsItsPosition()
 		{
-			string[] files = { Part("Res/r1.prt", "Res", "g-res"), Part("Res/r2.prt", "Res", "g-res"), Part("Res/r3.prt", "Res", "g-res") };
+			string[] files = catalogue.MakeParts("Res/r1", "Res/r2", "Res/r3");
 			RegisterStandardOptions.RegisterType = RegisterStandardOptions.ERegisterType.Folders;
 			var opts = new RegisterStandardOptions { CheckVer = true, Scanlinks = true, Files = files };
 			opts.Write();
@@ -141,21 +88,15 @@ namespace Tests
 		public void UpgradeCountsFollowTheUpgradeTypeAndProcessAppliesThem()
 		{
 			// catalogue: version 1 of the category with u1 (generated), u2 and u9; library: version 2 with u1, u2, u3
+			string std = catalogue.Std;
 			int cat = BaseDB.Insert("INSERT INTO categories (branch, aGUID, version) VALUES ('Upg', 'g-upg', 1)");
 			foreach (var (f, st) in new[] { ("Upg/u1.prt", STATUS.GENERATED), ("Upg/u2.prt", STATUS.NOT_GENERATED), ("Upg/u9.prt", STATUS.NOT_GENERATED) })
-				BaseDB.Insert("INSERT INTO documents (id_cat, filepath, status) VALUES (@p0, @p1, @p2)", cat, Path.Combine(std, f), (int)st);
-			Directory.CreateDirectory(smap);
-			string schema = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "quickdb.sql", SearchOption.AllDirectories).First();
-			using (var c = new SqliteConnection("Data Source=" + Path.Combine(smap, QuickDBTools.FileName) + ";Version=3"))
-			{
-				c.Open();
-				new SqliteCommand(File.ReadAllText(schema) +
-					"INSERT INTO dbinfo VALUES ('version', '7');" +
-					"INSERT INTO categories VALUES (1, 'Upg', 'Upgraded', 2, 'g-upg');" +
-					"INSERT INTO documents VALUES (1, 1, 'Upg/u1.prt', 'Upg/src.prt', 'u1', 'd1'), (2, 1, 'Upg/u2.prt', 'Upg/src.prt', 'u2', 'd2'), (3, 1, 'Upg/u3.prt', 'Upg/src.prt', 'u3', 'd3');" +
-					"INSERT INTO properties VALUES (1, 'Length', 'p-len', 100), (2, 'Author', 'p-auth', 300);" +
-					"INSERT INTO docpropvalues VALUES (3, 1, '30'), (3, 2, 'lib');", c).ExecuteNonQuery();
-			}
+				Doc(cat, Path.Combine(std, f), status: st);
+			catalogue.QuickDb("INSERT INTO dbinfo VALUES ('version', '7');" +
+				"INSERT INTO categories VALUES (1, 'Upg', 'Upgraded', 2, 'g-upg');" +
+				"INSERT INTO documents VALUES (1, 1, 'Upg/u1.prt', 'Upg/src.prt', 'u1', 'd1'), (2, 1, 'Upg/u2.prt', 'Upg/src.prt', 'u2', 'd2'), (3, 1, 'Upg/u3.prt', 'Upg/src.prt', 'u3', 'd3');" +
+				"INSERT INTO properties VALUES (1, 'Length', 'p-len', 100), (2, 'Author', 'p-auth', 300);" +
+				"INSERT INTO docpropvalues VALUES (3, 1, '30'), (3, 2, 'lib');");
 			var cmd = new UpgradeCommand();
 			var ctx = new UpgradeCommandContext();
 			Assert.True(cmd.DbExists());
@@ -167,7 +108,7 @@ namespace Tests
 			ctx.UpgradeType = UpgradeCommandContext.EUpgradeType.Update;
 			Assert.Equal(new[] { 0, 2, 0 }, counts());
 			ctx.UpgradeType = UpgradeCommandContext.EUpgradeType.UpdateAll;
-			Assert.Equal(ctx.UpgradeType, UpgradeCommandContext.EUpgradeType.AddUpdate);
+			Assert.Equal(UpgradeCommandContext.EUpgradeType.AddUpdate, ctx.UpgradeType);
 			Assert.Equal(new[] { 1, 2, 0 }, counts());
 			ctx.UpgradeType = UpgradeCommandContext.EUpgradeType.Sync;
 			Assert.Equal(new[] { 1, 2, 1 }, counts());
