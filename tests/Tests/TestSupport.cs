@@ -97,6 +97,10 @@ namespace Tests
 		/// <summary>Closes the form with the given result.</summary>
 		public static void Close(Form f, DialogResult r) { f.DialogResult = r; f.Close(); }
 
+		/// <summary>The text of a message box (Mono's MessageBoxForm keeps it in msgbox_text); else the form's caption.</summary>
+		public static string Message(Form f) =>
+			f.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic)?.GetValue(f) as string ?? f.Text;
+
 		public void Dispose() => timer.Dispose();
 	}
 }

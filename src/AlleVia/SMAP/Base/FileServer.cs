@@ -92,11 +92,11 @@ namespace AlleVia.SMAP.Base
 
 		static string Normal(string path) => TrimSlashRight(path.Trim().Replace('\\', '/'));
 
-		/// <summary>A rooted path without invalid characters whose folder exists.</summary>
+		/// <summary>A rooted path without invalid characters (its folder may be created later).</summary>
 		public static bool IsValidPath(string path)
 		{
 			if (string.IsNullOrWhiteSpace(path) || path.IndexOfAny(Path.GetInvalidPathChars()) >= 0) return false;
-			try { return Path.IsPathRooted(path) && DirectoryExists(GetParentFolderName(Path.GetFullPath(path))); }
+			try { return Path.IsPathRooted(path) && Path.GetFileName(Path.GetFullPath(path)).Length > 0; }
 			catch (Exception) { return false; }
 		}
 		#endregion

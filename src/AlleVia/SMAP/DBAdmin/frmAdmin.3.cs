@@ -79,6 +79,14 @@ namespace AlleVia.SMAP.DBAdmin
             LIC_PR = false;
 
             string LPSW = "";
+            args = ReadArgs(args, ref LPSW);
+            if (args != null && Utilities.AppStarter.StartCheck(LIC, true, true, "DB Admin"))
+                Run(args, LPSW);
+        }
+
+        /// <summary>Main's switch parsing; returns the arguments left for silent mode, or null after /changepath (exit).</summary>
+        internal static string[] ReadArgs(string[] args, ref string LPSW)
+        {
             if (args.Length > 0)
             {
                 // Every "/NOSPLASH" is removed first, in any letter case, so it never shifts the
@@ -120,7 +128,7 @@ namespace AlleVia.SMAP.DBAdmin
                         };
                         LocalLRS.SetLanguages();
                         Utilities.ConfigPathChange.DBPathChange(pcp);
-                        return;
+                        return null;
                     }
                     else
                     {
@@ -162,11 +170,12 @@ namespace AlleVia.SMAP.DBAdmin
                 }
             }
 
-            if (!Utilities.AppStarter.StartCheck(LIC, true, true, "DB Admin"))
-            {
-                return;
-            }
+            return args;
+        }
 
+        /// <summary>What Main does after the licence check and StartCheck.</summary>
+        internal static void Run(string[] args, string LPSW)
+        {
             INI.Read();
             // BinarySearch needs an array in ascending order, so this relies on GetAvailProdSort
             // returning its products sorted. A result of zero or more means the product was found.

@@ -662,23 +662,22 @@ namespace AlleVia.SMAP.DBAdmin
             // itself is removed only when all those files are gone.
             string[] xmls = FileServer.GetFiles(sPath, "*PrevUpList.xml");
             string sFile = null;
-            // ok is never set back to true, so after one file fails to delete, no later list is
-            // removed either.
             bool ok = true;
             foreach (string s in xmls)
             {
+                ok = true;
                 try
                 {
                     ds.ReadXml(s);
                 }
                 catch (Exception)
                 {
-                    // An unreadable list ends all processing, not just this file. An empty dataset
-                    // also returns early.
-                    break;
+                    // An unreadable or empty list is left as it is; the next list is processed.
+                    ds.Reset();
+                    continue;
                 }
                 if (ds.Tables.Count == 0)
-                    return;
+                    continue;
                 for (int i = 0; i <= ds.Tables["PrevUpList"].Rows.Count - 1; i++)
                 {
                     sFile = Convert.ToString(ds.Tables["PrevUpList"].Rows[i][0]);

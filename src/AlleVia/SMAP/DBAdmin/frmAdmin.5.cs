@@ -35,24 +35,24 @@ namespace AlleVia.SMAP.DBAdmin
             var path = Utils.GetPreview2Path();
             if (string.IsNullOrEmpty(path))
                 return;
-            // If a list file cannot be read as XML, processing stops there and the remaining list
-            // files are left as they are.
+            // A list file that cannot be read as XML, or is empty, is left as it is.
             var files = FileServer.GetFiles(path, "*PrevUpList.xml");
             string previewName = null;
             bool allDelected = true;
             foreach (var file in files)
             {
+                allDelected = true;
                 try
                 {
                     ds.ReadXml(file);
                 }
                 catch (Exception)
                 {
-                    break;
+                    ds.Reset();
+                    continue;
                 }
-                // An empty DataSet ends the whole method, not just the current file.
                 if (ds.Tables.Count == 0)
-                    return;
+                    continue;
                 // Column 0 of each row holds a file name relative to the preview folder.
                 for (int i = 0; i <= ds.Tables["PrevUpList"].Rows.Count - 1; i++)
                 {
