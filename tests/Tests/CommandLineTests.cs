@@ -102,7 +102,7 @@ namespace Tests
 		public void ChangePathMovesTheCataloguePathsAndEndsTheRun()
 		{
 			using var cat = new TestCatalogue("dbadmin_cmdline_path");
-			string[] files = cat.Register("Bolts/M8x20", "Nuts/M8");
+			cat.Register("Bolts/M8x20", "Nuts/M8");
 			new Import().SavePaths2DB(new CountableWrapStringDict(new[] { cat.Std }));
 
 			Assert.Null(ReadArgs("/changepath", cat.Std, "/srv/parts"));
