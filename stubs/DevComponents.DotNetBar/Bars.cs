@@ -120,7 +120,9 @@ namespace DevComponents.DotNetBar
 		}
 
 		public SubItemsCollection Items { get; }
-		public eOrientation LayoutOrientation { get; set; }
+		eOrientation orientation;
+		// set after the items: lays them out again (a vertical bar stacks its label and box)
+		public eOrientation LayoutOrientation { get => orientation; set { orientation = value; ((IItemHost)this).RebuildItems(); } }
 		public eBarImageSize ImageSize { get; set; }
 		public bool AutoOverflowEnabled { get; set; }
 		public bool ContainerControlProcessDialogKey { get; set; }

@@ -217,8 +217,9 @@ namespace AlleVia.SMAP.DBAdmin
         {
             I_DocEnumerable dataSrc = (I_DocEnumerable)((I_ReportViewer)this).DataSource.DataSource;
             
-            // This query is deferred, so every enumeration (Count, Select, Except, Concat) reads
-            // the CAD file status of each document again. NOT_EXISTING documents are never
+            // The documents locked for writing (open for writing in the CAD system); a writable file
+            // (CanWrite) is editable. Taken once (ToArray), so that the finally block below restores
+            // these IDs after they were taken out of the selection. NOT_EXISTING documents are never
             // included.
             var missingEditableIds = SelectedIDs.Where(id =>
             {
@@ -226,9 +227,9 @@ namespace AlleVia.SMAP.DBAdmin
 
                 DocumentStatus docStatus = CADMaster.GetDocumentRWStatus(((StdDocument)dataSrc[id]).FilePath);
 
-                return docStatus == DocumentStatus.Write || docStatus == DocumentStatus.CanWrite;
+                return docStatus == DocumentStatus.Write;
 
-            });
+            }).ToArray();
             
             int missingCount = missingEditableIds.Count();
             if (missingCount > 0)
@@ -241,8 +242,12 @@ namespace AlleVia.SMAP.DBAdmin
                 // block appends them again, so the selection is restored even if the editor
                 // throws.
                 SelectedIDs = SelectedIDs.Except(missingEditableIds).ToArray();
+                // Nothing left to edit: the selection is restored here, as the finally block would.
                 if (SelectedIDs.Length == 0)
+                {
+                    SelectedIDs = missingEditableIds;
                     return;
+                }
             }
                
 
@@ -416,7 +421,6 @@ namespace AlleVia.SMAP.DBAdmin
             Dictionary<int, int> delRes = new Dictionary<int, int>(); // Result of deleting files: catID<->deleted amount
             DBDocument D = null;
 
-            frmSimpleQuestion frmSQ = new frmSimpleQuestion();
             DialogResult drs = MsgBox.Create().Show(LocalLRS.GetStr("strAreUSure"),
                 MessageBoxButtons.YesNo, MessageBoxIcon.Warning, deletetext);
 

@@ -126,6 +126,8 @@ namespace AlleVia.SMAP.DBAdmin
                 // one while parts are added.
                 ctrSTD.StdDocs.EventRememberStart();
                 p.Register_STD(files, true, false, INI.bLog, true, false, 1);
+                // Disposing ends the DB event remembering the progress form began.
+                p.Dispose();
 
                 ctrSTD.StdDocs.EventRememberEnd();
                 Application.DoEvents();

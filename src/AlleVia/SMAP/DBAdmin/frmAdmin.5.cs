@@ -95,6 +95,8 @@ namespace AlleVia.SMAP.DBAdmin
 
             ctrSTD.PropertyStorage1.Store(null);
             Utils.ReleaseSingleInstance();
+            // Raises Closed and runs the base form's close logic.
+            base.OnClosed(e);
         }
 
         private void ctrSTD_TotalCategoriesChanged()
@@ -438,7 +440,7 @@ namespace AlleVia.SMAP.DBAdmin
             {
                 for (int i = 0; i <= ctrSTD.flexSTD.Cols.Count - 1; i++)
                 {
-                    if (i < ColumnsWidths.Length - 1)
+                    if (i < ColumnsWidths.Length)
                     {
                         ctrSTD.flexSTD.Cols[i].Width = ColumnsWidths[i];
                     }

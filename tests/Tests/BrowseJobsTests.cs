@@ -1,0 +1,441 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using AlleVia.Common.Streams;
+using AlleVia.SMAP.Base;
+using AlleVia.SMAP.Base.Cad;
+using AlleVia.SMAP.Base.DB;
+using AlleVia.SMAP.Controls;
+using AlleVia.SMAP.DBAdmin;
+using AlleVia.SMAP.Document;
+using AlleVia.SMAP.Utilities.Importing;
+using CadSystem;
+using DevComponents.DotNetBar;
+using SMAP6.DBAdmin;
+using Xunit;
+
+namespace Tests
+{
+	/// <summary>Browsing, finding and the part commands of the main window, behind the licence check.</summary>
+	[Collection("Catalogue database")]
+	public class BrowseJobsTests
+	{
+		const string BoltGuid = "0123456789abcdef0123456789abcdef", LenGuid = "11112222333344445555666677778888";
+		const BindingFlags Any = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance | BindingFlags.Static;
+
+		/// <summary>Bolts (M8x20, M8x30), Nuts (M8), Washers (W8): parts with a Length, an Author and a material, registered.</summary>
+		static string[] Catalogue(TestCatalogue cat)
+		{
+			var parts = new[] { "Bolts/M8x20/20", "Bolts/M8x30/30", "Nuts/M8/8", "Washers/W8/1" }.Select(p => p.Split('/')).ToArray();
+			var files = parts.Select(p => Path.Combine(cat.Std, p[0], p[1] + ".prt")).ToArray();
+			for (int i = 0; i < parts.Length; i++)
+			{
+				var s = new SMAPStream { Branch = parts[i][0], GUID = parts[i][0] == "Bolts" ? BoltGuid : "g-" + parts[i][0], Version = 1 };
+				s.Properties.Add(new SMAPProp { GUID = LenGuid, Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.FreeForm });
+				s.Variants.Add(new Dictionary<string, string> { { LenGuid, parts[i][2] } });
+				CadServer.CADMan.GeneratePart(files[i], s, new Dictionary<string, string> { { "Author", "ann" } }, "Steel");
+			}
+			new Import().Import_STD(new CountableWrapStringDict(files), false, false, "Adding", false, 1);
+			CadServer.CADMan.Quit();
+			return files;
+		}
+
+		/// <summary>What Main does after the licence check; the grid starts with the characteristics.</summary>
+		static frmAdmin Open()
+		{
+			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
+			INI.Read();
+			INI.StdMode = STD.STDPState.MerksOnly;
+			var f = new frmAdmin();
+			f.Show();
+			Application.DoEvents();
+			return f;
+		}
+
+		static string Label(frmAdmin f, string name) => ((LabelItem)typeof(frmAdmin).GetField(name, Any).GetValue(f)).Text;
+
+		static string[] Rows(frmAdmin f)
+		{
+			var g = f.ctrSTD.flexSTD;
+			return Enumerable.Range(1, g.Rows.Count - 1).Select(r => Convert.ToString(g[r, "DOC_partname"])).ToArray();
+		}
+
+		static string Cell(frmAdmin f, string part, string caption)
+		{
+			var g = f.ctrSTD.flexSTD;
+			return Convert.ToString(g[Array.IndexOf(Rows(f), part) + 1, g.Cols.Cast<C1.Win.C1FlexGrid.Column>().First(c => c.Caption == caption).Index]);
+		}
+
+		static string[] Cols(frmAdmin f) => f.ctrSTD.flexSTD.Cols.Cast<C1.Win.C1FlexGrid.Column>().Where(c => c.Visible).Select(c => c.Caption).ToArray();
+
+		static void SelectCat(frmAdmin f, string key) => f.ctrSTD.tvwCat.SelectedNode = (CatNode)f.ctrSTD.tvwCat.NodesHT[key];
+
+		/// <summary>Selects the grid rows of these parts, as a click and Ctrl+clicks do.</summary>
+		static void Select(frmAdmin f, params string[] parts)
+		{
+			var g = f.ctrSTD.flexSTD;
+			var rows = parts.Select(p => Array.IndexOf(Rows(f), p) + 1).ToArray();
+			g.Select(rows[0], 1);
+			foreach (int r in rows) g.Rows[r].Selected = true;
+			Application.DoEvents();
+		}
+
+		/// <summary>Runs the job; its dialogs go to answer, then message boxes are answered Yes. Returns the dialogs seen.</summary>
+		static List<string> Run(Action job, Action<Form> answer = null)
+		{
+			using (var d = new Dialogs(x =>
+			{
+				answer?.Invoke(x);
+				if (x.GetType().Name == "MessageBoxForm") Dialogs.Close(x, DialogResult.Yes);
+			}))
+			{
+				job();
+				return d.Seen;
+			}
+		}
+
+		static T Find<T>(Form f, string name) where T : Control => (T)f.Controls.Find(name, true).Single();
+
+		static void Key(frmAdmin f, Keys k)
+		{
+			typeof(Control).GetMethod("OnKeyDown", Any).Invoke(f, new object[] { new KeyEventArgs(k) });
+			Application.DoEvents();
+		}
+
+		static object Scalar(string sql, params object[] args) => BaseDB.Scalar(sql, args);
+
+		[Fact]
+		public void G1_SelectingACategoryFillsTheGridAndTheStatusBar()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_g1");
+			Catalogue(cat);
+			using var f = Open();
+
+			SelectCat(f, "NUTS");
+
+			Assert.Equal(new[] { "M8" }, Rows(f));
+			Assert.Equal(new[] { "1", "1", "3", "4" }, new[] { "lblSelCatsCount", "lblSelPartsCount", "lblTotalCatsCount", "lblTotalPartsCount" }.Select(n => Label(f, n)));
+			Assert.Matches(@"^\d+\.\d{3} s$", Label(f, "lblWatch"));
+		}
+
+		[Fact]
+		public void G2_ShowItemsSwitchesTheColumns()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_g2");
+			Catalogue(cat);
+			using var f = Open();
+			INI.PropList = new OrderedGuidSet();
+			INI.PropList.Add(LenGuid);
+
+			Assert.Equal(new[] { "Part name", "Length" }, Cols(f));
+			f.cmbShowItems.SelectedIndex = 1;
+			Assert.Equal(new[] { "Part name", "Length", "Author", "MATERIAL" }, Cols(f));
+			f.cmbShowItems.SelectedIndex = 2;
+			Assert.Equal(new[] { "Part name", "Length" }, Cols(f));
+			Assert.Equal(STD.STDPState.UserDefined, INI.StdMode);
+		}
+
+		[Fact]
+		public void G3_ThePreviewShowsTheSelectedPart()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_g3");
+			Catalogue(cat);
+			using var f = Open();
+			string dir = (string)typeof(PreviewTab).GetField("viewPath", Any).GetValue(null), pic = Path.Combine(dir, "en" + BoltGuid + "_front.png");
+			Directory.CreateDirectory(dir);
+			using (var b = new System.Drawing.Bitmap(8, 8)) b.Save(pic);
+
+			Select(f, "M8x30");
+
+			var view = (ctrScrollPict)f.ctrSTD.grpPreview1.Controls.Cast<Control>().Single();
+			Assert.Equal(pic, view.Filepath);
+			Assert.EndsWith("M8x30.prt", Label(f, "lblFilePath"));
+			File.Delete(pic);
+		}
+
+		[Fact]
+		public void G4_FindSelectsTheMatchingCategoryAndPart()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_g4");
+			Catalogue(cat);
+			using var f = Open();
+			var find = typeof(FindManagerItem).GetMethod("Find", Any);
+			f.findManager.Text = "m8x3";
+
+			find.Invoke(f.findManager, new object[] { false });
+			Assert.Equal("Bolts", f.ctrSTD.tvwCat.SelectedNode.Text);
+			Assert.Equal(new[] { Convert.ToInt32(Scalar("SELECT id_doc FROM documents WHERE partname='M8x30'")) }, f.ctrSTD.flexSTD.SelectedIDs);
+
+			f.findManager.Text = "M8";
+			find.Invoke(f.findManager, new object[] { false });
+			find.Invoke(f.findManager, new object[] { true });
+			Assert.Equal("Nuts", f.ctrSTD.tvwCat.SelectedNode.Text);
+			Assert.Equal("M8", Rows(f)[f.ctrSTD.flexSTD.Row - 1]);
+		}
+
+		[Fact]
+		public void P1_EditFilePropertiesWritesTheFilesAndTheCatalogue()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p1");
+			var files = Catalogue(cat);
+			using var f = Open();
+			f.cmbShowItems.SelectedIndex = 1;
+			Select(f, "M8x20", "M8x30");
+
+			Run(() => f.btnEditFileProperties.RaiseClick(), x =>
+			{
+				if (x.Text != "Edit file properties") return;
+				var row = ((DataTable)Find<DataGridView>(x, "grid").DataSource).Select("[#part]='M8x20'")[0];
+				row["Author"] = "bob";
+				row["#material"] = "Copper";
+				Dialogs.Close(x, DialogResult.OK);
+			});
+
+			Assert.Equal("bob", CadServer.CADMan.GetFileProperties(files[0])["Author"]);
+			Assert.Equal("Copper", CadServer.CADMan.GetMaterial(files[0]));
+			Assert.Equal(new[] { "bob", "Copper", "ann" }, new[] { Cell(f, "M8x20", "Author"), Cell(f, "M8x20", "MATERIAL"), Cell(f, "M8x30", "Author") });
+		}
+
+		[Fact]
+		public void P1_APartOpenForWritingIsLeftOutAndStaysSelected()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p1b");
+			var files = Catalogue(cat);
+			using var f = Open();
+			CadServer.CADMan.CAD_Get_Object();
+			CadServer.CADMan.DocumentOpen(files[0]);
+			Select(f, "M8x20", "M8x30");
+			var ids = f.ctrSTD.flexSTD.SelectedIDs;
+			string[] parts = null;
+
+			var seen = Run(() => f.btnEditFileProperties.RaiseClick(), x =>
+			{
+				if (x.Text != "Edit file properties") return;
+				parts = ((DataTable)Find<DataGridView>(x, "grid").DataSource).Rows.Cast<DataRow>().Select(r => (string)r["#part"]).ToArray();
+				Dialogs.Close(x, DialogResult.Cancel);
+			});
+			CadServer.CADMan.Quit();
+
+			Assert.Equal(new[] { "M8x30" }, parts);
+			Assert.StartsWith("MessageBoxForm", seen[0]);
+			Assert.Equal(ids.OrderBy(i => i), f.ctrSTD.flexSTD.SelectedIDs.OrderBy(i => i));
+		}
+
+		[Fact]
+		public void P2_ThePartEditorEditsTheSelectedPart()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p2");
+			var files = Catalogue(cat);
+			using var f = Open();
+			Select(f, "M8x30");
+			Action<Form> edit = x =>
+			{
+				if (x.Text != "Part editor") return;
+				((DataTable)Find<DataGridView>(x, "grid").DataSource).Select("Name='Length'")[0]["1"] = "35";
+				Find<TextBox>(x, "txtSpec").Text = "Hex bolts";
+				Dialogs.Close(x, DialogResult.OK);
+			};
+
+			Run(() => f.btnLaunchPartEditor.RaiseClick(), edit);
+			Assert.Equal("35", Cell(f, "M8x30", "Length"));
+			Assert.Contains("Value.1." + LenGuid + "=35", File.ReadAllLines(files[1]));
+			Assert.Equal("Hex bolts", Scalar("SELECT specification FROM categories WHERE branch='Bolts'"));
+
+			// a double click on a selected row
+			var g = f.ctrSTD.flexSTD;
+			Select(f, "M8x20");
+			Cursor.Position = g.PointToScreen(new System.Drawing.Point(40, Enumerable.Range(0, g.Height).First(y => g.HitTest(40, y).Row == 1)));
+			Run(() => typeof(Control).GetMethod("OnDoubleClick", Any).Invoke(g, new object[] { EventArgs.Empty }), edit);
+			Assert.Equal("35", Cell(f, "M8x20", "Length"));
+		}
+
+		[Fact]
+		public void P3_ExtendPartsRegistersTheNewVariants()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p3");
+			Catalogue(cat);
+			using var f = Open();
+			Select(f, "M8x20", "M8x30");
+
+			Run(() => f.btnExtendParts.RaiseClick(), x =>
+			{
+				if (x.Text != "Part editor") return;
+				Find<NumericUpDown>(x, "nudVariants").Value = 3;
+				((DataTable)Find<DataGridView>(x, "grid").DataSource).Select("Name='Length'")[0]["3"] = "40";
+				Dialogs.Close(x, DialogResult.OK);
+			});
+
+			Assert.Equal(new[] { "M8x20", "M8x20-2_1", "M8x20-2_2", "M8x20-2_3", "M8x30" }, Rows(f));
+			Assert.Equal("40", Cell(f, "M8x20-2_3", "Length"));
+			Assert.True(File.Exists(Path.Combine(cat.Std, "Bolts", "M8x20-2_3.prt")));
+			Assert.Equal("7", Label(f, "lblTotalPartsCount"));
+			// the registration's progress form was disposed: DB events are told again
+			Assert.False((bool)typeof(DBProp).GetField("remember", Any).GetValue(null));
+		}
+
+		[Fact]
+		public void P4_F3OpensTheSelectedPartInTheCadSystem()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p4");
+			var files = Catalogue(cat);
+			using var f = Open();
+			Select(f, "M8x30");
+
+			Key(f, Keys.F3);
+
+			Assert.Equal(Path.GetFullPath(files[1]), CadApplication.ActiveDocumentPath);
+			CadServer.CADMan.Quit();
+		}
+
+		[Fact]
+		public void P5_GenerateWritesTheSelectedParts()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p5");
+			string src = Path.Combine(cat.Std, "Pins", "Pin.prt");
+			var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = "Pins", GUID = "g-Pins", Version = 1 };
+			s.Properties.Add(new SMAPProp { GUID = LenGuid, Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.FreeForm });
+			s.Variants.Add(new Dictionary<string, string> { { LenGuid, "10" } });
+			s.Variants.Add(new Dictionary<string, string> { { LenGuid, "12" } });
+			CadServer.CADMan.GeneratePart(src, s, null, "Steel");
+			new Import().Import_STD(new CountableWrapStringDict(new[] { src }), false, false, "Adding", true, 1);
+			CadServer.CADMan.Quit();
+			using var f = Open();
+			Select(f, "Pin_1", "Pin_2");
+
+			Run(() => f.btnGeneratePart.RaiseClick());
+
+			Assert.Equal(2, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM documents WHERE status=@p0", (int)STATUS.GENERATED)));
+			Assert.Contains("Value.1." + LenGuid + "=12", File.ReadAllLines(Path.Combine(cat.Std, "Pins", "Pin_2.prt")));
+			Assert.False(CadApplication.IsRunning);
+		}
+
+		[Fact]
+		public void P6_UpdateReadsTheSelectedPartsFromTheirFiles()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p6");
+			var files = Catalogue(cat);
+			using var f = Open();
+			f.cmbShowItems.SelectedIndex = 1;
+			CadServer.CADMan.SetFileProperties(files[0], new Dictionary<string, string> { { "Author", "carl" } });
+			CadServer.CADMan.SetFileProperties(files[1], new Dictionary<string, string> { { "Author", "dora" } });
+			Select(f, "M8x20");
+
+			f.btnUpdate.RaiseClick();
+
+			Assert.Equal(new[] { "carl", "ann" }, new[] { Cell(f, "M8x20", "Author"), Cell(f, "M8x30", "Author") });
+		}
+
+		[Fact]
+		public void P7_DelRemovesThePartFromTheCatalogueOnly()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p7");
+			var files = Catalogue(cat);
+			using var f = Open();
+			Select(f, "M8x20");
+
+			Run(() => Key(f, Keys.Delete));
+
+			Assert.Equal(new[] { "M8x30" }, Rows(f));
+			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM documents WHERE filepath=@p0", files[0])));
+			Assert.True(File.Exists(files[0]));
+			Assert.Equal("3", Label(f, "lblTotalPartsCount"));
+		}
+
+		[Fact]
+		public void P8_ShiftDelDeletesTheFileToo_H1_AndTheEmptiedCategoryGoes()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p8");
+			var files = Catalogue(cat);
+			using var f = Open();
+			SelectCat(f, "NUTS");
+			Select(f, "M8");
+
+			var seen = Run(() => Key(f, Keys.Shift | Keys.Delete));
+
+			Assert.Single(seen);
+			Assert.False(File.Exists(files[2]));
+			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM categories WHERE branch='Nuts'")));
+			Assert.Equal(new[] { "BOLTS", "WASHERS" }, f.ctrSTD.tvwCat.NodesHT.Keys.Cast<string>().OrderBy(k => k));
+			Assert.Equal("2", Label(f, "lblTotalCatsCount"));
+		}
+
+		[Fact]
+		public void P9_APartPriorityFromTheMenuIsStored()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p9");
+			var files = Catalogue(cat);
+			using var f = Open();
+			Select(f, "M8x30");
+
+			f.mitSetPartPriority.SubItems[2].RaiseClick();
+
+			Assert.Equal(3, Convert.ToInt32(Scalar("SELECT priority FROM documents WHERE filepath=@p0", files[1])));
+			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT priority FROM documents WHERE filepath=@p0", files[0])));
+		}
+
+		[Fact]
+		public void P10_NewCustomPropertiesAppearUnderSelectedProperties()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_p10");
+			Catalogue(cat);
+			using var f = Open();
+			INI.PropList = new OrderedGuidSet();
+			Select(f, "M8x20", "M8x30");
+
+			Run(() => f.mitPartAddCustomProp.RaiseClick(), x =>
+			{
+				if (!(x is frmAddCustomProps p)) return;
+				p.txtName.Text = "Coating";
+				p.txtValue.Text = "Zinc";
+				p.btnAdd.PerformClick();
+				p.btnOK.PerformClick();
+			});
+			f.cmbShowItems.SelectedIndex = 2;
+
+			Assert.Equal(new[] { "Part name", "Coating" }, Cols(f));
+			Assert.Equal(new[] { "Zinc", "Zinc" }, new[] { Cell(f, "M8x20", "Coating"), Cell(f, "M8x30", "Coating") });
+		}
+
+		[Fact]
+		public void GridCommandsKeepTheUsersColumnWidths()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_cols");
+			Catalogue(cat);
+			using var f = Open();
+			f.cmbShowItems.SelectedIndex = 1;
+			var cols = f.ctrSTD.flexSTD.Cols;
+			foreach (C1.Win.C1FlexGrid.Column c in cols) c.Width = 77;
+			Select(f, "M8x20");
+
+			f.btnUpdate.RaiseClick();
+
+			Assert.All(cols.Cast<C1.Win.C1FlexGrid.Column>(), c => Assert.Equal(77, c.Width));
+		}
+
+		[Fact]
+		public void H2_ClosingSavesTheWindowAndReleasesTheSingleInstanceLock()
+		{
+			using var cat = new TestCatalogue("dbadmin_browse_h2");
+			Catalogue(cat);
+			Directory.CreateDirectory(Settings.SettingsFolder);
+			Assert.True(Utils.AcquireSingleInstance());
+			var f = Open();
+			bool closed = false;
+			f.Closed += (s, e) => closed = true;
+			File.Delete(Path.Combine(Path.GetTempPath(), "adminS.str"));
+			var b = f.Bounds;
+
+			f.Close();
+
+			Assert.True(closed);
+			Assert.False(File.Exists(Path.Combine(Settings.SettingsFolder, "DBAdmin.lock")));
+			Assert.True(File.Exists(Path.Combine(Path.GetTempPath(), "adminS.str")));
+			Assert.Equal(string.Join(",", b.X, b.Y, b.Width, b.Height), BaseSettings.SettingsManagerRoaming.Get("Form.frmAdmin", "Bounds", ""));
+			f.Dispose();
+		}
+	}
+}
