@@ -382,7 +382,8 @@ namespace AlleVia.SMAP.DBAdmin
                     prg.bSupress = bSupress;
 
                     // Result 1 registers the chosen folder directly. Results 4 to 7 first create a
-                    // single part of the matching PART_TYPE in the part editor. That part is
+                    // single part of the matching PART_TYPE in the part editor (frmAdd1: 5 piping,
+                    // 6 fastener system, 7 frame profile). That part is
                     // registered only when AddByPE succeeds and the dialog state is STD.
                     // Any other result value registers nothing.
                     switch (dialog.Result)
@@ -428,7 +429,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.STRUCT_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.PIPE_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -446,7 +447,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.PIPE_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.BUNCH_OF_PARTS_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -464,7 +465,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.BUNCH_OF_PARTS_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.STRUCT_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -477,6 +478,7 @@ namespace AlleVia.SMAP.DBAdmin
                             }
                             break;
                     }
+                    prg.Dispose();
 
                     // SErrors collects error events for the whole operation. It is shown only when
                     // something failed, and is always deregistered afterwards so it stops

@@ -350,6 +350,8 @@ namespace AlleVia.SMAP.DBAdmin
 
         private void StartPE(ref Category c, string sPAth, string msgText)
         {
+            // The import raises this on the worker thread: the question and the editor run on the UI thread.
+            if (InvokeRequired) { Category cc = c; Invoke(new Action(() => StartPE(ref cc, sPAth, msgText))); c = cc; return; }
             // The question is asked only while prompts are not suppressed and no earlier answer
             // was OK or Ignore. Those two answers stick and apply to every later file without
             // asking again.
@@ -423,6 +425,7 @@ namespace AlleVia.SMAP.DBAdmin
 		private DialogResult static_onMissingLink_DRC = 0;
 		private void onMissingLink(I_Document d, string missing, ref bool Abort)
 		{
+			if (InvokeRequired) { bool a = Abort; Invoke(new Action(() => onMissingLink(d, missing, ref a))); Abort = a; return; }
 			if (static_onMissingLink_DRC == DialogResult.Cancel | bSupress)
 				return;
 			string msg = LocalLRS.GetStr("strIMMissingLinks");
@@ -447,6 +450,7 @@ namespace AlleVia.SMAP.DBAdmin
 		private DialogResult static_onShatteredLink_DRC = 0;
 		private void onShatteredLink(I_Document d, ref bool Abort)
 		{
+			if (InvokeRequired) { bool a = Abort; Invoke(new Action(() => onShatteredLink(d, ref a))); Abort = a; return; }
 			if (static_onShatteredLink_DRC == DialogResult.Cancel | bSupress)
 				return;
 			string msg = LocalLRS.GetStr("strShatteredLinks") + " " + Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dbaMigQContinue", "#<dbaMigQContinue>"];
@@ -471,6 +475,7 @@ namespace AlleVia.SMAP.DBAdmin
 		private DialogResult static_onUserError_DRCO = 0;
 		private void onUserError(string file, string ermsg, ref bool Abort)
 		{
+			if (InvokeRequired) { bool a = Abort; Invoke(new Action(() => onUserError(file, ermsg, ref a))); Abort = a; return; }
 			if (static_onUserError_DRCO == DialogResult.Cancel)
 				return;
 
@@ -570,8 +575,8 @@ namespace AlleVia.SMAP.DBAdmin
 			}
 
 			// Collected errors, including an unexpected exception from the job, are shown together
-			// before the dialog closes.
-			if (ErrColl.Count > 0)
+			// before the dialog closes (on the UI thread).
+			if (ErrColl.Count > 0) Invoke(new Action(() =>
 			{
 				frmShowList dlg = new frmShowList();
 				dlg.m_LoadData(ref ErrColl);
@@ -582,7 +587,7 @@ namespace AlleVia.SMAP.DBAdmin
 				}
 				dlg.ShowDialog();
 				dlg.Dispose();
-			}
+			}));
 			CanClose = true;
 			// Runs on the UI thread and sets DialogResult, which ends ShowDialog. A run stopped by
 			// the user or by a "No" answer returns Abort. Otherwise it returns OK, even when
