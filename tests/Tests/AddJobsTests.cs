@@ -32,6 +32,13 @@ namespace Tests
 					check?.Invoke(f);
 					f.Close();
 					Assert.Empty(worker);   // no form from a worker thread
+					// DB events are not held back after the job (each progress dialog ended its remembering)
+					int[] fired = null;
+					Action<int[]> h = ids => fired = ids;
+					DBCat.CategoriesDeleted += h;
+					DBCat.onCategoriesDeleted(new[] { -1 });
+					DBCat.CategoriesDeleted -= h;
+					Assert.NotNull(fired);
 					return d.Seen;
 				}
 			}
@@ -97,6 +104,50 @@ namespace Tests
 			var made = BaseDB.Select("SELECT filepath FROM documents WHERE filepath LIKE '%P20%'").Rows;
 			Assert.Equal(1, made.Count);
 			Assert.Equal("pipe", CadSystem.PartFile.Load((string)made[0][0]).Kind);
+		}
+
+		/// <summary>Ticks the standard folder's row in "Add parts" (the row the dialog lists) and unticks the listed file types.</summary>
+		static void AddMoreDialog(Form d, string folder, bool sub, params string[] offTypes)
+		{
+			var m = (frmAddMore)d;
+			var row = INI.Paths.Single(r => r.Path == folder && r.Type == (int)AlleVia.SMAP.Utilities.Importing.ImportMode.IM_IMPORT_ONLY);
+			Assert.Contains(row, INI.Paths.DefaultView.Cast<System.Data.DataRowView>().Select(v => v.Row));
+			row.Selected = true;
+			m.chbSubfolder.Checked = sub;
+			foreach (var b in m.CtrCAD.Controls.OfType<CheckBox>()) b.Checked = !offTypes.Contains(b.Text);
+			Dialogs.Close(d, DialogResult.OK);
+		}
+
+		[Fact]
+		public void AddPartsRegistersTheFilesOfTheTickedFoldersByTypeAndSubFolders()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g6");
+			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8");
+			new CadSystem.PartFile { Kind = "assembly" }.Save(Path.Combine(cat.Std, "Bolts", "Set.asm"));
+			var seen = Run(cat, f => f.btnAddParts, d =>
+			{
+				if (d is frmAddMore) AddMoreDialog(d, cat.Std, true, "ASM");
+				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+			}, f => Assert.Equal(new[] { "Bolts", "Hex", "Nuts" }, f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Select(n => n.Text).OrderBy(n => n)));
+			Console.WriteLine(string.Join("\n", seen));
+			Assert.Equal(files.OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]).OrderBy(x => x));
+			Assert.Equal(new[] { cat.Std }, BaseDB.Select("SELECT Path FROM paths").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+		}
+
+		[Fact]
+		public void AddPartsResumesAnInterruptedRunAtItsPosition()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g6r");
+			var files = cat.MakeParts("Bolts/M8x20", "Bolts/M8x30", "Nuts/M8");
+			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.RegisterType = AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ERegisterType.Folders;
+			Directory.CreateDirectory(Settings.SettingsFolder);
+			new AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions { Files = files }.Write();
+			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ProgressPosition = 2;
+			var seen = Run(cat, f => f.btnAddParts, d => { if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes); });
+			Console.WriteLine(string.Join("\n", seen));
+			var order = new CountableWrapStringDict(files).Cast<string>();   // the run's order
+			Assert.Equal(order.Skip(1).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents ORDER BY filepath").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+			Assert.False(File.Exists(AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.DefaultPosPath));
 		}
 	}
 }

@@ -194,7 +194,7 @@ namespace AlleVia.SMAP.DBAdmin
                 else
                 {
                     AlleVia.SMAP.Controls.frmPassword frm = new AlleVia.SMAP.Controls.frmPassword();
-                    frm.Icon = new frmProgress("").Icon;
+                    using (var p = new frmProgress("")) frm.Icon = p.Icon;
                     frm.Password = AlleVia.SMAP.Base.Settings.PasswordDB;
                     frm.ShowDialog();
 
@@ -224,7 +224,7 @@ namespace AlleVia.SMAP.DBAdmin
                         frm = null;
                         MsgBox.Create().Show(LocalLRS.GetStr("wizInvalidPassword"), MessageBoxIcon.Exclamation, Branding.AppName);
                         frm = new AlleVia.SMAP.Controls.frmPassword();
-                        frm.Icon = new frmProgress("").Icon;
+                        using (var p = new frmProgress("")) frm.Icon = p.Icon;
                         frm.Password = AlleVia.SMAP.Base.Settings.PasswordDB;
                         frm.ShowDialog();
                     }
@@ -524,6 +524,7 @@ namespace AlleVia.SMAP.DBAdmin
 
         private void AddMore(System.Collections.Specialized.StringDictionary files)
         {
+            frmProgress prg = null;
             SetEnableReports(false);
             try
             {
@@ -539,7 +540,7 @@ namespace AlleVia.SMAP.DBAdmin
                 }
                 Cursor = Cursors.WaitCursor;
 
-                frmProgress prg = new frmProgress(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dbaRegisterStdParts", "Registering..."]);
+                prg = new frmProgress(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dbaRegisterStdParts", "Registering..."]);
                 prg.bSupress = bSupress;
 
                 // Group import mode is switched on only around the registration itself. If
@@ -590,6 +591,7 @@ namespace AlleVia.SMAP.DBAdmin
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning,
                     MessageBoxDefaultButton.Button1, (MessageBoxOptions)0x40000);
             }
+            prg?.Dispose();
 
             SetEnableReports(true);
         }
@@ -647,6 +649,7 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     if (dialog.ShowDialog() != DialogResult.OK)
                     {
+                        prg.Dispose();
                         return;
                     }
 
@@ -737,6 +740,7 @@ namespace AlleVia.SMAP.DBAdmin
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning,
                     MessageBoxDefaultButton.Button1, (MessageBoxOptions)0x40000);
             }
+            prg.Dispose();
 
             SetEnableReports(true);
         }
@@ -784,6 +788,7 @@ namespace AlleVia.SMAP.DBAdmin
                 new AlleVia.SMAP.Utilities.Importing.Import(false).SavePaths2DB(StdFolders, true);
                 ctrSTD.StdDocs.EventRememberStart();
                 prg.Register_STD(StdFilesList, true, false, INI.bLog, true, false, (byte)1);
+                prg.Dispose();
                 ctrSTD.StdDocs.EventRememberEnd();
                 Application.DoEvents();
                 ctrSTD.Bind();

@@ -118,7 +118,7 @@ namespace AlleVia.SMAP.DBAdmin
                     if (!folders.Dictionary.ContainsKey(folderName))
                         folders.Dictionary.Add(folderName, folderName);
                 }
-                frmProgress p = new frmProgress(LRS["dbaBPAAddingParts"]);
+                using frmProgress p = new frmProgress(LRS["dbaBPAAddingParts"]);
                 // Folder paths are written before the parts are registered, so the registered
                 // files can refer to them.
                 new Import(false).SavePaths2DB(folders, true);
@@ -283,7 +283,7 @@ namespace AlleVia.SMAP.DBAdmin
 
         private bool UpdateStd(bool generated, bool selectedOnly)
         {
-            frmProgress a = new frmProgress(LocalLRS.GetStr("strUpdating", null, Language.EN));
+            using frmProgress a = new frmProgress(LocalLRS.GetStr("strUpdating", null, Language.EN));
             STATUS mStatus = generated ? STATUS.GENERATED : STATUS.NOT_GENERATED;
 
             ICountable alldocs = null;

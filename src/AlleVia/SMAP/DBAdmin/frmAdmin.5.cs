@@ -291,10 +291,11 @@ namespace AlleVia.SMAP.DBAdmin
                 FF.StartPosition = FormStartPosition.CenterParent;
                 FF.TopMost = false;
                 FF.ShowDialog(f);
-                if (!dataPrepared)
+                if (!dataPrepared || fAdd?.ShowDialog() != DialogResult.OK)
+                {
+                    fLog.Dispose();
                     return;
-                if (fAdd?.ShowDialog() != DialogResult.OK)
-                    return;
+                }
 
                 options = new RegisterStandardOptions();
                 options.Files = fAdd.Files.ToArray();
@@ -367,6 +368,7 @@ namespace AlleVia.SMAP.DBAdmin
             {
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
+            fLog.Dispose();
 
             SetEnableReports(true);
             #endregion

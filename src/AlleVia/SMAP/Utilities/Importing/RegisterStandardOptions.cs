@@ -39,11 +39,15 @@ namespace AlleVia.SMAP.Utilities.Importing
 
 		public static RegisterStandardOptions Read() => Read(null);
 
-		/// <summary>Reads the options from the XML file (null: DefaultXmlPath).</summary>
+		/// <summary>Reads the options from the XML file (null: DefaultXmlPath); FileStart is where the run stopped.</summary>
 		public static RegisterStandardOptions Read(string xml)
 		{
 			using (var s = File.OpenRead(xml ?? DefaultXmlPath))
-				return (RegisterStandardOptions)new XmlSerializer(typeof(RegisterStandardOptions)).Deserialize(s);
+			{
+				var o = (RegisterStandardOptions)new XmlSerializer(typeof(RegisterStandardOptions)).Deserialize(s);
+				o.FileStart = ProgressPosition;
+				return o;
+			}
 		}
 
 		/// <summary>Stores the options and the start position in the resume files.</summary>
