@@ -16,7 +16,11 @@ namespace Tests
 	public class AddJobsTests
 	{
 		/// <summary>Opens the main window, clicks the item while the handler answers the dialogs; returns the forms seen.</summary>
-		static List<string> Run(TestCatalogue cat, Func<frmAdmin, BaseItem> item, Action<Form> handler, Action<frmAdmin> check = null)
+		static List<string> Run(Func<frmAdmin, BaseItem> item, Action<Form> handler, Action<frmAdmin> check = null) =>
+			Run(f => item(f).RaiseClick(), handler, check);
+
+		/// <summary>Opens the main window and does the user's action while the handler answers the dialogs.</summary>
+		static List<string> Run(Action<frmAdmin> act, Action<Form> handler, Action<frmAdmin> check = null)
 		{
 			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
 			INI.Read();
@@ -27,7 +31,7 @@ namespace Tests
 				var worker = new List<string>();
 				using (var d = new Dialogs(x => { if (x.InvokeRequired) { worker.Add(x.GetType().Name); x.BeginInvoke(new Action(() => Dialogs.Close(x, DialogResult.Cancel))); } else handler(x); }))
 				{
-					item(f).RaiseClick();
+					act(f);
 					Application.DoEvents();
 					check?.Invoke(f);
 					f.Close();
@@ -52,7 +56,7 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_g5");
 			cat.Register("Bolts/M8x20");
 			string file = cat.MakeParts("Nuts/M8")[0];
-			var seen = Run(cat, f => f.btnAddPart, d =>
+			var seen = Run(f => f.btnAddPart, d =>
 			{
 				if (d is frmAdd1 a) { a.rbSTD1.Checked = true; a.brsPath.Text = file; a.btnOK.PerformClick(); }
 				else Dialogs.Close(d, DialogResult.OK);
@@ -69,7 +73,7 @@ namespace Tests
 			string file = Path.Combine(cat.Std, "Washers", "W8.prt");
 			Directory.CreateDirectory(Path.GetDirectoryName(file));
 			new CadSystem.PartFile().Save(file);
-			var seen = Run(cat, f => f.btnAddPart, d =>
+			var seen = Run(f => f.btnAddPart, d =>
 			{
 				if (d is frmAdd1 a) { a.brsPath.Text = file; a.btnOK.PerformClick(); }
 				else if (d is frmQuestion q) q.btnYes.PerformClick();
@@ -93,7 +97,7 @@ namespace Tests
 			CadSystem.CadApplication.Generate(asm, a);
 			CadSystem.CadApplication.Open(asm);
 			CadSystem.CadApplication.Select(pipe);
-			var seen = Run(cat, f => f.btnAddPart, d =>
+			var seen = Run(f => f.btnAddPart, d =>
 			{
 				if (d is frmAdd1 a1) { a1.rbCreateNew1.Checked = true; a1.rbPiping.Checked = true; a1.btnOK.PerformClick(); }
 				else if (d.GetType().Name == "frmPartEditor") ((Button)d.AcceptButton).PerformClick();
@@ -124,7 +128,7 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_g6");
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8");
 			new CadSystem.PartFile { Kind = "assembly" }.Save(Path.Combine(cat.Std, "Bolts", "Set.asm"));
-			var seen = Run(cat, f => f.btnAddParts, d =>
+			var seen = Run(f => f.btnAddParts, d =>
 			{
 				if (d is frmAddMore) AddMoreDialog(d, cat.Std, true, "ASM");
 				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
@@ -143,11 +147,32 @@ namespace Tests
 			Directory.CreateDirectory(Settings.SettingsFolder);
 			new AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions { Files = files }.Write();
 			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ProgressPosition = 2;
-			var seen = Run(cat, f => f.btnAddParts, d => { if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes); });
+			var seen = Run(f => f.btnAddParts, d => { if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes); });
 			Console.WriteLine(string.Join("\n", seen));
 			var order = new CountableWrapStringDict(files).Cast<string>();   // the run's order
 			Assert.Equal(order.Skip(1).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents ORDER BY filepath").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
 			Assert.False(File.Exists(AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.DefaultPosPath));
+		}
+
+		[Fact]
+		public void DroppedFoldersAndFilesAreRegisteredEvenBesideAnUnfinishedRun()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g7");
+			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8", "Nuts/M10");
+			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.RegisterType = AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ERegisterType.Folders;
+			Directory.CreateDirectory(Settings.SettingsFolder);
+			new AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions { Files = new[] { files[3] } }.Write();
+			File.WriteAllText(Path.Combine(cat.Std, "Bolts", "readme.txt"), "");
+			var drop = new DataObject(DataFormats.FileDrop, new[] { Path.Combine(cat.Std, "Bolts"), files[2] });
+			var seen = Run(f =>
+			{
+				var e = new DragEventArgs(drop, 0, 0, 0, DragDropEffects.All, DragDropEffects.None);
+				typeof(Control).GetMethod("OnDragEnter", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(f, new object[] { e });
+				Assert.Equal(DragDropEffects.Link, e.Effect);
+				typeof(Control).GetMethod("OnDragDrop", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(f, new object[] { e });
+			}, d => { if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes); });
+			Console.WriteLine(string.Join("\n", seen));
+			Assert.Equal(files.Take(3).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents ORDER BY filepath").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
 		}
 	}
 }

@@ -551,7 +551,7 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     ctrSTD.tvwCat.SaveExpansion();
                     ctrSTD.StdDocs.EventRememberStart();
-                    prg.Register_STD_resume(new Base.CountableWrapStringDict(files), true, false, INI.bLog, true, false);
+                    prg.Register_STD(new Base.CountableWrapStringDict(files), true, false, INI.bLog, true, false);
                     ctrSTD.StdDocs.EventRememberEnd();
                     Application.DoEvents();
                 }
