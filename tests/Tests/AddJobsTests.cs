@@ -48,6 +48,8 @@ namespace Tests
 			}
 		}
 
+		static T Field<T>(object o, string name) => (T)o.GetType().GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(o);
+
 		static int Count(string sql, params object[] p) => Convert.ToInt32(BaseDB.Select(sql, p).Rows[0][0]);
 
 		[Fact]
@@ -173,6 +175,48 @@ namespace Tests
 			}, d => { if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes); });
 			Console.WriteLine(string.Join("\n", seen));
 			Assert.Equal(files.Take(3).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents ORDER BY filepath").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+		}
+
+		/// <summary>The delivered library (QuickDB in the SMAP folder): per category a multi-part source file of two parts.</summary>
+		static void MakeLibrary(TestCatalogue cat, params string[] branches)
+		{
+			string sql = File.ReadAllText(Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "quickdb.sql", SearchOption.AllDirectories).First()) + "INSERT INTO dbinfo VALUES ('version', '7');";
+			for (int i = 1; i <= branches.Length; i++)
+			{
+				string b = branches[i - 1], src = b + "/" + b + ".prt";
+				var s = new AlleVia.Common.Streams.SMAPStream { nStreamType = AlleVia.Common.Streams.STREAM_TYPE.stream_multi, Branch = b, GUID = "g-" + b, Version = 2 };
+				s.Properties.Add(new AlleVia.Common.Streams.SMAPProp { GUID = "p-len", Name = "Length", Class = AlleVia.Common.Streams.PROP_CLASS.INPUT });
+				s.Variants.Add(new Dictionary<string, string> { { "p-len", "10" } }); s.Variants.Add(new Dictionary<string, string> { { "p-len", "20" } });
+				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(Path.Combine(cat.Std, src), s, null, "Steel");
+				sql += $"INSERT INTO categories VALUES ({i}, '{b}', '{b}', 2, 'g-{b}');" +
+					$"INSERT INTO documents VALUES ({2 * i - 1}, {i}, '{b}/{b}_1.prt', '{src}', '{b}_1', 'd{2 * i - 1}'), ({2 * i}, {i}, '{b}/{b}_2.prt', '{src}', '{b}_2', 'd{2 * i}');";
+			}
+			using (var c = new Mono.Data.Sqlite.SqliteConnection("Data Source=" + Path.Combine(cat.Dir, AlleVia.SMAP.Base.DB.Executive.QuickDBTools.FileName) + ";Version=3"))
+			{
+				c.Open();
+				new Mono.Data.Sqlite.SqliteCommand(sql, c).ExecuteNonQuery();
+			}
+		}
+
+		[Fact]
+		public void AddFromLibrariesRegistersThePartsOfTheCheckedCategories()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g8");
+			cat.Register("Bolts/M8x20");
+			MakeLibrary(cat, "Pins", "Rivets");
+			var seen = Run(f => f.btnAddFromLibs, d =>
+			{
+				if (d is frmAddSmart a)
+				{
+					Field<TreeView>(a, "ctrlCatViewer").Nodes.Cast<TreeNode>().Single(n => n.Text == "Rivets").Checked = true;
+					Field<Button>(a, "btnOk").PerformClick();
+				}
+				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+			});
+			string src = Path.Combine(cat.Std, "Rivets", "Rivets.prt");
+			Assert.Equal(new[] { "Rivets_1.prt", "Rivets_2.prt" }, BaseDB.Select("SELECT filepath FROM documents WHERE sourcefilepath=@p0 AND status=@p1 ORDER BY filepath", src, (int)STATUS.NOT_GENERATED)
+				.Rows.Cast<System.Data.DataRow>().Select(r => Path.GetFileName((string)r[0])));
+			Assert.Equal(3, Count("SELECT COUNT(*) FROM documents"));
 		}
 	}
 }

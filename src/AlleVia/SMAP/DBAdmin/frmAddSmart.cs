@@ -17,6 +17,7 @@ namespace AlleVia.SMAP.DBAdmin
     public partial class frmAddSmart : FormC
     {
         private int TotalCategories;
+        private CatDictReport model;
 
         public bool CheckVersion;
         public bool Log;
@@ -70,11 +71,8 @@ namespace AlleVia.SMAP.DBAdmin
 
             var dt = db.GetCategories();
 
-            var cbModel = new CatDictReport();
+            var cbModel = model = new CatDictReport();
             var data = new CatDict();
-
-            ctrlCatViewer.Datasource_NEW = cbModel;
-            ctrlCatViewer.CheckBoxes = true;
 
             int i = 0;
             foreach (DataRow row in dt.Rows)
@@ -213,6 +211,9 @@ namespace AlleVia.SMAP.DBAdmin
 
         private void frmAddSmart_Load(object sender, EventArgs e)
         {
+            // LoadData runs on a worker thread: the tree is bound here, on the UI thread.
+            ctrlCatViewer.Datasource_NEW = model;
+            ctrlCatViewer.CheckBoxes = true;
             if (this.ctrlCatViewer.Nodes.Count > 0)
             {
                 this.ctrlCatViewer.SelectedNode = (CatNode)this.ctrlCatViewer.Nodes[0];

@@ -304,7 +304,8 @@ namespace AlleVia.SMAP.DBAdmin
                 // Logging happens only when it is enabled globally and the user also asked for it
                 // in the dialog.
                 options.Log = INI.bLog && fAdd.Log;
-                options.MultiPart = false;
+                // The library files are multi-part files: their parts are registered (as the dialog counts them).
+                options.MultiPart = true;
             }
 
             SetEnableReports(false);
