@@ -218,5 +218,27 @@ namespace Tests
 				.Rows.Cast<System.Data.DataRow>().Select(r => Path.GetFileName((string)r[0])));
 			Assert.Equal(3, Count("SELECT COUNT(*) FROM documents"));
 		}
+
+		[Fact]
+		public void StandardPartsAssistantGeneratesAndRegistersTheNewParts()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g9");
+			cat.Register("Bolts/M8x20");
+			var seen = Run(f => f.btnSPAssistant, d =>
+			{
+				if (d.GetType().Name == "frmPartEditor")
+				{
+					d.Controls.Find("txtBranch", true)[0].Text = "Washers";
+					((NumericUpDown)d.Controls.Find("nudVariants", true)[0]).Value = 3;
+					((System.Data.DataTable)((DataGridView)d.Controls.Find("grid", true)[0]).DataSource).Rows.Add("Size", "INPUT", "", "M8", "M10", "M12");
+					((Button)d.AcceptButton).PerformClick();
+				}
+				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+			}, f => Assert.Contains("Washers", f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Select(n => n.Text)));
+			Console.WriteLine(string.Join("\n", seen));
+			var rows = BaseDB.Select("SELECT d.filepath, d.status FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE c.branch='Washers'").Rows.Cast<System.Data.DataRow>().ToList();
+			Assert.Equal(3, rows.Count);
+			Assert.All(rows, r => { Assert.Equal((int)STATUS.GENERATED, Convert.ToInt32(r[1])); Assert.True(File.Exists((string)r[0])); });
+		}
 	}
 }
