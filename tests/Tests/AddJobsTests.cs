@@ -240,5 +240,31 @@ namespace Tests
 			Assert.Equal(3, rows.Count);
 			Assert.All(rows, r => { Assert.Equal((int)STATUS.GENERATED, Convert.ToInt32(r[1])); Assert.True(File.Exists((string)r[0])); });
 		}
+
+		[Fact]
+		public void DatabaseManagerCreatesACatalogueAndSwitchesToIt()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g11");
+			cat.Register("Bolts/M8x20");
+			BaseDB.Execute("DROP DATABASE IF EXISTS dbadmin_addparts_g11new");
+			var seen = Run(f => f.btnDBManager, d =>
+			{
+				if (d is AlleVia.SMAP.Controls.frmDB db)
+				{
+					Assert.Equal("dbadmin_addparts_g11", db.DbSelect1.SelectedDBName);
+					Field<TextBox>(db.DbSelect1, "txtNew").Text = "dbadmin_addparts_g11new";
+					Field<Button>(db.DbSelect1, "btnCreate").PerformClick();
+					db.chbWriteSAC.Checked = false;
+					((Button)db.AcceptButton).PerformClick();
+				}
+				else Dialogs.Close(d, DialogResult.OK);
+			}, f =>
+			{
+				Assert.Equal("dbadmin_addparts_g11new", Settings.DBName);
+				Assert.Empty(f.ctrSTD.tvwCat.Nodes);
+				Assert.Contains("dbadmin_addparts_g11new", f.Text);
+			});
+			Console.WriteLine(string.Join("\n", seen));
+		}
 	}
 }
