@@ -266,5 +266,58 @@ namespace Tests
 			});
 			Console.WriteLine(string.Join("\n", seen));
 		}
+
+		/// <summary>Makes the parts' files version 2 of their categories; returns the catalogue versions of the parts' categories after the action.</summary>
+		static int[] Versions(TestCatalogue cat, string[] files) => files.Select(f => Count("SELECT c.version FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE d.filepath=@p0", f)).ToArray();
+
+		static string[] NewVersions(TestCatalogue cat, params string[] parts)
+		{
+			var files = cat.Register(parts);
+			foreach (string p in files)
+			{
+				string b = Path.GetFileName(Path.GetDirectoryName(p));
+				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(p, new AlleVia.Common.Streams.SMAPStream { Branch = b, GUID = "g-" + b, Version = 2 }, null, "Steel");
+			}
+			return files;
+		}
+
+		[Fact]
+		public void UpdateOfTheSelectedCategoriesReadsOnlyTheirFiles()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g12s");
+			var files = NewVersions(cat, "Bolts/M8x20", "Nuts/M8");
+			var seen = Run(f => f.btnUpdateDB, d =>
+			{
+				if (d is UpdateForm u)
+				{
+					u.rdbAllStd.Checked = true;
+					u.cvCategories.Nodes.Cast<TreeNode>().Single(n => n.Text == "Bolts").Checked = true;
+					u.btnUpdateSel.PerformClick();
+				}
+				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+			});
+			Console.WriteLine(string.Join("\n", seen));
+			Assert.Equal(new[] { 2, 1 }, Versions(cat, files));
+		}
+
+		[Fact]
+		public void UpdateOfAllPartsReadsEveryFile()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g12a");
+			var files = NewVersions(cat, "Bolts/M8x20", "Nuts/M8");
+			var seen = Run(f => f.btnUpdateDB, d =>
+			{
+				if (d is UpdateForm u)
+				{
+					u.rdbAllDB.Checked = true;
+					u.rdbAllStd.Checked = true;
+					Assert.True(u.btnUpdateAll.Enabled);
+					u.btnUpdateAll.PerformClick();
+				}
+				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+			});
+			Console.WriteLine(string.Join("\n", seen));
+			Assert.Equal(new[] { 2, 2 }, Versions(cat, files));
+		}
 	}
 }

@@ -563,7 +563,7 @@ public class UpdateForm : FormC
             break;
         case UpdateTypeEnum.STANDARD_ALL:
             ((System.Windows.Forms.Control)btnUpdateSel).Enabled = EnableUpdateSelStd();
-            ((System.Windows.Forms.Control)btnUpdateAll).Enabled = !((System.Windows.Forms.Control)btnUpdateAll).Enabled;
+            ((System.Windows.Forms.Control)btnUpdateAll).Enabled = mAdmin.StdDocCount > 0;
             break;
         }
     }
