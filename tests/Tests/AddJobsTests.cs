@@ -319,5 +319,54 @@ namespace Tests
 			Console.WriteLine(string.Join("\n", seen));
 			Assert.Equal(new[] { 2, 2 }, Versions(cat, files));
 		}
+
+		/// <summary>Goes through the upgrade wizard: the upgrade type of step 1, step 2 as it is, step 3 until its end, Close.</summary>
+		static void Wizard(Form d, string type)
+		{
+			var steps = Field<Panel>(d, "pnlMain").Controls;
+			Field<CheckBox>(steps[0], type).Checked = true;
+			Field<Button>(d, "btnNext").PerformClick();
+			Field<Button>(d, "btnStart").PerformClick();
+			var close = Field<Button>(d, "btnClose");
+			for (int i = 0; i < 1000 && !close.Visible; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(10); }
+			Assert.Empty(((ListBox)steps[2].Controls.Find("lstErrors", true)[0]).Items);
+			close.PerformClick();
+		}
+
+		/// <summary>The library's parts by file name with the version of their category.</summary>
+		static string[] LibraryParts() => BaseDB.Select("SELECT d.filepath, c.version FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE c.branch<>'Bolts' ORDER BY d.filepath")
+			.Rows.Cast<System.Data.DataRow>().Select(r => Path.GetFileName((string)r[0]) + " " + r[1]).ToArray();
+
+		[Fact]
+		public void UpgradeWizardAddsAndUpdatesTheLibraryParts()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g13");
+			cat.Register("Bolts/M8x20", "Pins/Pins_1");
+			MakeLibrary(cat, "Pins", "Rivets");
+			var seen = Run(f => Field<BaseItem>(f, "btnUpgradeDatabase"), d =>
+			{
+				if (d is frmUpgradeCommand) Wizard(d, "rbAddAndUpdate");
+			});
+			Console.WriteLine(string.Join("\n", seen));
+			Assert.Equal(new[] { "Pins_1.prt 2", "Pins_2.prt 2", "Rivets_1.prt 2", "Rivets_2.prt 2" }, LibraryParts());
+		}
+
+		[Fact]
+		public void UpgradeOfTheSelectedCategoryLeavesTheOthers()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g14");
+			cat.Register("Bolts/M8x20", "Pins/Pins_1", "Rivets/Rivets_1");
+			MakeLibrary(cat, "Pins", "Rivets");
+			var seen = Run(f =>
+			{
+				f.ctrSTD.tvwCat.SelectedNode = (AlleVia.SMAP.Document.CatNode)f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Single(n => n.Text == "Pins");
+				Field<BaseItem>(f, "mitUpgradeCategory").RaiseClick();
+			}, d =>
+			{
+				if (d is frmUpgradeCommand) Wizard(d, "rbAddAndUpdate");
+			});
+			Console.WriteLine(string.Join("\n", seen));
+			Assert.Equal(new[] { "Pins_1.prt 2", "Pins_2.prt 2", "Rivets_1.prt 1" }, LibraryParts());
+		}
 	}
 }

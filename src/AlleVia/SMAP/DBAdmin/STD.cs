@@ -1168,9 +1168,9 @@ namespace AlleVia.SMAP.DBAdmin
 				catch (Exception exc)
 				{
 					dataPrepared = false;
-					MessageBox.Show(exc.ToString());
 					this.BeginInvoke(new Action(() =>
 					{
+						MessageBox.Show(exc.ToString());
 						FF.Close();
 					}));
 				}

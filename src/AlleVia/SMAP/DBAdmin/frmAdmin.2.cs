@@ -204,10 +204,8 @@ namespace AlleVia.SMAP.DBAdmin
                     catch (Exception exc)
                     {
                         dataPrepared = false;
-                        // This message box is shown from the worker thread, not the UI thread, so
-                        // it is not owned by the wait dialog.
-                        MessageBox.Show(exc.ToString());
-                        BeginInvoke(new Action(() => { FF.Close(); }));
+                        // The message is shown on the UI thread, before the wait dialog closes.
+                        BeginInvoke(new Action(() => { MessageBox.Show(exc.ToString()); FF.Close(); }));
 
                     }
                 }));
