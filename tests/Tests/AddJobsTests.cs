@@ -368,5 +368,22 @@ namespace Tests
 			Console.WriteLine(string.Join("\n", seen));
 			Assert.Equal(new[] { "Pins_1.prt 2", "Pins_2.prt 2", "Rivets_1.prt 1" }, LibraryParts());
 		}
+
+		[Fact]
+		public void CompactIsOfferedOnlyForAccessCatalogues()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g15");
+			var visible = new List<bool>();
+			try
+			{
+				foreach (var t in new[] { DBType.Ms, DBType.Access })
+				{
+					Settings.DBType = t;
+					Run(f => { }, d => { }, f => visible.Add(f.cmdCompactDB.Visible));
+				}
+			}
+			finally { Settings.DBType = DBType.Ms; }
+			Assert.Equal(new[] { false, true }, visible);
+		}
 	}
 }

@@ -316,8 +316,8 @@ namespace AlleVia.SMAP.DBAdmin
 
         private void InitForm()
         {
-            // Compacting applies only to the Ms database type.
-            cmdCompactDB.Visible = (Settings.DBType == DBType.Ms);
+            // Compacting (CompressDB) applies only to the Access database type.
+            cmdCompactDB.Visible = (Settings.DBType == DBType.Access);
             ctrSTD.ShowFullPath = INI.bShowFullPath;
 
             // The label handlers are attached before Bind so the first counts and timing already
