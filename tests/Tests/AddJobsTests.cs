@@ -48,7 +48,12 @@ namespace Tests
 			}
 		}
 
-		static T Field<T>(object o, string name) => (T)o.GetType().GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(o);
+		/// <summary>A control of a form or control by its field (or, in VB, property) name.</summary>
+		static T Field<T>(object o, string name)
+		{
+			const System.Reflection.BindingFlags all = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Public | System.Reflection.BindingFlags.Instance;
+			return (T)(o.GetType().GetField(name, all)?.GetValue(o) ?? o.GetType().GetProperty(name, all).GetValue(o));
+		}
 
 		static int Count(string sql, params object[] p) => Convert.ToInt32(BaseDB.Select(sql, p).Rows[0][0]);
 
@@ -384,6 +389,30 @@ namespace Tests
 			}
 			finally { Settings.DBType = DBType.Ms; }
 			Assert.Equal(new[] { false, true }, visible);
+		}
+
+		[Fact]
+		public void ChangePathsMovesTheStoredPathsOfPartsAndFolders()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g17");
+			var files = cat.Register("Bolts/M8x20", "Nuts/M8");
+			new AlleVia.SMAP.Utilities.Importing.Import().SavePaths2DB(new CountableWrapStringDict(new[] { cat.Std }));
+			string moved = Path.Combine(cat.Dir, "Moved");
+			var seen = Run(f => f.btnChangePaths, d =>
+			{
+				if (d.GetType().Name == "frmChangePath")
+				{
+					var old = Field<ComboBox>(d, "cmbOld");
+					Assert.Contains(cat.Std, old.Items.Cast<string>());
+					old.Text = cat.Std;
+					Field<AlleVia.SMAP.Controls.ctrBrowsePath>(d, "brsNew").Text = moved;
+					Field<Button>(d, "btnOk").PerformClick();
+				}
+				else Dialogs.Close(d, DialogResult.OK);
+			});
+			Console.WriteLine(string.Join("\n", seen));
+			Assert.Equal(files.Select(f => f.Replace(cat.Std, moved)).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]).OrderBy(x => x));
+			Assert.Equal(new[] { moved }, BaseDB.Select("SELECT Path FROM paths").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
 		}
 	}
 }
