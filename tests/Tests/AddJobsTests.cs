@@ -414,5 +414,39 @@ namespace Tests
 			Assert.Equal(files.Select(f => f.Replace(cat.Std, moved)).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]).OrderBy(x => x));
 			Assert.Equal(new[] { moved }, BaseDB.Select("SELECT Path FROM paths").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
 		}
+
+		[Fact]
+		public void MigrationToManagedStorageMovesTheSingleStandardFilesWithALog()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_g18");
+			var files = cat.Register("Bolts/M8x20", "Nuts/M8");
+			MakeLibrary(cat, "Rivets");
+			string log = Path.Combine(cat.Dir, "tc.txt");
+			Settings.TargetPlatform = Settings.ETargetPlatform.Teamcenter;
+			try
+			{
+				var seen = Run(f =>
+				{
+					INI.bLog = true;
+					INI.sLogPath = log;
+					f.btnMigrateToTC.RaiseClick();
+				}, d =>
+				{
+					if (d is frmTCMigration m)
+					{
+						Field<TreeView>(m, "tvwFolders").Nodes[0].Checked = true;
+						Field<Button>(m, "btnOK").PerformClick();
+					}
+					else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+				});
+				Console.WriteLine(string.Join("\n", seen));
+			}
+			finally { Settings.TargetPlatform = Settings.ETargetPlatform.FileSystem; }
+			string tc = Path.Combine(cat.Dir, "Teamcenter");
+			Assert.True(File.Exists(Path.Combine(tc, "Bolts", "M8x20.prt")) && File.Exists(Path.Combine(tc, "Nuts", "M8.prt")));
+			Assert.False(File.Exists(files[0]));
+			Assert.True(File.Exists(Path.Combine(cat.Std, "Rivets", "Rivets.prt")));   // a multi-part file stays
+			Assert.Equal(3, File.ReadAllLines(log).Count(l => l.Contains(cat.Std)));
+		}
 	}
 }
