@@ -448,5 +448,40 @@ namespace Tests
 			Assert.True(File.Exists(Path.Combine(cat.Std, "Rivets", "Rivets.prt")));   // a multi-part file stays
 			Assert.Equal(3, File.ReadAllLines(log).Count(l => l.Contains(cat.Std)));
 		}
+
+		[Fact]
+		public void ErrorsOfARunAreListedAfterIt()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_err");
+			var files = cat.MakeParts("Bolts/M8x20");
+			string gone = Path.Combine(cat.Std, "Bolts", "Gone.prt");
+			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.RegisterType = AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ERegisterType.Folders;
+			Directory.CreateDirectory(Settings.SettingsFolder);
+			new AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions { Files = new[] { files[0], gone } }.Write();
+			var listed = new List<string>();
+			Run(f => f.btnAddParts, d =>
+			{
+				if (d.GetType().Name == "frmShowList")
+				{
+					var g = Field<C1.Win.C1FlexGrid.C1FlexGrid>(d, "flexList");
+					for (int r = 1; r < g.Rows.Count; r++) listed.Add(Convert.ToString(g[r, 0]));
+					Dialogs.Close(d, DialogResult.OK);
+				}
+				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes);
+			});
+			Assert.Equal(new[] { gone }, listed);
+			Assert.Equal(1, Count("SELECT COUNT(*) FROM documents WHERE filepath=@p0", files[0]));
+		}
+
+		[Fact]
+		public void CancelledAddDialogsLeaveNoProgressBehind()
+		{
+			using var cat = new TestCatalogue("dbadmin_addparts_cancel");
+			cat.Register("Bolts/M8x20");
+			MakeLibrary(cat, "Rivets");
+			foreach (var item in new Func<frmAdmin, BaseItem>[] { f => f.btnAddParts, f => f.btnAddFromLibs, f => f.btnAddPart })
+				Run(item, d => Dialogs.Close(d, DialogResult.Cancel));   // Run checks that DB events are not held back
+			Assert.Equal(1, Count("SELECT COUNT(*) FROM documents"));
+		}
 	}
 }
