@@ -118,7 +118,7 @@ namespace AlleVia.SMAP.DBAdmin
                     if (!folders.Dictionary.ContainsKey(folderName))
                         folders.Dictionary.Add(folderName, folderName);
                 }
-                using frmProgress p = new frmProgress(LRS["dbaBPAAddingParts"]);
+                frmProgress p = new frmProgress(LRS["dbaBPAAddingParts"]);
                 // Folder paths are written before the parts are registered, so the registered
                 // files can refer to them.
                 new Import(false).SavePaths2DB(folders, true);
