@@ -25,8 +25,8 @@ namespace Tests
 
 		public TestCatalogue(string dbName)
 		{
-			Settings.DBName = dbName;
-			DbSettingsFromCmdInfo.dbSettingsFromCmd = false;
+			// switched to as the program switches catalogues (the caches of the last one are dropped)
+			Administrative.DBInfo.SetNewDBInfo(Settings.DBServer, dbName, Settings.DBType, Settings.DBServerUser, Settings.DBServerPwd);
 			using (var c = new MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None"))
 			{
 				c.Open();
