@@ -1,11 +1,16 @@
 using System;
 using System.Collections.Generic;
+using System.Data;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
+using AlleVia.Common.Streams;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.DBAdmin;
+using AlleVia.SMAP.Utilities.Importing;
+using CadSystem;
 using DevComponents.DotNetBar;
 using Xunit;
 
@@ -15,12 +20,12 @@ namespace Tests
 	[Collection("Catalogue database")]
 	public class AddJobsTests
 	{
-		/// <summary>Opens the main window, clicks the item while the handler answers the dialogs; returns the forms seen.</summary>
-		static List<string> Run(Func<frmAdmin, BaseItem> item, Action<Form> handler, Action<frmAdmin> check = null) =>
+		/// <summary>Opens the main window and clicks the item while the handler answers the dialogs.</summary>
+		static void Run(Func<frmAdmin, BaseItem> item, Action<Form> handler, Action<frmAdmin> check = null) =>
 			Run(f => item(f).RaiseClick(), handler, check);
 
 		/// <summary>Opens the main window and does the user's action while the handler answers the dialogs.</summary>
-		static List<string> Run(Action<frmAdmin> act, Action<Form> handler, Action<frmAdmin> check = null)
+		static void Run(Action<frmAdmin> act, Action<Form> handler, Action<frmAdmin> check = null)
 		{
 			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
 			INI.Read();
@@ -43,7 +48,6 @@ namespace Tests
 					DBCat.onCategoriesDeleted(new[] { -1 });
 					DBCat.CategoriesDeleted -= h;
 					Assert.NotNull(fired);
-					return d.Seen;
 				}
 			}
 		}
@@ -51,11 +55,25 @@ namespace Tests
 		/// <summary>A control of a form or control by its field (or, in VB, property) name.</summary>
 		static T Field<T>(object o, string name)
 		{
-			const System.Reflection.BindingFlags all = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Public | System.Reflection.BindingFlags.Instance;
+			const BindingFlags all = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance;
 			return (T)(o.GetType().GetField(name, all)?.GetValue(o) ?? o.GetType().GetProperty(name, all).GetValue(o));
 		}
 
+		/// <summary>Answers any dialog but the progress dialog, which closes itself.</summary>
+		static void Answer(Form d, DialogResult r = DialogResult.OK) { if (!(d is frmProgress)) Dialogs.Close(d, r); }
+
 		static int Count(string sql, params object[] p) => Convert.ToInt32(BaseDB.Select(sql, p).Rows[0][0]);
+
+		/// <summary>The first column of a query's rows, as text.</summary>
+		static string[] Column(string sql, params object[] p) => BaseDB.Select(sql, p).Rows.Cast<DataRow>().Select(r => Convert.ToString(r[0])).ToArray();
+
+		/// <summary>The resume files of an unfinished "Add parts" run of these files.</summary>
+		static void Unfinished(params string[] files)
+		{
+			RegisterStandardOptions.RegisterType = RegisterStandardOptions.ERegisterType.Folders;
+			Directory.CreateDirectory(Settings.SettingsFolder);
+			new RegisterStandardOptions { Files = files }.Write();
+		}
 
 		[Fact]
 		public void AddOnePartRegistersTheChosenFile()
@@ -63,12 +81,11 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_g5");
 			cat.Register("Bolts/M8x20");
 			string file = cat.MakeParts("Nuts/M8")[0];
-			var seen = Run(f => f.btnAddPart, d =>
+			Run(f => f.btnAddPart, d =>
 			{
 				if (d is frmAdd1 a) { a.rbSTD1.Checked = true; a.brsPath.Text = file; a.btnOK.PerformClick(); }
-				else Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			});
-			Console.WriteLine(string.Join("\n", seen));
 			Assert.Equal(1, Count("SELECT COUNT(*) FROM documents WHERE filepath=@p0", file));
 		}
 
@@ -79,15 +96,14 @@ namespace Tests
 			cat.Register("Bolts/M8x20");
 			string file = Path.Combine(cat.Std, "Washers", "W8.prt");
 			Directory.CreateDirectory(Path.GetDirectoryName(file));
-			new CadSystem.PartFile().Save(file);
-			var seen = Run(f => f.btnAddPart, d =>
+			new PartFile().Save(file);
+			Run(f => f.btnAddPart, d =>
 			{
 				if (d is frmAdd1 a) { a.brsPath.Text = file; a.btnOK.PerformClick(); }
 				else if (d is frmQuestion q) q.btnYes.PerformClick();
 				else if (d.GetType().Name == "frmPartEditor") ((Button)d.AcceptButton).PerformClick();
-				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			});
-			Console.WriteLine(string.Join("\n", seen));
 			Assert.Equal(1, Count("SELECT COUNT(*) FROM documents WHERE filepath=@p0", file));
 		}
 
@@ -97,32 +113,30 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_g5n");
 			cat.Register("Bolts/M8x20");
 			string pipe = Path.Combine(cat.Dir, "Work", "P20.prt"), asm = Path.Combine(cat.Dir, "Work", "Plant.asm");
-			CadSystem.CadApplication.Start(false);
-			CadSystem.CadApplication.Generate(pipe, new CadSystem.PartFile { Kind = "pipe" });
-			var a = new CadSystem.PartFile { Kind = "assembly" };
+			CadApplication.Start(false);
+			CadApplication.Generate(pipe, new PartFile { Kind = "pipe" });
+			var a = new PartFile { Kind = "assembly" };
 			a.Occurrences.Add(pipe);
-			CadSystem.CadApplication.Generate(asm, a);
-			CadSystem.CadApplication.Open(asm);
-			CadSystem.CadApplication.Select(pipe);
-			var seen = Run(f => f.btnAddPart, d =>
+			CadApplication.Generate(asm, a);
+			CadApplication.Open(asm);
+			CadApplication.Select(pipe);
+			Run(f => f.btnAddPart, d =>
 			{
 				if (d is frmAdd1 a1) { a1.rbCreateNew1.Checked = true; a1.rbPiping.Checked = true; a1.btnOK.PerformClick(); }
 				else if (d.GetType().Name == "frmPartEditor") ((Button)d.AcceptButton).PerformClick();
-				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			});
-			CadSystem.CadApplication.Quit();
-			Console.WriteLine(string.Join("\n", seen));
-			var made = BaseDB.Select("SELECT filepath FROM documents WHERE filepath LIKE '%P20%'").Rows;
-			Assert.Equal(1, made.Count);
-			Assert.Equal("pipe", CadSystem.PartFile.Load((string)made[0][0]).Kind);
+			CadApplication.Quit();
+			var made = Column("SELECT filepath FROM documents WHERE filepath LIKE '%P20%'");
+			Assert.Equal("pipe", PartFile.Load(made.Single()).Kind);
 		}
 
 		/// <summary>Ticks the standard folder's row in "Add parts" (the row the dialog lists) and unticks the listed file types.</summary>
 		static void AddMoreDialog(Form d, string folder, bool sub, params string[] offTypes)
 		{
 			var m = (frmAddMore)d;
-			var row = INI.Paths.Single(r => r.Path == folder && r.Type == (int)AlleVia.SMAP.Utilities.Importing.ImportMode.IM_IMPORT_ONLY);
-			Assert.Contains(row, INI.Paths.DefaultView.Cast<System.Data.DataRowView>().Select(v => v.Row));
+			var row = INI.Paths.Single(r => r.Path == folder && r.Type == (int)ImportMode.IM_IMPORT_ONLY);
+			Assert.Contains(row, INI.Paths.DefaultView.Cast<DataRowView>().Select(v => v.Row));
 			row.Selected = true;
 			m.chbSubfolder.Checked = sub;
 			foreach (var b in m.CtrCAD.Controls.OfType<CheckBox>()) b.Checked = !offTypes.Contains(b.Text);
@@ -134,15 +148,14 @@ namespace Tests
 		{
 			using var cat = new TestCatalogue("dbadmin_addparts_g6");
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8");
-			new CadSystem.PartFile { Kind = "assembly" }.Save(Path.Combine(cat.Std, "Bolts", "Set.asm"));
-			var seen = Run(f => f.btnAddParts, d =>
+			new PartFile { Kind = "assembly" }.Save(Path.Combine(cat.Std, "Bolts", "Set.asm"));
+			Run(f => f.btnAddParts, d =>
 			{
 				if (d is frmAddMore) AddMoreDialog(d, cat.Std, true, "ASM");
-				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			}, f => Assert.Equal(new[] { "Bolts", "Hex", "Nuts" }, f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Select(n => n.Text).OrderBy(n => n)));
-			Console.WriteLine(string.Join("\n", seen));
-			Assert.Equal(files.OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]).OrderBy(x => x));
-			Assert.Equal(new[] { cat.Std }, BaseDB.Select("SELECT Path FROM paths").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+			Assert.Equal(files.OrderBy(x => x), Column("SELECT filepath FROM documents").OrderBy(x => x));
+			Assert.Equal(new[] { cat.Std }, Column("SELECT Path FROM paths"));
 		}
 
 		[Fact]
@@ -150,15 +163,12 @@ namespace Tests
 		{
 			using var cat = new TestCatalogue("dbadmin_addparts_g6r");
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/M8x30", "Nuts/M8");
-			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.RegisterType = AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ERegisterType.Folders;
-			Directory.CreateDirectory(Settings.SettingsFolder);
-			new AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions { Files = files }.Write();
-			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ProgressPosition = 2;
-			var seen = Run(f => f.btnAddParts, d => { if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes); });
-			Console.WriteLine(string.Join("\n", seen));
+			Unfinished(files);
+			RegisterStandardOptions.ProgressPosition = 2;
+			Run(f => f.btnAddParts, d => { Answer(d, DialogResult.Yes); });
 			var order = new CountableWrapStringDict(files).Cast<string>();   // the run's order
-			Assert.Equal(order.Skip(1).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents ORDER BY filepath").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
-			Assert.False(File.Exists(AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.DefaultPosPath));
+			Assert.Equal(order.Skip(1).OrderBy(x => x), Column("SELECT filepath FROM documents").OrderBy(x => x));
+			Assert.False(File.Exists(RegisterStandardOptions.DefaultPosPath));
 		}
 
 		[Fact]
@@ -166,20 +176,17 @@ namespace Tests
 		{
 			using var cat = new TestCatalogue("dbadmin_addparts_g7");
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8", "Nuts/M10");
-			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.RegisterType = AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ERegisterType.Folders;
-			Directory.CreateDirectory(Settings.SettingsFolder);
-			new AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions { Files = new[] { files[3] } }.Write();
+			Unfinished(files[3]);
 			File.WriteAllText(Path.Combine(cat.Std, "Bolts", "readme.txt"), "");
 			var drop = new DataObject(DataFormats.FileDrop, new[] { Path.Combine(cat.Std, "Bolts"), files[2] });
-			var seen = Run(f =>
+			Run(f =>
 			{
 				var e = new DragEventArgs(drop, 0, 0, 0, DragDropEffects.All, DragDropEffects.None);
-				typeof(Control).GetMethod("OnDragEnter", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(f, new object[] { e });
+				typeof(Control).GetMethod("OnDragEnter", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(f, new object[] { e });
 				Assert.Equal(DragDropEffects.Link, e.Effect);
-				typeof(Control).GetMethod("OnDragDrop", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(f, new object[] { e });
-			}, d => { if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes); });
-			Console.WriteLine(string.Join("\n", seen));
-			Assert.Equal(files.Take(3).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents ORDER BY filepath").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+				typeof(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(f, new object[] { e });
+			}, d => { Answer(d, DialogResult.Yes); });
+			Assert.Equal(files.Take(3).OrderBy(x => x), Column("SELECT filepath FROM documents").OrderBy(x => x));
 		}
 
 		/// <summary>The delivered library (QuickDB in the SMAP folder): per category a multi-part source file of two parts.</summary>
@@ -189,8 +196,8 @@ namespace Tests
 			for (int i = 1; i <= branches.Length; i++)
 			{
 				string b = branches[i - 1], src = b + "/" + b + ".prt";
-				var s = new AlleVia.Common.Streams.SMAPStream { nStreamType = AlleVia.Common.Streams.STREAM_TYPE.stream_multi, Branch = b, GUID = "g-" + b, Version = 2 };
-				s.Properties.Add(new AlleVia.Common.Streams.SMAPProp { GUID = "p-len", Name = "Length", Class = AlleVia.Common.Streams.PROP_CLASS.INPUT });
+				var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = b, GUID = "g-" + b, Version = 2 };
+				s.Properties.Add(new SMAPProp { GUID = "p-len", Name = "Length", Class = PROP_CLASS.INPUT });
 				s.Variants.Add(new Dictionary<string, string> { { "p-len", "10" } }); s.Variants.Add(new Dictionary<string, string> { { "p-len", "20" } });
 				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(Path.Combine(cat.Std, src), s, null, "Steel");
 				sql += $"INSERT INTO categories VALUES ({i}, '{b}', '{b}', 2, 'g-{b}');" +
@@ -209,18 +216,17 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_g8");
 			cat.Register("Bolts/M8x20");
 			MakeLibrary(cat, "Pins", "Rivets");
-			var seen = Run(f => f.btnAddFromLibs, d =>
+			Run(f => f.btnAddFromLibs, d =>
 			{
 				if (d is frmAddSmart a)
 				{
 					Field<TreeView>(a, "ctrlCatViewer").Nodes.Cast<TreeNode>().Single(n => n.Text == "Rivets").Checked = true;
 					Field<Button>(a, "btnOk").PerformClick();
 				}
-				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			});
 			string src = Path.Combine(cat.Std, "Rivets", "Rivets.prt");
-			Assert.Equal(new[] { "Rivets_1.prt", "Rivets_2.prt" }, BaseDB.Select("SELECT filepath FROM documents WHERE sourcefilepath=@p0 AND status=@p1 ORDER BY filepath", src, (int)STATUS.NOT_GENERATED)
-				.Rows.Cast<System.Data.DataRow>().Select(r => Path.GetFileName((string)r[0])));
+			Assert.Equal(new[] { "Rivets_1.prt", "Rivets_2.prt" }, Column("SELECT filepath FROM documents WHERE sourcefilepath=@p0 AND status=@p1 ORDER BY filepath", src, (int)STATUS.NOT_GENERATED).Select(Path.GetFileName));
 			Assert.Equal(3, Count("SELECT COUNT(*) FROM documents"));
 		}
 
@@ -229,21 +235,19 @@ namespace Tests
 		{
 			using var cat = new TestCatalogue("dbadmin_addparts_g9");
 			cat.Register("Bolts/M8x20");
-			var seen = Run(f => f.btnSPAssistant, d =>
+			Run(f => f.btnSPAssistant, d =>
 			{
 				if (d.GetType().Name == "frmPartEditor")
 				{
 					d.Controls.Find("txtBranch", true)[0].Text = "Washers";
 					((NumericUpDown)d.Controls.Find("nudVariants", true)[0]).Value = 3;
-					((System.Data.DataTable)((DataGridView)d.Controls.Find("grid", true)[0]).DataSource).Rows.Add("Size", "INPUT", "", "M8", "M10", "M12");
+					((DataTable)((DataGridView)d.Controls.Find("grid", true)[0]).DataSource).Rows.Add("Size", "INPUT", "", "M8", "M10", "M12");
 					((Button)d.AcceptButton).PerformClick();
 				}
-				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			}, f => Assert.Contains("Washers", f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Select(n => n.Text)));
-			Console.WriteLine(string.Join("\n", seen));
-			var rows = BaseDB.Select("SELECT d.filepath, d.status FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE c.branch='Washers'").Rows.Cast<System.Data.DataRow>().ToList();
-			Assert.Equal(3, rows.Count);
-			Assert.All(rows, r => { Assert.Equal((int)STATUS.GENERATED, Convert.ToInt32(r[1])); Assert.True(File.Exists((string)r[0])); });
+			var made = Column("SELECT d.filepath FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE c.branch='Washers' AND d.status=@p0", (int)STATUS.GENERATED);
+			Assert.Equal(3, made.Count(File.Exists));
 		}
 
 		[Fact]
@@ -252,7 +256,7 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_g11");
 			cat.Register("Bolts/M8x20");
 			BaseDB.Execute("DROP DATABASE IF EXISTS dbadmin_addparts_g11new");
-			var seen = Run(f => f.btnDBManager, d =>
+			Run(f => f.btnDBManager, d =>
 			{
 				if (d is AlleVia.SMAP.Controls.frmDB db)
 				{
@@ -262,26 +266,26 @@ namespace Tests
 					db.chbWriteSAC.Checked = false;
 					((Button)db.AcceptButton).PerformClick();
 				}
-				else Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			}, f =>
 			{
 				Assert.Equal("dbadmin_addparts_g11new", Settings.DBName);
 				Assert.Empty(f.ctrSTD.tvwCat.Nodes);
 				Assert.Contains("dbadmin_addparts_g11new", f.Text);
 			});
-			Console.WriteLine(string.Join("\n", seen));
 		}
 
-		/// <summary>Makes the parts' files version 2 of their categories; returns the catalogue versions of the parts' categories after the action.</summary>
-		static int[] Versions(TestCatalogue cat, string[] files) => files.Select(f => Count("SELECT c.version FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE d.filepath=@p0", f)).ToArray();
+		/// <summary>The catalogue versions of the files' categories.</summary>
+		static int[] Versions(string[] files) => files.Select(f => Count("SELECT c.version FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE d.filepath=@p0", f)).ToArray();
 
+		/// <summary>Registers the parts, then makes their files version 2 of their categories.</summary>
 		static string[] NewVersions(TestCatalogue cat, params string[] parts)
 		{
 			var files = cat.Register(parts);
 			foreach (string p in files)
 			{
 				string b = Path.GetFileName(Path.GetDirectoryName(p));
-				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(p, new AlleVia.Common.Streams.SMAPStream { Branch = b, GUID = "g-" + b, Version = 2 }, null, "Steel");
+				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = b, GUID = "g-" + b, Version = 2 }, null, "Steel");
 			}
 			return files;
 		}
@@ -291,7 +295,7 @@ namespace Tests
 		{
 			using var cat = new TestCatalogue("dbadmin_addparts_g12s");
 			var files = NewVersions(cat, "Bolts/M8x20", "Nuts/M8");
-			var seen = Run(f => f.btnUpdateDB, d =>
+			Run(f => f.btnUpdateDB, d =>
 			{
 				if (d is UpdateForm u)
 				{
@@ -299,10 +303,9 @@ namespace Tests
 					u.cvCategories.Nodes.Cast<TreeNode>().Single(n => n.Text == "Bolts").Checked = true;
 					u.btnUpdateSel.PerformClick();
 				}
-				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			});
-			Console.WriteLine(string.Join("\n", seen));
-			Assert.Equal(new[] { 2, 1 }, Versions(cat, files));
+			Assert.Equal(new[] { 2, 1 }, Versions(files));
 		}
 
 		[Fact]
@@ -310,7 +313,7 @@ namespace Tests
 		{
 			using var cat = new TestCatalogue("dbadmin_addparts_g12a");
 			var files = NewVersions(cat, "Bolts/M8x20", "Nuts/M8");
-			var seen = Run(f => f.btnUpdateDB, d =>
+			Run(f => f.btnUpdateDB, d =>
 			{
 				if (d is UpdateForm u)
 				{
@@ -319,10 +322,9 @@ namespace Tests
 					Assert.True(u.btnUpdateAll.Enabled);
 					u.btnUpdateAll.PerformClick();
 				}
-				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			});
-			Console.WriteLine(string.Join("\n", seen));
-			Assert.Equal(new[] { 2, 2 }, Versions(cat, files));
+			Assert.Equal(new[] { 2, 2 }, Versions(files));
 		}
 
 		/// <summary>Goes through the upgrade wizard: the upgrade type of step 1, step 2 as it is, step 3 until its end, Close.</summary>
@@ -340,7 +342,7 @@ namespace Tests
 
 		/// <summary>The library's parts by file name with the version of their category.</summary>
 		static string[] LibraryParts() => BaseDB.Select("SELECT d.filepath, c.version FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE c.branch<>'Bolts' ORDER BY d.filepath")
-			.Rows.Cast<System.Data.DataRow>().Select(r => Path.GetFileName((string)r[0]) + " " + r[1]).ToArray();
+			.Rows.Cast<DataRow>().Select(r => Path.GetFileName((string)r[0]) + " " + r[1]).ToArray();
 
 		[Fact]
 		public void UpgradeWizardAddsAndUpdatesTheLibraryParts()
@@ -348,11 +350,10 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_g13");
 			cat.Register("Bolts/M8x20", "Pins/Pins_1");
 			MakeLibrary(cat, "Pins", "Rivets");
-			var seen = Run(f => Field<BaseItem>(f, "btnUpgradeDatabase"), d =>
+			Run(f => Field<BaseItem>(f, "btnUpgradeDatabase"), d =>
 			{
 				if (d is frmUpgradeCommand) Wizard(d, "rbAddAndUpdate");
 			});
-			Console.WriteLine(string.Join("\n", seen));
 			Assert.Equal(new[] { "Pins_1.prt 2", "Pins_2.prt 2", "Rivets_1.prt 2", "Rivets_2.prt 2" }, LibraryParts());
 		}
 
@@ -362,7 +363,7 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_g14");
 			cat.Register("Bolts/M8x20", "Pins/Pins_1", "Rivets/Rivets_1");
 			MakeLibrary(cat, "Pins", "Rivets");
-			var seen = Run(f =>
+			Run(f =>
 			{
 				f.ctrSTD.tvwCat.SelectedNode = (AlleVia.SMAP.Document.CatNode)f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Single(n => n.Text == "Pins");
 				Field<BaseItem>(f, "mitUpgradeCategory").RaiseClick();
@@ -370,7 +371,6 @@ namespace Tests
 			{
 				if (d is frmUpgradeCommand) Wizard(d, "rbAddAndUpdate");
 			});
-			Console.WriteLine(string.Join("\n", seen));
 			Assert.Equal(new[] { "Pins_1.prt 2", "Pins_2.prt 2", "Rivets_1.prt 1" }, LibraryParts());
 		}
 
@@ -396,9 +396,9 @@ namespace Tests
 		{
 			using var cat = new TestCatalogue("dbadmin_addparts_g17");
 			var files = cat.Register("Bolts/M8x20", "Nuts/M8");
-			new AlleVia.SMAP.Utilities.Importing.Import().SavePaths2DB(new CountableWrapStringDict(new[] { cat.Std }));
+			new Import().SavePaths2DB(new CountableWrapStringDict(new[] { cat.Std }));
 			string moved = Path.Combine(cat.Dir, "Moved");
-			var seen = Run(f => f.btnChangePaths, d =>
+			Run(f => f.btnChangePaths, d =>
 			{
 				if (d.GetType().Name == "frmChangePath")
 				{
@@ -408,11 +408,10 @@ namespace Tests
 					Field<AlleVia.SMAP.Controls.ctrBrowsePath>(d, "brsNew").Text = moved;
 					Field<Button>(d, "btnOk").PerformClick();
 				}
-				else Dialogs.Close(d, DialogResult.OK);
+				else Answer(d);
 			});
-			Console.WriteLine(string.Join("\n", seen));
-			Assert.Equal(files.Select(f => f.Replace(cat.Std, moved)).OrderBy(x => x), BaseDB.Select("SELECT filepath FROM documents").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]).OrderBy(x => x));
-			Assert.Equal(new[] { moved }, BaseDB.Select("SELECT Path FROM paths").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+			Assert.Equal(files.Select(f => f.Replace(cat.Std, moved)).OrderBy(x => x), Column("SELECT filepath FROM documents").OrderBy(x => x));
+			Assert.Equal(new[] { moved }, Column("SELECT Path FROM paths"));
 		}
 
 		[Fact]
@@ -425,7 +424,7 @@ namespace Tests
 			Settings.TargetPlatform = Settings.ETargetPlatform.Teamcenter;
 			try
 			{
-				var seen = Run(f =>
+				Run(f =>
 				{
 					INI.bLog = true;
 					INI.sLogPath = log;
@@ -437,9 +436,8 @@ namespace Tests
 						Field<TreeView>(m, "tvwFolders").Nodes[0].Checked = true;
 						Field<Button>(m, "btnOK").PerformClick();
 					}
-					else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.OK);
+					else Answer(d);
 				});
-				Console.WriteLine(string.Join("\n", seen));
 			}
 			finally { Settings.TargetPlatform = Settings.ETargetPlatform.FileSystem; }
 			string tc = Path.Combine(cat.Dir, "Teamcenter");
@@ -455,9 +453,7 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_addparts_err");
 			var files = cat.MakeParts("Bolts/M8x20");
 			string gone = Path.Combine(cat.Std, "Bolts", "Gone.prt");
-			AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.RegisterType = AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions.ERegisterType.Folders;
-			Directory.CreateDirectory(Settings.SettingsFolder);
-			new AlleVia.SMAP.Utilities.Importing.RegisterStandardOptions { Files = new[] { files[0], gone } }.Write();
+			Unfinished(files[0], gone);
 			var listed = new List<string>();
 			Run(f => f.btnAddParts, d =>
 			{
@@ -467,7 +463,7 @@ namespace Tests
 					for (int r = 1; r < g.Rows.Count; r++) listed.Add(Convert.ToString(g[r, 0]));
 					Dialogs.Close(d, DialogResult.OK);
 				}
-				else if (!(d is frmProgress)) Dialogs.Close(d, DialogResult.Yes);
+				else Answer(d, DialogResult.Yes);
 			});
 			Assert.Equal(new[] { gone }, listed);
 			Assert.Equal(1, Count("SELECT COUNT(*) FROM documents WHERE filepath=@p0", files[0]));
