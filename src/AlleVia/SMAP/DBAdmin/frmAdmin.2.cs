@@ -204,10 +204,8 @@ namespace AlleVia.SMAP.DBAdmin
                     catch (Exception exc)
                     {
                         dataPrepared = false;
-                        // This message box is shown from the worker thread, not the UI thread, so
-                        // it is not owned by the wait dialog.
-                        MessageBox.Show(exc.ToString());
-                        BeginInvoke(new Action(() => { FF.Close(); }));
+                        // The message is shown on the UI thread, before the wait dialog closes.
+                        BeginInvoke(new Action(() => { MessageBox.Show(exc.ToString()); FF.Close(); }));
 
                     }
                 }));
@@ -318,8 +316,8 @@ namespace AlleVia.SMAP.DBAdmin
 
         private void InitForm()
         {
-            // Compacting applies only to the Ms database type.
-            cmdCompactDB.Visible = (Settings.DBType == DBType.Ms);
+            // Compacting (CompressDB) applies only to the Access database type.
+            cmdCompactDB.Visible = (Settings.DBType == DBType.Access);
             ctrSTD.ShowFullPath = INI.bShowFullPath;
 
             // The label handlers are attached before Bind so the first counts and timing already

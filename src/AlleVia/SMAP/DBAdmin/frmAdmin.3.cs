@@ -203,7 +203,7 @@ namespace AlleVia.SMAP.DBAdmin
                 else
                 {
                     AlleVia.SMAP.Controls.frmPassword frm = new AlleVia.SMAP.Controls.frmPassword();
-                    frm.Icon = new frmProgress("").Icon;
+                    using (var p = new frmProgress("")) frm.Icon = p.Icon;
                     frm.Password = AlleVia.SMAP.Base.Settings.PasswordDB;
                     frm.ShowDialog();
 
@@ -233,7 +233,7 @@ namespace AlleVia.SMAP.DBAdmin
                         frm = null;
                         MsgBox.Create().Show(LocalLRS.GetStr("wizInvalidPassword"), MessageBoxIcon.Exclamation, Branding.AppName);
                         frm = new AlleVia.SMAP.Controls.frmPassword();
-                        frm.Icon = new frmProgress("").Icon;
+                        using (var p = new frmProgress("")) frm.Icon = p.Icon;
                         frm.Password = AlleVia.SMAP.Base.Settings.PasswordDB;
                         frm.ShowDialog();
                     }
@@ -391,7 +391,8 @@ namespace AlleVia.SMAP.DBAdmin
                     prg.bSupress = bSupress;
 
                     // Result 1 registers the chosen folder directly. Results 4 to 7 first create a
-                    // single part of the matching PART_TYPE in the part editor. That part is
+                    // single part of the matching PART_TYPE in the part editor (frmAdd1: 5 piping,
+                    // 6 fastener system, 7 frame profile). That part is
                     // registered only when AddByPE succeeds and the dialog state is STD.
                     // Any other result value registers nothing.
                     switch (dialog.Result)
@@ -437,7 +438,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.STRUCT_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.PIPE_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -455,7 +456,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.PIPE_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.BUNCH_OF_PARTS_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -473,7 +474,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.BUNCH_OF_PARTS_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.STRUCT_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -486,6 +487,7 @@ namespace AlleVia.SMAP.DBAdmin
                             }
                             break;
                     }
+                    prg.Dispose();
 
                     // SErrors collects error events for the whole operation. It is shown only when
                     // something failed, and is always deregistered afterwards so it stops
@@ -531,6 +533,7 @@ namespace AlleVia.SMAP.DBAdmin
 
         private void AddMore(System.Collections.Specialized.StringDictionary files)
         {
+            frmProgress prg = null;
             SetEnableReports(false);
             try
             {
@@ -546,7 +549,7 @@ namespace AlleVia.SMAP.DBAdmin
                 }
                 Cursor = Cursors.WaitCursor;
 
-                frmProgress prg = new frmProgress(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dbaRegisterStdParts", "Registering..."]);
+                prg = new frmProgress(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dbaRegisterStdParts", "Registering..."]);
                 prg.bSupress = bSupress;
 
                 // Group import mode is switched on only around the registration itself. If
@@ -557,7 +560,7 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     ctrSTD.tvwCat.SaveExpansion();
                     ctrSTD.StdDocs.EventRememberStart();
-                    prg.Register_STD_resume(new Base.CountableWrapStringDict(files), true, false, INI.bLog, true, false);
+                    prg.Register_STD(new Base.CountableWrapStringDict(files), true, false, INI.bLog, true, false);
                     ctrSTD.StdDocs.EventRememberEnd();
                     Application.DoEvents();
                 }
@@ -597,6 +600,7 @@ namespace AlleVia.SMAP.DBAdmin
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning,
                     MessageBoxDefaultButton.Button1, (MessageBoxOptions)0x40000);
             }
+            prg?.Dispose();
 
             SetEnableReports(true);
         }
@@ -654,6 +658,7 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     if (dialog.ShowDialog() != DialogResult.OK)
                     {
+                        prg.Dispose();
                         return;
                     }
 
@@ -744,6 +749,7 @@ namespace AlleVia.SMAP.DBAdmin
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning,
                     MessageBoxDefaultButton.Button1, (MessageBoxOptions)0x40000);
             }
+            prg.Dispose();
 
             SetEnableReports(true);
         }
@@ -791,6 +797,7 @@ namespace AlleVia.SMAP.DBAdmin
                 new AlleVia.SMAP.Utilities.Importing.Import(false).SavePaths2DB(StdFolders, true);
                 ctrSTD.StdDocs.EventRememberStart();
                 prg.Register_STD(StdFilesList, true, false, INI.bLog, true, false, (byte)1);
+                prg.Dispose();
                 ctrSTD.StdDocs.EventRememberEnd();
                 Application.DoEvents();
                 ctrSTD.Bind();

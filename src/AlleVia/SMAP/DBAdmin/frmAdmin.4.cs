@@ -285,7 +285,7 @@ namespace AlleVia.SMAP.DBAdmin
 
         private bool UpdateStd(bool generated, bool selectedOnly)
         {
-            frmProgress a = new frmProgress(LocalLRS.GetStr("strUpdating", null, Language.EN));
+            using frmProgress a = new frmProgress(LocalLRS.GetStr("strUpdating", null, Language.EN));
             STATUS mStatus = generated ? STATUS.GENERATED : STATUS.NOT_GENERATED;
 
             ICountable alldocs = null;

@@ -293,10 +293,11 @@ namespace AlleVia.SMAP.DBAdmin
                 FF.StartPosition = FormStartPosition.CenterParent;
                 FF.TopMost = false;
                 FF.ShowDialog(f);
-                if (!dataPrepared)
+                if (!dataPrepared || fAdd?.ShowDialog() != DialogResult.OK)
+                {
+                    fLog.Dispose();
                     return;
-                if (fAdd?.ShowDialog() != DialogResult.OK)
-                    return;
+                }
 
                 options = new RegisterStandardOptions();
                 options.Files = fAdd.Files.ToArray();
@@ -305,7 +306,8 @@ namespace AlleVia.SMAP.DBAdmin
                 // Logging happens only when it is enabled globally and the user also asked for it
                 // in the dialog.
                 options.Log = INI.bLog && fAdd.Log;
-                options.MultiPart = false;
+                // The library files are multi-part files: their parts are registered (as the dialog counts them).
+                options.MultiPart = true;
             }
 
             SetEnableReports(false);
@@ -369,6 +371,7 @@ namespace AlleVia.SMAP.DBAdmin
             {
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
+            fLog.Dispose();
 
             SetEnableReports(true);
             #endregion
