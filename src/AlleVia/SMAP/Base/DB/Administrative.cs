@@ -21,7 +21,7 @@ namespace AlleVia.SMAP.Base.DB
 			// Oracle only; no Oracle server here
 			public static string SID => "";
 			public static string OracleDefTableSpace => "";
-			/// <summary>Whether registering reads the SolidEdge application info of the files.</summary>
+			/// <summary>Whether registering reads the CAD application info of the files.</summary>
 			public static bool ReadSEApps { get; set; }
 
 			public static bool IsServerLocal
