@@ -239,12 +239,12 @@ namespace AlleVia.SMAP.DBAdmin
                         {
                             int idStPr = 0;
                             PROP_CLASS classStPr = PROP_CLASS.type_of_none;
-                            // Each property is looked up again by its GUID. The numeric id is
-                            // stored as a string, and ids already in the list are not added twice.
+                            // Each property is looked up again by its GUID. The GUID is stored
+                            // (PropList holds GUIDs), and GUIDs already in the list are not added twice.
                             DBProp.GetIDSMtypByGUID(p.Item3, ref idStPr, ref classStPr);
-                            if (!INI.PropList.Contains(Convert.ToString(idStPr)))
+                            if (!INI.PropList.Contains(p.Item3))
                             {
-                                INI.PropList.Add(Convert.ToString(idStPr));
+                                INI.PropList.Add(p.Item3);
                             }
                         }
                         UpdatePropertiesCache();

@@ -180,7 +180,7 @@ namespace AlleVia.SMAP.Document
 		readonly Dictionary<int, I_Category> cats = new Dictionary<int, I_Category>();
 		readonly List<I_Category> order = new List<I_Category>();
 
-		/// <summary>Raised when the categories were (re)loaded.</summary>
+		/// <summary>Raised when the categories were (re)loaded or removed.</summary>
 		public event EventHandler DataChanged;
 
 		/// <summary>DB_Load also counts the documents of each category.</summary>
@@ -191,6 +191,7 @@ namespace AlleVia.SMAP.Document
 
 		public void DB_Load()
 		{
+			if (!listening) { DBCat.CategoriesDeleted += Removed; listening = true; }
 			cats.Clear(); order.Clear();
 			string sql = LoadDocCounts
 				? "SELECT c.*, (SELECT COUNT(*) FROM documents d WHERE d.id_cat=c.id_cat) AS DocCount FROM categories c ORDER BY c.branch, c.version"
@@ -201,6 +202,16 @@ namespace AlleVia.SMAP.Document
 				c.Fill(r);
 				Add(c);
 			}
+			DataChanged?.Invoke(this, EventArgs.Empty);
+		}
+
+		bool listening;
+
+		/// <summary>Drops the categories removed from the catalogue (DBCat.CategoriesDeleted).</summary>
+		void Removed(int[] ids)
+		{
+			foreach (int id in ids)
+				if (cats.TryGetValue(id, out var c)) { cats.Remove(id); order.Remove(c); }
 			DataChanged?.Invoke(this, EventArgs.Empty);
 		}
 

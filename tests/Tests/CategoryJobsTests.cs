@@ -1,0 +1,188 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using AlleVia.Common.Streams;
+using AlleVia.SMAP.Base;
+using AlleVia.SMAP.Base.Cad;
+using AlleVia.SMAP.Base.DB;
+using AlleVia.SMAP.DBAdmin;
+using AlleVia.SMAP.Document;
+using AlleVia.SMAP.Utilities.Importing;
+using Xunit;
+
+namespace Tests
+{
+	/// <summary>The category commands and settings dialogs of the main window, behind the licence check.</summary>
+	[Collection("Catalogue database")]
+	public class CategoryJobsTests
+	{
+		/// <summary>What Main does after the licence check.</summary>
+		static frmAdmin Open()
+		{
+			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
+			INI.Read();
+			var f = new frmAdmin();
+			f.Show();
+			Application.DoEvents();
+			return f;
+		}
+
+		/// <summary>A multi-part file "Branch/Name" with n variants, registered so that each variant is a part still to generate.</summary>
+		static string[] RegisterTable(TestCatalogue cat, string part, int n)
+		{
+			string file = Path.Combine(cat.Std, part + ".prt"), branch = Path.GetFileName(Path.GetDirectoryName(file));
+			var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = branch, GUID = "g-" + branch, Version = 1 };
+			s.Properties.Add(new SMAPProp { GUID = "p-len", Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.FreeForm });
+			for (int i = 1; i <= n; i++) s.Variants.Add(new Dictionary<string, string> { ["p-len"] = (10 * i).ToString() });
+			CadServer.CADMan.GeneratePart(file, s, null, "Steel");
+			new Import().Import_STD(new CountableWrapStringDict(new[] { file }), false, false, "Adding", true, 1);
+			return Enumerable.Range(1, n).Select(i => Path.Combine(Path.GetDirectoryName(file), Path.GetFileNameWithoutExtension(file) + "_" + i + ".prt")).ToArray();
+		}
+
+		static CatNode Node(frmAdmin f, string path) => (CatNode)f.ctrSTD.tvwCat.NodesHT[path.ToUpper()];
+
+		/// <summary>Makes and registers part files "Branch/Name" with the category branch given (sub-branches by '/') and version.</summary>
+		static void Register(TestCatalogue cat, string branch, int version, params string[] names)
+		{
+			var files = names.Select(n => Path.Combine(cat.Std, branch, "v" + version, n + ".prt")).ToArray();
+			foreach (string p in files) CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = branch, GUID = "g-" + branch, Version = version }, null, "Steel");
+			new Import().Import_STD(new CountableWrapStringDict(files), false, false, "Adding", false, 1);
+		}
+
+		static void Select(frmAdmin f, string path) { f.ctrSTD.tvwCat.SelectedNode = Node(f, path); Application.DoEvents(); }
+
+		static object Field(object o, string name) => o.GetType().GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(o);
+
+		/// <summary>Answers message boxes with the given button.</summary>
+		static Action<Form> Answer(DialogResult r) => f => Dialogs.Close(f, r);
+
+		[Fact]
+		public void DeleteCategoryRemovesItAndItsSubCategoriesOnly()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_del");
+			Register(cat, "Fasteners/Screws", 1, "M8");
+			Register(cat, "Fasteners/Nuts", 1, "M8");
+			Register(cat, "FastenersX", 1, "A");
+			using (var f = Open())
+			using (var d = new Dialogs(Answer(DialogResult.Yes)))
+			{
+				Select(f, "Fasteners");
+				f.btnCategoryDelete.RaiseClick();
+				Assert.Equal(new[] { "FastenersX" }, BaseDB.Select("SELECT branch FROM categories").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+				Assert.Equal(1L, BaseDB.Scalar("SELECT COUNT(*) FROM documents"));
+				Assert.Equal(new[] { "FastenersX" }, f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Select(n => n.Text));
+				f.Close();
+			}
+		}
+
+		[Fact]
+		public void CategoryPriorityIsSetOnTheCategoriesBelowTheSelectedNode()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_prio");
+			Register(cat, "Fasteners/Screws", 1, "M8");
+			Register(cat, "Fasteners/Nuts", 1, "M8");
+			Register(cat, "Pins", 1, "A");
+			using (var f = Open())
+			{
+				Select(f, "Fasteners");
+				f.btnCategorySetPriority.SubItems[2].RaiseClick();
+				Assert.Equal(new[] { "Fasteners\\Nuts 3", "Fasteners\\Screws 3", "Pins 0" },
+					BaseDB.Select("SELECT branch, priority FROM categories ORDER BY branch").Rows.Cast<System.Data.DataRow>().Select(r => r[0] + " " + r[1]));
+				f.Close();
+			}
+		}
+
+		[Fact]
+		public void CustomPropertiesAddedToABranchHoldForItsCategoriesAndAreSelected()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_props");
+			Register(cat, "Fasteners/Screws", 1, "M8");
+			Register(cat, "Fasteners/Nuts", 1, "M8");
+			Register(cat, "Pins", 1, "A");
+			using (var f = Open())
+			using (var d = new Dialogs(w =>
+			{
+				if (w is frmAddCustomProps p)
+				{
+					p.txtName.Text = "Supplier";
+					p.txtValue.Text = "ACME";
+					p.btnAdd.PerformClick();
+					p.btnOK.PerformClick();
+				}
+				else if (!(w is SMAP6.DBAdmin.frmPropsProgress)) Dialogs.Close(w, DialogResult.OK);
+			}))
+			{
+				Select(f, "Fasteners");
+				f.btnCategoryAddCutomProp.RaiseClick();
+				Assert.Equal(new[] { "Fasteners\\Nuts ACME", "Fasteners\\Screws ACME" },
+					BaseDB.Select("SELECT c.branch, v.value FROM catpropvalues v JOIN categories c ON c.id_cat=v.id_cat JOIN properties p ON p.id_prop=v.id_prop WHERE p.name='Supplier' ORDER BY c.branch").Rows.Cast<System.Data.DataRow>().Select(r => r[0] + " " + r[1]));
+				Assert.Contains((string)BaseDB.Scalar("SELECT id_guid FROM properties WHERE name='Supplier'"), INI.PropList.Cast<string>());
+				f.Close();
+			}
+		}
+
+		[Fact]
+		public void RenamingAVersionNodeStoresItsNewName()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_ren");
+			Register(cat, "Screws", 1, "M8");
+			Register(cat, "Screws", 2, "M8");
+			using (var f = Open())
+			{
+				var tree = f.ctrSTD.tvwCat;
+				var v2 = tree.Nodes[0].Nodes.Cast<CatNode>().Single(n => n.nPartVersion == 2);
+				tree.SelectedNode = v2;
+				Application.DoEvents();
+				f.btnRenameVersion.RaiseClick();
+				Application.DoEvents();
+				var box = tree.Controls.OfType<TextBox>().Single(t => t.Visible);
+				box.Text = "Screws new";
+				v2.EndEdit(false);
+				Application.DoEvents();
+				Assert.Equal("Screws new", BaseDB.Scalar("SELECT specification FROM categories WHERE version=2"));
+				Assert.Equal("Screws new (2)", v2.Text);
+				f.Close();
+			}
+		}
+
+		[Fact]
+		public void ExpandAndCollapseActOnTheWholeBranch()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_exp");
+			Register(cat, "Fasteners/Screws/Hex", 1, "M8");
+			Register(cat, "Fasteners/Nuts", 1, "M8");
+			using (var f = Open())
+			{
+				var top = Node(f, "Fasteners");
+				Select(f, "Fasteners");
+				top.Collapse(false);
+				((DevComponents.DotNetBar.BaseItem)Field(f, "mitCatExpand")).RaiseClick();
+				Assert.True(top.IsExpanded && Node(f, "Fasteners\\Screws").IsExpanded);
+				((DevComponents.DotNetBar.BaseItem)Field(f, "mitCatCollapse")).RaiseClick();
+				Assert.False(top.IsExpanded || Node(f, "Fasteners\\Screws").IsExpanded);
+				f.Close();
+			}
+		}
+
+		[Fact]
+		public void GenerateCategoryWritesItsPartFilesAndMarksThemGenerated()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_gen");
+			var screws = RegisterTable(cat, "Screws/Table", 2);
+			var nuts = RegisterTable(cat, "Nuts/Table", 1);
+			using (var f = Open())
+			{
+				f.ctrSTD.tvwCat.SelectedNode = Node(f, "Screws");
+				f.btnCategoryGenerate.RaiseClick();
+				Assert.All(screws, p => Assert.True(File.Exists(p)));
+				Assert.False(File.Exists(nuts[0]));
+				Assert.Equal(2L, BaseDB.Scalar("SELECT COUNT(*) FROM documents WHERE status=@p0", (int)STATUS.GENERATED));
+				f.btnCategoryGenerateAll.RaiseClick();
+				Assert.True(File.Exists(nuts[0]));
+				f.Close();
+			}
+		}
+	}
+}
