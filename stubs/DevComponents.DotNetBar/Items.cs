@@ -232,8 +232,10 @@ namespace DevComponents.DotNetBar
 	public class CheckBoxItem : BaseItem
 	{
 		readonly CheckBox box = new CheckBox { AutoSize = true, BackColor = Color.Transparent };
-		public CheckBoxItem() { box.CheckedChanged += (s, e) => CheckedChanged?.Invoke(this, new CheckBoxChangeEventArgs()); }
-		public bool Checked { get => box.Checked; set => box.Checked = value; }
+		bool setting;
+		// CheckedChanged tells the user's changes; setting Checked in code raises none (callers call their handler themselves)
+		public CheckBoxItem() { box.CheckedChanged += (s, e) => { if (!setting) CheckedChanged?.Invoke(this, new CheckBoxChangeEventArgs()); }; }
+		public bool Checked { get => box.Checked; set { setting = true; box.Checked = value; setting = false; } }
 		public Size CheckSignSize { get; set; }
 		public event CheckBoxChangeEventHandler CheckedChanged;
 		protected override ToolStripItem CreateView(bool inMenu) => new ToolStripControlHost(box);

@@ -4,9 +4,11 @@ using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using AlleVia.Common.Streams;
+using AlleVia.Common.UserInterfaces.Controls;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.Cad;
 using AlleVia.SMAP.Base.DB;
+using AlleVia.SMAP.Controls;
 using AlleVia.SMAP.DBAdmin;
 using AlleVia.SMAP.Document;
 using AlleVia.SMAP.Utilities.Importing;
@@ -183,6 +185,123 @@ namespace Tests
 				Assert.True(File.Exists(nuts[0]));
 				f.Close();
 			}
+		}
+
+		[Fact]
+		public void LogSettingsTurnOnTheLogThatRegistrationWrites()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_log");
+			string log = Path.Combine(cat.Dir, "admin_log.txt");
+			var files = cat.MakeParts("Bolts/M8x20", "Bolts/M8x30");
+			using (var f = Open())
+			using (var d = new Dialogs(w =>
+			{
+				if (w is frmLog l)
+				{
+					l.chbEnable.Checked = true;
+					l.CtrBrowsePath1.txtPath.Text = log;
+					Assert.True(l.btnOk.Enabled);
+					l.btnOk.PerformClick();
+				}
+				else Dialogs.Close(w, DialogResult.Yes);
+			}))
+			{
+				f.btnLogFile.RaiseClick();
+				Assert.True(INI.bLog);
+				Assert.Equal(log, INI.sLogPath);
+				var drop = new DragEventArgs(new DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.All, DragDropEffects.None);
+				var call = (Action<string, DragEventArgs>)((m, e) => typeof(Control).GetMethod(m, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(f, new object[] { e }));
+				call("OnDragEnter", drop);
+				call("OnDragDrop", drop);
+				f.Close();
+			}
+			INI.bLog = false;
+			string text = File.ReadAllText(log);
+			Assert.All(files, p => Assert.Contains(p, text));
+		}
+
+		static T Item<T>(frmAdmin f, string name) => (T)Field(f, name);
+
+		static void Call(object o, string method, params object[] args) =>
+			o.GetType().GetMethod(method, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(o, args);
+
+		[Fact]
+		public void ReadCadInfoCheckBoxShowsOnlyUnderSolidEdgeAndKeepsItsChoice()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_se");
+			cat.Register("Bolts/M8x20");
+			using (var f = Open())
+			{
+				var box = Item<CheckBoxItemC>(f, "chkReadSEInfo");
+				Assert.False(box.Visible);   // the CAD stand-in is no SolidEdge
+				Assert.False(f._bReadSEInfo);
+				box.Visible = true;          // as under SolidEdge
+				Call(f, "setCheckboxReadSEInfo");
+				Assert.True(box.Enabled);
+				var tick = (CheckBox)typeof(DevComponents.DotNetBar.CheckBoxItem).GetField("box", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(box);
+				bool fromCad = box.Checked;
+				tick.Checked = !fromCad;   // the user's choice
+				Assert.Equal(!fromCad, Administrative.DBInfo.ReadSEApps);
+				Call(f, "setCheckboxReadSEInfo");
+				Assert.Equal(new[] { !fromCad, !fromCad }, new[] { box.Checked, Administrative.DBInfo.ReadSEApps });
+				f.Close();
+			}
+		}
+
+		[Fact]
+		public void CategoryViewOptionsShowVersionsBelowTheirBranchOrAsCategoriesOfTheirOwn()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_view");
+			Register(cat, "Screws", 1, "M8");
+			Register(cat, "Screws", 2, "M8");
+			Register(cat, "Nuts", 1, "M8");
+			Func<frmAdmin, string[]> top = f => f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Select(n => n.Text + "/" + n.Nodes.Count).ToArray();
+			using (var f = Open())
+			{
+				Assert.Equal(new[] { "Nuts/0", "Screws/2" }, top(f));
+				var options = Item<CatViewerSettingsItem>(f, "catViewerSettings");
+				options.SubItems[1].RaiseClick();   // original categories
+				Assert.Equal(new[] { "Nuts/0", "Screws (1)/0", "Screws (2)/0" }, top(f));
+				options.SubItems[3].RaiseClick();   // merge branches
+				Assert.Equal(new[] { "Nuts/0", "Screws/0" }, top(f));
+				Assert.Equal(2, Node(f, "Screws").Ids.Length);
+				f.Close();
+			}
+			using (var f = Open())
+			{
+				Assert.Equal(new[] { "Nuts/0", "Screws/0" }, top(f));
+				f.Close();
+			}
+		}
+
+		[Fact]
+		public void AppearanceHelpSwitchHelpAndAboutDoTheirWork()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_help");
+			string calls = Path.Combine(cat.Dir, "help.txt"), viewer = Path.Combine(cat.Dir, "viewer.sh");
+			Directory.CreateDirectory(cat.Dir);
+			File.WriteAllText(viewer, "#!/bin/sh\necho \"$@\" >> " + calls + "\n");
+			System.Diagnostics.Process.Start("chmod", "+x " + viewer).WaitForExit();
+			Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer);
+			frmAdmin.LIC = new AlleVia.SMAP.Base.Licensing.LicenseClient(true);
+			var about = new List<string>();
+			using (var f = Open())
+			using (var d = new Dialogs(w => { about.Add(string.Join("|", w.Controls.Cast<Control>().SelectMany(c => c.Controls.Cast<Control>()).Select(c => c.Text))); Dialogs.Close(w, DialogResult.OK); }))
+			{
+				var look = Item<StyleOptionButton>(f, "btnAppearance");
+				look.SubItems[1].RaiseClick();
+				Assert.Equal(look.SubItems[1].Tag.ToString(), BaseSettings.SettingsManagerRoaming.Get("Appearance", "Style", null));
+				Call(f, "OnKeyDown", new KeyEventArgs(Keys.F1));
+				Item<HelpButtonC>(f, "btnHelpSwitch").RaiseClick();
+				Assert.Equal("False", BaseSettings.SettingsManagerRoaming.Get("Help", "ShowHelp", null));
+				Call(f, "OnKeyDown", new KeyEventArgs(Keys.F1));
+				Item<ToolStripMenuItemC>(f, "btnAbout").RaiseClick();
+				f.Close();
+			}
+			Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", null);
+			System.Threading.Thread.Sleep(500);
+			Assert.Equal(new[] { Path.Combine(Settings.HelpFolder, "DBAdmin") + "::/Database_Administrator_Overview.htm" }, File.ReadAllLines(calls));
+			Assert.StartsWith(Branding.AppName, Assert.Single(about));
 		}
 	}
 }

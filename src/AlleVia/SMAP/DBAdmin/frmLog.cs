@@ -60,7 +60,8 @@ namespace AlleVia.SMAP.DBAdmin
                     this.grpFile.Enabled = false;
                 }
 
-                this.CtrBrowsePath1.sfdFile.Filter = LocalLRS.GetStr("strHLogFiles");
+                // Without a text LRS gives the bare key, which is no valid filter: the dialog then has none.
+                try { this.CtrBrowsePath1.sfdFile.Filter = LocalLRS.GetStr("strHLogFiles"); } catch (ArgumentException) { }
                 this.CtrBrowsePath1.sfdFile.DefaultExt = "html";
                 // The dialog's own prompts are off because OnClosing asks about overwriting and
                 // tests creation itself.
@@ -374,7 +375,7 @@ namespace AlleVia.SMAP.DBAdmin
         /// <summary>
         /// Validate that we have a reasonable path. We want either:
         /// - UNC path: \\abc...
-        /// - Local absolute path: x:\...
+        /// - Local absolute path: x:\... (or /... where '/' separates folders)
         /// </summary>
         private bool IsValidPath(string strPath)
         {
@@ -388,7 +389,8 @@ namespace AlleVia.SMAP.DBAdmin
 
             // For example, "C:\logs\a.html" passes with the colon at 1 and the first backslash at
             // 2, "\\srv\share" passes by prefix, and "C:logs" fails.
-            return strPath.StartsWith(@"\\") | (Char.IsLetter(strPath[0]) & (iFwdSlash == 2) & (iColon == 1));
+            return strPath.StartsWith(@"\\") | (Char.IsLetter(strPath[0]) & (iFwdSlash == 2) & (iColon == 1))
+                | (System.IO.Path.DirectorySeparatorChar == '/' & strPath[0] == '/');
         }
 
         public System.Windows.Forms.HelpProvider HelpProvider {

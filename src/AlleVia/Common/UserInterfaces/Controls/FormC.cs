@@ -68,6 +68,13 @@ namespace AlleVia.Common.UserInterfaces.Controls
 
 		internal void ShowF1Help(bool on) => helpProvider1.SetShowHelp(this, on);
 
+		// While F1 help is off (HelpButtonC), F1 opens nothing, neither through an item with the F1 shortcut.
+		protected override void OnKeyDown(KeyEventArgs e)
+		{
+			if (e.KeyData == Keys.F1 && !helpProvider1.GetShowHelp(this)) e.Handled = true;
+			else base.OnKeyDown(e);
+		}
+
 		// Progress and system windows come and go; the others reopen where the user left them.
 		bool Remembers => settings != null && FormType != eFormType.Progress && FormType != eFormType.System;
 
