@@ -1,0 +1,111 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports AlleVia.Common.Streams
+Imports AlleVia.SMAP.Base
+Imports AlleVia.SMAP.Base.Cad
+Imports AlleVia.SMAP.Base.DB
+Imports AlleVia.SMAP.Base.DB.Executive
+Imports AlleVia.SMAP.DBAdmin
+Imports AlleVia.SMAP.Utilities.Importing
+Imports C1.Win.C1FlexGrid
+Imports Xunit
+
+''' <summary>
+''' The VB settings dialogs (frmProps, frmPrior) run from the main window behind the licence check, on a
+''' fresh catalogue whose category Bolts has two parts with the properties Length and Thread.
+''' </summary>
+Public Class SettingsDialogsTests
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "dbadmintests", Path.GetRandomFileName())
+
+    Public Sub New()
+        Settings.DBName = "dbadmin_catjobs_vb"
+        DbSettingsFromCmdInfo.dbSettingsFromCmd = False
+        Using c As New MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None")
+            c.Open()
+            Call New MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS dbadmin_catjobs_vb", c).ExecuteNonQuery()
+        End Using
+        BaseDB.CreateCatalogue(Settings.DBName)
+        Settings.StandardFolder = Path.Combine(dir, "Standard")
+        Settings.StandardFoldersAll = {Settings.StandardFolder}
+        Settings.WorkingFolder = Path.Combine(dir, "Working")
+        Settings.SMAPFolder = dir
+        Settings.SettingsFolder = Path.Combine(dir, "Settings")
+        Dim files As New List(Of String)
+        For Each mm In {"20", "30"}
+            Dim s As New SMAPStream With {.Branch = "Bolts", .GUID = "g-Bolts", .Version = 1}
+            s.Properties.Add(New SMAPProp With {.GUID = "p-len", .Name = "Length", .Class = PROP_CLASS.INPUT, .Format = VAL_FORMAT.FreeForm})
+            s.Properties.Add(New SMAPProp With {.GUID = "p-thr", .Name = "Thread", .Class = PROP_CLASS.INPUT, .Format = VAL_FORMAT.FreeForm})
+            s.Variants.Add(New Dictionary(Of String, String) From {{"p-len", mm}, {"p-thr", "M8"}})
+            files.Add(Path.Combine(Settings.StandardFolder, "Bolts", "M8x" & mm & ".prt"))
+            CadServer.CADMan.GeneratePart(files.Last(), s, Nothing, "Steel")
+        Next
+        Call New Import().Import_STD(New CountableWrapStringDict(files.ToArray()), False, False, "Adding", False, 1)
+    End Sub
+
+    ''' <summary>What Main does after the licence check.</summary>
+    Private Shared Function OpenMain() As frmAdmin
+        frmAdmin.Mode = frmAdmin.SMAP_MODE.RT
+        INI.Read()
+        Dim f As New frmAdmin()
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Clicks the item and lets answer fill in and close the modal dialog it opens.</summary>
+    Private Shared Sub Run(f As Form, item As DevComponents.DotNetBar.BaseItem, answer As Action(Of Form))
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(w) w IsNot f AndAlso w.Visible AndAlso w.Modal)
+                                   If d Is Nothing Then Return
+                                   t.Stop()
+                                   answer(d)
+                               End Sub
+            t.Start()
+            item.RaiseClick()
+        End Using
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(f As Form, name As String) As T
+        Return CType(f.Controls.Find(name, True)(0), T)
+    End Function
+
+    <Fact>
+    Public Sub TickedPropertiesBecomeTheGridColumnsAndFullPathShowsThePathColumn()
+        Using f = OpenMain()
+            f.cmbShowItems.SelectedIndex = 2 ' selected properties
+            Run(f, f.btnSelectedProperties, Sub(d)
+                                                Dim g = Find(Of C1FlexGrid)(d, "flexProp")
+                                                For r = g.Rows.Fixed To g.Rows.Count - 1
+                                                    If CStr(g(r, "Name")) = "Length" Then g(r, "selected") = True
+                                                Next
+                                                Find(Of CheckBox)(d, "chbUsePath").Checked = True
+                                                Find(Of Button)(d, "btnOk").PerformClick()
+                                            End Sub)
+            Dim grid = f.ctrSTD.flexSTD
+            Dim shown = grid.Cols.Cast(Of Column)().Where(Function(c) c.Visible).ToArray()
+            Assert.Equal({"DOC_filepath", "Length"}, shown.Select(Function(c) If(c.Caption = "Length", c.Caption, c.Name)))
+            Assert.Equal({Path.Combine(Settings.StandardFolder, "Bolts", "M8x20.prt"), "20"}, shown.Select(Function(c) grid(grid.Rows.Fixed, c.Index)))
+            Assert.True(INI.bShowFullPath)
+            Assert.Equal({"p-len"}, INI.PropList.Cast(Of String)())
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PriorityNamesAndTheirUseAreSavedToTheCatalogueAndSettings()
+        Dim lang As String = CInt(Core.DbLanguage).ToString()
+        Using f = OpenMain()
+            Run(f, f.btnPriorities, Sub(d)
+                                        Dim g = Find(Of C1FlexGrid)(d, "C1FlexGrid1")
+                                        g(3, lang) = "High"
+                                        Find(Of CheckBox)(d, "chbUsePrior").Checked = True
+                                        Find(Of Button)(d, "btnOK").PerformClick()
+                                    End Sub)
+            f.Close()
+        End Using
+        Assert.Equal("High", BaseDB.Scalar("SELECT name FROM priority WHERE id=3 AND lang=@p0", lang))
+        Assert.Equal("High", AlleVia.SMAP.Document.PriorityDisp.Report(False).Data.Rows(3)("HZ"))
+        Assert.True(Settings.UsePriority)
+    End Sub
+End Class
