@@ -57,8 +57,10 @@ namespace Tests
 
 		static object Field(object o, string name) => o.GetType().GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(o);
 
-		/// <summary>Answers message boxes with the given button.</summary>
-		static Action<Form> Answer(DialogResult r) => f => Dialogs.Close(f, r);
+		static T Item<T>(frmAdmin f, string name) => (T)Field(f, name);
+
+		static void Call(object o, string method, params object[] args) =>
+			o.GetType().GetMethod(method, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(o, args);
 
 		[Fact]
 		public void DeleteCategoryRemovesItAndItsSubCategoriesOnly()
@@ -68,7 +70,7 @@ namespace Tests
 			Register(cat, "Fasteners/Nuts", 1, "M8");
 			Register(cat, "FastenersX", 1, "A");
 			using (var f = Open())
-			using (var d = new Dialogs(Answer(DialogResult.Yes)))
+			using (var d = new Dialogs(w => Dialogs.Close(w, DialogResult.Yes)))
 			{
 				Select(f, "Fasteners");
 				f.btnCategoryDelete.RaiseClick();
@@ -160,9 +162,9 @@ namespace Tests
 				var top = Node(f, "Fasteners");
 				Select(f, "Fasteners");
 				top.Collapse(false);
-				((DevComponents.DotNetBar.BaseItem)Field(f, "mitCatExpand")).RaiseClick();
+				Item<DevComponents.DotNetBar.BaseItem>(f, "mitCatExpand").RaiseClick();
 				Assert.True(top.IsExpanded && Node(f, "Fasteners\\Screws").IsExpanded);
-				((DevComponents.DotNetBar.BaseItem)Field(f, "mitCatCollapse")).RaiseClick();
+				Item<DevComponents.DotNetBar.BaseItem>(f, "mitCatCollapse").RaiseClick();
 				Assert.False(top.IsExpanded || Node(f, "Fasteners\\Screws").IsExpanded);
 				f.Close();
 			}
@@ -219,11 +221,6 @@ namespace Tests
 			string text = File.ReadAllText(log);
 			Assert.All(files, p => Assert.Contains(p, text));
 		}
-
-		static T Item<T>(frmAdmin f, string name) => (T)Field(f, name);
-
-		static void Call(object o, string method, params object[] args) =>
-			o.GetType().GetMethod(method, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(o, args);
 
 		[Fact]
 		public void ReadCadInfoCheckBoxShowsOnlyUnderSolidEdgeAndKeepsItsChoice()
@@ -302,6 +299,39 @@ namespace Tests
 			System.Threading.Thread.Sleep(500);
 			Assert.Equal(new[] { Path.Combine(Settings.HelpFolder, "DBAdmin") + "::/Database_Administrator_Overview.htm" }, File.ReadAllLines(calls));
 			Assert.StartsWith(Branding.AppName, Assert.Single(about));
+		}
+
+		[Fact]
+		public void NeedlessOrRefusedCommandsChangeNothing()
+		{
+			using var cat = new TestCatalogue("dbadmin_catjobs_no");
+			Register(cat, "Screws", 1, "M8");   // a registered file counts as generated
+			string file = Path.Combine(cat.Std, "Screws", "v1", "M8.prt");
+			var written = File.GetLastWriteTimeUtc(file);
+			bool logOn = INI.bLog;
+			using (var f = Open())
+			using (var d = new Dialogs(w =>
+			{
+				if (w is frmLog l)
+				{
+					l.chbEnable.Checked = true;
+					l.CtrBrowsePath1.txtPath.Text = "log.txt";
+					Assert.False(l.btnOk.Enabled);   // no rooted path
+					Dialogs.Close(l, DialogResult.Cancel);
+				}
+				else Dialogs.Close(w, DialogResult.No);
+			}))
+			{
+				Select(f, "Screws");
+				f.btnCategoryGenerateAll.RaiseClick();   // says all are generated
+				f.btnCategoryDelete.RaiseClick();        // answered No
+				f.btnLogFile.RaiseClick();
+				Assert.Equal(new[] { "MessageBoxForm", "MessageBoxForm", "frmLog" }, d.Seen.Select(s => s.Split(':')[0]));
+				f.Close();
+			}
+			Assert.Equal(written, File.GetLastWriteTimeUtc(file));
+			Assert.Equal(1L, BaseDB.Scalar("SELECT COUNT(*) FROM categories"));
+			Assert.Equal(logOn, INI.bLog);
 		}
 	}
 }
