@@ -10,6 +10,9 @@ Imports AlleVia.SMAP.Utilities.Importing
 Imports C1.Win.C1FlexGrid
 Imports Xunit
 
+' The tests share the static settings (catalogue name, folders): one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The VB settings dialogs (frmProps, frmPrior) run from the main window behind the licence check, on a
 ''' fresh catalogue whose category Bolts has two parts with the properties Length and Thread.
