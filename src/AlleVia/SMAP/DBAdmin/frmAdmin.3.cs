@@ -556,8 +556,6 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     ctrSTD.Bind();
                 }
-                // Disposing ends the DB event remembering its constructor began.
-                prg.Dispose();
                 Base.DB.Administrative.setGroupImport(false);
 
                 // The document property values are rebuilt after a bulk import by deleting them
