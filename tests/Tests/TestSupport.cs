@@ -25,8 +25,8 @@ namespace Tests
 
 		public TestCatalogue(string dbName)
 		{
-			Settings.DBName = dbName;
-			DbSettingsFromCmdInfo.dbSettingsFromCmd = false;
+			// switched to as the program switches catalogues (the caches of the last one are dropped)
+			Administrative.DBInfo.SetNewDBInfo(Settings.DBServer, dbName, Settings.DBType, Settings.DBServerUser, Settings.DBServerPwd);
 			using (var c = new MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None"))
 			{
 				c.Open();
@@ -96,6 +96,10 @@ namespace Tests
 
 		/// <summary>Closes the form with the given result.</summary>
 		public static void Close(Form f, DialogResult r) { f.DialogResult = r; f.Close(); }
+
+		/// <summary>The text of a message box (Mono's MessageBoxForm keeps it in msgbox_text); else the form's caption.</summary>
+		public static string Message(Form f) =>
+			f.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic)?.GetValue(f) as string ?? f.Text;
 
 		public void Dispose() => timer.Dispose();
 	}

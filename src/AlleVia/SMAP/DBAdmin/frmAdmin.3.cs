@@ -79,6 +79,14 @@ namespace AlleVia.SMAP.DBAdmin
             LIC_PR = false;
 
             string LPSW = "";
+            args = ReadArgs(args, ref LPSW);
+            if (args != null && Utilities.AppStarter.StartCheck(LIC, true, true, "DB Admin"))
+                Run(args, LPSW);
+        }
+
+        /// <summary>Main's switch parsing; returns the arguments left for silent mode, or null after /changepath (exit).</summary>
+        internal static string[] ReadArgs(string[] args, ref string LPSW)
+        {
             if (args.Length > 0)
             {
                 // Every "/NOSPLASH" is removed first, in any letter case, so it never shifts the
@@ -120,7 +128,7 @@ namespace AlleVia.SMAP.DBAdmin
                         };
                         LocalLRS.SetLanguages();
                         Utilities.ConfigPathChange.DBPathChange(pcp);
-                        return;
+                        return null;
                     }
                     else
                     {
@@ -162,11 +170,12 @@ namespace AlleVia.SMAP.DBAdmin
                 }
             }
 
-            if (!Utilities.AppStarter.StartCheck(LIC, true, true, "DB Admin"))
-            {
-                return;
-            }
+            return args;
+        }
 
+        /// <summary>What Main does after the licence check and StartCheck.</summary>
+        internal static void Run(string[] args, string LPSW)
+        {
             INI.Read();
             // BinarySearch needs an array in ascending order, so this relies on GetAvailProdSort
             // returning its products sorted. A result of zero or more means the product was found.
@@ -194,7 +203,7 @@ namespace AlleVia.SMAP.DBAdmin
                 else
                 {
                     AlleVia.SMAP.Controls.frmPassword frm = new AlleVia.SMAP.Controls.frmPassword();
-                    frm.Icon = new frmProgress("").Icon;
+                    using (var p = new frmProgress("")) frm.Icon = p.Icon;
                     frm.Password = AlleVia.SMAP.Base.Settings.PasswordDB;
                     frm.ShowDialog();
 
@@ -224,7 +233,7 @@ namespace AlleVia.SMAP.DBAdmin
                         frm = null;
                         MsgBox.Create().Show(LocalLRS.GetStr("wizInvalidPassword"), MessageBoxIcon.Exclamation, Branding.AppName);
                         frm = new AlleVia.SMAP.Controls.frmPassword();
-                        frm.Icon = new frmProgress("").Icon;
+                        using (var p = new frmProgress("")) frm.Icon = p.Icon;
                         frm.Password = AlleVia.SMAP.Base.Settings.PasswordDB;
                         frm.ShowDialog();
                     }
@@ -382,7 +391,8 @@ namespace AlleVia.SMAP.DBAdmin
                     prg.bSupress = bSupress;
 
                     // Result 1 registers the chosen folder directly. Results 4 to 7 first create a
-                    // single part of the matching PART_TYPE in the part editor. That part is
+                    // single part of the matching PART_TYPE in the part editor (frmAdd1: 5 piping,
+                    // 6 fastener system, 7 frame profile). That part is
                     // registered only when AddByPE succeeds and the dialog state is STD.
                     // Any other result value registers nothing.
                     switch (dialog.Result)
@@ -428,7 +438,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.STRUCT_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.PIPE_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -446,7 +456,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.PIPE_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.BUNCH_OF_PARTS_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -464,7 +474,7 @@ namespace AlleVia.SMAP.DBAdmin
                             Count = dialog.Count;
                             try
                             {
-                                if (AddByPE(ref path, PART_TYPE.BUNCH_OF_PARTS_N, Count))
+                                if (AddByPE(ref path, PART_TYPE.STRUCT_N, Count))
                                     if (dialog.State == frmAdd1.ImportMode.STD)
                                     {
                                         prg.Register_STD(path, true, dialog.chbLinksSTD1.Checked, INI.bLog, false);
@@ -477,6 +487,7 @@ namespace AlleVia.SMAP.DBAdmin
                             }
                             break;
                     }
+                    prg.Dispose();
 
                     // SErrors collects error events for the whole operation. It is shown only when
                     // something failed, and is always deregistered afterwards so it stops
@@ -522,6 +533,7 @@ namespace AlleVia.SMAP.DBAdmin
 
         private void AddMore(System.Collections.Specialized.StringDictionary files)
         {
+            frmProgress prg = null;
             SetEnableReports(false);
             try
             {
@@ -537,7 +549,7 @@ namespace AlleVia.SMAP.DBAdmin
                 }
                 Cursor = Cursors.WaitCursor;
 
-                frmProgress prg = new frmProgress(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dbaRegisterStdParts", "Registering..."]);
+                prg = new frmProgress(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dbaRegisterStdParts", "Registering..."]);
                 prg.bSupress = bSupress;
 
                 // Group import mode is switched on only around the registration itself. If
@@ -548,7 +560,7 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     ctrSTD.tvwCat.SaveExpansion();
                     ctrSTD.StdDocs.EventRememberStart();
-                    prg.Register_STD_resume(new Base.CountableWrapStringDict(files), true, false, INI.bLog, true, false);
+                    prg.Register_STD(new Base.CountableWrapStringDict(files), true, false, INI.bLog, true, false);
                     ctrSTD.StdDocs.EventRememberEnd();
                     Application.DoEvents();
                 }
@@ -588,6 +600,7 @@ namespace AlleVia.SMAP.DBAdmin
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning,
                     MessageBoxDefaultButton.Button1, (MessageBoxOptions)0x40000);
             }
+            prg?.Dispose();
 
             SetEnableReports(true);
         }
@@ -645,6 +658,7 @@ namespace AlleVia.SMAP.DBAdmin
                 {
                     if (dialog.ShowDialog() != DialogResult.OK)
                     {
+                        prg.Dispose();
                         return;
                     }
 
@@ -735,6 +749,7 @@ namespace AlleVia.SMAP.DBAdmin
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning,
                     MessageBoxDefaultButton.Button1, (MessageBoxOptions)0x40000);
             }
+            prg.Dispose();
 
             SetEnableReports(true);
         }
@@ -782,6 +797,7 @@ namespace AlleVia.SMAP.DBAdmin
                 new AlleVia.SMAP.Utilities.Importing.Import(false).SavePaths2DB(StdFolders, true);
                 ctrSTD.StdDocs.EventRememberStart();
                 prg.Register_STD(StdFilesList, true, false, INI.bLog, true, false, (byte)1);
+                prg.Dispose();
                 ctrSTD.StdDocs.EventRememberEnd();
                 Application.DoEvents();
                 ctrSTD.Bind();

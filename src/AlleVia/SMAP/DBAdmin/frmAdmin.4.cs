@@ -126,6 +126,8 @@ namespace AlleVia.SMAP.DBAdmin
                 // one while parts are added.
                 ctrSTD.StdDocs.EventRememberStart();
                 p.Register_STD(files, true, false, INI.bLog, true, false, 1);
+                // Disposing ends the DB event remembering the progress form began.
+                p.Dispose();
 
                 ctrSTD.StdDocs.EventRememberEnd();
                 Application.DoEvents();
@@ -283,7 +285,7 @@ namespace AlleVia.SMAP.DBAdmin
 
         private bool UpdateStd(bool generated, bool selectedOnly)
         {
-            frmProgress a = new frmProgress(LocalLRS.GetStr("strUpdating", null, Language.EN));
+            using frmProgress a = new frmProgress(LocalLRS.GetStr("strUpdating", null, Language.EN));
             STATUS mStatus = generated ? STATUS.GENERATED : STATUS.NOT_GENERATED;
 
             ICountable alldocs = null;
@@ -662,23 +664,22 @@ namespace AlleVia.SMAP.DBAdmin
             // itself is removed only when all those files are gone.
             string[] xmls = FileServer.GetFiles(sPath, "*PrevUpList.xml");
             string sFile = null;
-            // ok is never set back to true, so after one file fails to delete, no later list is
-            // removed either.
             bool ok = true;
             foreach (string s in xmls)
             {
+                ok = true;
                 try
                 {
                     ds.ReadXml(s);
                 }
                 catch (Exception)
                 {
-                    // An unreadable list ends all processing, not just this file. An empty dataset
-                    // also returns early.
-                    break;
+                    // An unreadable or empty list is left as it is; the next list is processed.
+                    ds.Reset();
+                    continue;
                 }
                 if (ds.Tables.Count == 0)
-                    return;
+                    continue;
                 for (int i = 0; i <= ds.Tables["PrevUpList"].Rows.Count - 1; i++)
                 {
                     sFile = Convert.ToString(ds.Tables["PrevUpList"].Rows[i][0]);

@@ -35,24 +35,24 @@ namespace AlleVia.SMAP.DBAdmin
             var path = Utils.GetPreview2Path();
             if (string.IsNullOrEmpty(path))
                 return;
-            // If a list file cannot be read as XML, processing stops there and the remaining list
-            // files are left as they are.
+            // A list file that cannot be read as XML, or is empty, is left as it is.
             var files = FileServer.GetFiles(path, "*PrevUpList.xml");
             string previewName = null;
             bool allDelected = true;
             foreach (var file in files)
             {
+                allDelected = true;
                 try
                 {
                     ds.ReadXml(file);
                 }
                 catch (Exception)
                 {
-                    break;
+                    ds.Reset();
+                    continue;
                 }
-                // An empty DataSet ends the whole method, not just the current file.
                 if (ds.Tables.Count == 0)
-                    return;
+                    continue;
                 // Column 0 of each row holds a file name relative to the preview folder.
                 for (int i = 0; i <= ds.Tables["PrevUpList"].Rows.Count - 1; i++)
                 {
@@ -95,6 +95,8 @@ namespace AlleVia.SMAP.DBAdmin
 
             ctrSTD.PropertyStorage1.Store(null);
             Utils.ReleaseSingleInstance();
+            // Raises Closed and runs the base form's close logic.
+            base.OnClosed(e);
         }
 
         private void ctrSTD_TotalCategoriesChanged()
@@ -291,10 +293,11 @@ namespace AlleVia.SMAP.DBAdmin
                 FF.StartPosition = FormStartPosition.CenterParent;
                 FF.TopMost = false;
                 FF.ShowDialog(f);
-                if (!dataPrepared)
+                if (!dataPrepared || fAdd?.ShowDialog() != DialogResult.OK)
+                {
+                    fLog.Dispose();
                     return;
-                if (fAdd?.ShowDialog() != DialogResult.OK)
-                    return;
+                }
 
                 options = new RegisterStandardOptions();
                 options.Files = fAdd.Files.ToArray();
@@ -303,7 +306,8 @@ namespace AlleVia.SMAP.DBAdmin
                 // Logging happens only when it is enabled globally and the user also asked for it
                 // in the dialog.
                 options.Log = INI.bLog && fAdd.Log;
-                options.MultiPart = false;
+                // The library files are multi-part files: their parts are registered (as the dialog counts them).
+                options.MultiPart = true;
             }
 
             SetEnableReports(false);
@@ -367,6 +371,7 @@ namespace AlleVia.SMAP.DBAdmin
             {
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
+            fLog.Dispose();
 
             SetEnableReports(true);
             #endregion
@@ -438,7 +443,7 @@ namespace AlleVia.SMAP.DBAdmin
             {
                 for (int i = 0; i <= ctrSTD.flexSTD.Cols.Count - 1; i++)
                 {
-                    if (i < ColumnsWidths.Length - 1)
+                    if (i < ColumnsWidths.Length)
                     {
                         ctrSTD.flexSTD.Cols[i].Width = ColumnsWidths[i];
                     }
