@@ -9,8 +9,14 @@ RUNNER=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools
 export MONO_IOMAP=all
 OUT=$(mktemp -d)
 set +e
+RC=0
 for dll in tests/*/bin/Release/net48/*Tests.dll; do
-  xvfb-run -a mono "$RUNNER" "$dll" -noshadow -xml "$OUT/$(basename "$dll").xml"
+  X="$OUT/$(basename "$dll").xml"
+  for try in 1 2; do   # a second run only when mono died before writing any result
+    xvfb-run -a mono "$RUNNER" "$dll" -noshadow -xml "$X" && break
+    [ -f "$X" ] && { RC=1; break; }
+  done
+  [ -f "$X" ] || { echo "no results from $dll"; RC=1; }
 done
 python3 - "$OUT" <<'PY'
 import glob, sys, xml.etree.ElementTree as ET
@@ -21,3 +27,4 @@ for x in glob.glob(sys.argv[1] + '/*.xml'):
 print(f'{p} passed, {f} failed')
 sys.exit(1 if f or not p else 0)
 PY
+[ $? -eq 0 ] && [ $RC -eq 0 ]
