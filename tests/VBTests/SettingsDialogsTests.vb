@@ -105,6 +105,7 @@ Public Class SettingsDialogsTests
                                         Find(Of CheckBox)(d, "chbUsePrior").Checked = True
                                         Find(Of Button)(d, "btnOK").PerformClick()
                                     End Sub)
+            Assert.Equal("High", f.btnSetPartPriority.SubItems(2).Text)
             f.Close()
         End Using
         Assert.Equal("High", BaseDB.Scalar("SELECT name FROM priority WHERE id=3 AND lang=@p0", lang))

@@ -440,6 +440,11 @@ namespace AlleVia.SMAP.DBAdmin
             if (newForm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
             {
                 newForm.UpdateToDB();
+                foreach (var b in new[] { btnCategorySetPriority, btnSetPartPriority, mitSetCatPriority, mitSetPartPriority })
+                {
+                    b.SubItems.Clear();
+                    createMenuPriority(b);
+                }
                 System.Windows.Forms.Application.DoEvents();
                 Cursor = Cursors.WaitCursor;
                 ctrSTD.RefreshData();

@@ -519,7 +519,8 @@ namespace AlleVia.SMAP.DBAdmin
             {
                 for (int i = 1; i <= 9; i++)
                 {
-                    var button = new ButtonItemC("priority" + i.ToString(), LocalLRS.GetStr("strPriority", "Priority") + " " + i.ToString());
+                    // The name saved in the priorities table (frmPrior) when there is one.
+                    var button = new ButtonItemC("priority" + i.ToString(), PriorityDisp.PriorityStr(i) ?? LocalLRS.GetStr("strPriority", "Priority") + " " + i.ToString());
                     button.Tag = i;
                     langRes1.SetLRSable(button, LRSOption.All);
                     // Unsubscribing first keeps the handler attached only once per button.

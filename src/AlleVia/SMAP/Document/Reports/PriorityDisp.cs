@@ -21,6 +21,15 @@ namespace AlleVia.SMAP.Document
 			names = BaseDB.Select("SELECT id, lang, name FROM priority");
 		}
 
+		/// <summary>The name of the priority in the catalogue's language, or null when none is stored.</summary>
+		public static string PriorityStr(int id)
+		{
+			if (names == null) Reload();
+			string hz = ((int)Core.DbLanguage).ToString();
+			return names.Rows.Cast<DataRow>().Where(n => Convert.ToInt32(n["id"]) == id && n["lang"] as string == hz)
+				.Select(n => n["name"] as string).FirstOrDefault(n => !string.IsNullOrEmpty(n));
+		}
+
 		/// <summary>
 		/// A table of the priorities: id, HZ (the name in the catalogue's language) and a column per
 		/// supported language named after its number; allLanguages=false keeps only the catalogue's language.
