@@ -773,7 +773,9 @@ namespace AlleVia.SMAP.DBAdmin
 				setHeight();
 				// Each time the form becomes visible, the selected job runs on a thread-pool task.
 				// Every control update from the job therefore goes through BeginInvoke or Invoke.
-				Task.Run(() => doMain());
+				// Mono raises this while it still makes the window, before InvokeRequired holds on
+				// other threads: the task starts from the message loop, once the form is made.
+				BeginInvoke(new Action(() => Task.Run(() => doMain())));
 			}
 		}
 
