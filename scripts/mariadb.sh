@@ -10,7 +10,8 @@ if [ ! -d "$DIR/mysql" ]; then
   mkdir -p "$DIR"
   mariadb-install-db --user=root --datadir="$DIR" >/dev/null
 fi
-if [ ! -S "$SOCK" ]; then
+if ! mariadb-admin --socket="$SOCK" -uroot ping >/dev/null 2>&1; then
+  rm -f "$SOCK" "$DIR/mysqld.pid"   # left by a server that was killed
   nohup mariadbd --user=root --datadir="$DIR" --bind-address=127.0.0.1 --port=3306 --socket="$SOCK" \
     --pid-file="$DIR/mysqld.pid" --log-error="$DIR/error.log" >/dev/null 2>&1 &
 fi
