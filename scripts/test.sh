@@ -11,6 +11,7 @@ OUT=$(mktemp -d)
 set +e
 RC=0
 for dll in tests/*/bin/Release/net48/*Tests.dll; do
+  [[ $dll == */$(basename "$dll" .dll)/bin/* ]] || continue   # a test project's own assembly, not one it references
   X="$OUT/$(basename "$dll").xml"
   for try in 1 2; do   # a second run only when mono died before writing any result
     xvfb-run -a mono "$RUNNER" "$dll" -noshadow -xml "$X" && break

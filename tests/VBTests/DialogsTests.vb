@@ -3,30 +3,19 @@ Imports System.Data
 Imports System.Windows.Forms
 Imports AlleVia.SMAP.Base
 Imports AlleVia.SMAP.Base.DB
-Imports AlleVia.SMAP.Base.DB.Executive
 Imports AlleVia.SMAP.Document
 Imports C1.Win.C1FlexGrid
 Imports SMAP6.DBAdmin
+Imports Tests
 Imports Xunit
 
-''' <summary>A fresh catalogue "dbadmin_vbtests" for the tests of the VB dialogs.</summary>
-Public Class VBTestCatalogue
-    Public Sub New()
-        Settings.DBName = "dbadmin_vbtests"
-        DbSettingsFromCmdInfo.dbSettingsFromCmd = False
-        Using c As New MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None")
-            c.Open()
-            Call New MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS dbadmin_vbtests", c).ExecuteNonQuery()
-        End Using
-        BaseDB.CreateCatalogue(Settings.DBName)
-    End Sub
-End Class
-
 Public Class DialogsTests
-    Implements IClassFixture(Of VBTestCatalogue)
+    Implements IDisposable
 
-    Public Sub New(db As VBTestCatalogue)
-        Settings.DBName = "dbadmin_vbtests"
+    Private ReadOnly db As New TestCatalogue("dbadmin_vbtests")
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        db.Dispose()
     End Sub
 
     Private Shared Function Grid(f As Form, name As String) As C1FlexGrid

@@ -4,10 +4,10 @@ Imports AlleVia.Common.Streams
 Imports AlleVia.SMAP.Base
 Imports AlleVia.SMAP.Base.Cad
 Imports AlleVia.SMAP.Base.DB
-Imports AlleVia.SMAP.Base.DB.Executive
 Imports AlleVia.SMAP.DBAdmin
 Imports AlleVia.SMAP.Utilities.Importing
 Imports C1.Win.C1FlexGrid
+Imports Tests
 Imports Xunit
 
 ' The tests share the static settings (catalogue name, folders): one at a time.
@@ -18,21 +18,11 @@ Imports Xunit
 ''' fresh catalogue whose category Bolts has two parts with the properties Length and Thread.
 ''' </summary>
 Public Class SettingsDialogsTests
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "dbadmintests", Path.GetRandomFileName())
+    Implements IDisposable
+
+    Private ReadOnly db As New TestCatalogue("dbadmin_catjobs_vb")
 
     Public Sub New()
-        Settings.DBName = "dbadmin_catjobs_vb"
-        DbSettingsFromCmdInfo.dbSettingsFromCmd = False
-        Using c As New MySql.Data.MySqlClient.MySqlConnection("Server=127.0.0.1;Port=3306;User ID=dbadmin;Password=dbadmin;SslMode=None")
-            c.Open()
-            Call New MySql.Data.MySqlClient.MySqlCommand("DROP DATABASE IF EXISTS dbadmin_catjobs_vb", c).ExecuteNonQuery()
-        End Using
-        BaseDB.CreateCatalogue(Settings.DBName)
-        Settings.StandardFolder = Path.Combine(dir, "Standard")
-        Settings.StandardFoldersAll = {Settings.StandardFolder}
-        Settings.WorkingFolder = Path.Combine(dir, "Working")
-        Settings.SMAPFolder = dir
-        Settings.SettingsFolder = Path.Combine(dir, "Settings")
         Dim files As New List(Of String)
         For Each mm In {"20", "30"}
             Dim s As New SMAPStream With {.Branch = "Bolts", .GUID = "g-Bolts", .Version = 1}
@@ -45,6 +35,10 @@ Public Class SettingsDialogsTests
         Call New Import().Import_STD(New CountableWrapStringDict(files.ToArray()), False, False, "Adding", False, 1)
     End Sub
 
+    Public Sub Dispose() Implements IDisposable.Dispose
+        db.Dispose()
+    End Sub
+
     ''' <summary>What Main does after the licence check.</summary>
     Private Shared Function OpenMain() As frmAdmin
         frmAdmin.Mode = frmAdmin.SMAP_MODE.RT
@@ -55,16 +49,9 @@ Public Class SettingsDialogsTests
         Return f
     End Function
 
-    ''' <summary>Clicks the item and lets answer fill in and close the modal dialog it opens.</summary>
-    Private Shared Sub Run(f As Form, item As DevComponents.DotNetBar.BaseItem, answer As Action(Of Form))
-        Using t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(w) w IsNot f AndAlso w.Visible AndAlso w.Modal)
-                                   If d Is Nothing Then Return
-                                   t.Stop()
-                                   answer(d)
-                               End Sub
-            t.Start()
+    ''' <summary>Clicks the item and lets answer fill in and close the dialog it opens.</summary>
+    Private Shared Sub Run(item As DevComponents.DotNetBar.BaseItem, answer As Action(Of Form))
+        Using New Dialogs(answer)
             item.RaiseClick()
         End Using
     End Sub
@@ -77,7 +64,7 @@ Public Class SettingsDialogsTests
     Public Sub TickedPropertiesBecomeTheGridColumnsAndFullPathShowsThePathColumn()
         Using f = OpenMain()
             f.cmbShowItems.SelectedIndex = 2 ' selected properties
-            Run(f, f.btnSelectedProperties, Sub(d)
+            Run(f.btnSelectedProperties, Sub(d)
                                                 Dim g = Find(Of C1FlexGrid)(d, "flexProp")
                                                 For r = g.Rows.Fixed To g.Rows.Count - 1
                                                     If CStr(g(r, "Name")) = "Length" Then g(r, "selected") = True
@@ -99,7 +86,7 @@ Public Class SettingsDialogsTests
     Public Sub PriorityNamesAndTheirUseAreSavedToTheCatalogueAndSettings()
         Dim lang As String = CInt(Core.DbLanguage).ToString()
         Using f = OpenMain()
-            Run(f, f.btnPriorities, Sub(d)
+            Run(f.btnPriorities, Sub(d)
                                         Dim g = Find(Of C1FlexGrid)(d, "C1FlexGrid1")
                                         g(3, lang) = "High"
                                         Find(Of CheckBox)(d, "chbUsePrior").Checked = True
