@@ -1,6 +1,9 @@
+using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Collections.Specialized;
+using System.Data;
+using System.Linq;
 
 namespace AlleVia.SMAP.Base
 {
@@ -71,5 +74,18 @@ namespace AlleVia.SMAP.Base
 		public override void Add(string guid) { if (guid != null && set.Add(guid)) order.Add(guid); }
 		public override void Clear() { set.Clear(); order.Clear(); }
 		public override IEnumerator<string> GetEnumerator() => order.GetEnumerator();
+	}
+
+	/// <summary>A typed DataTable: its rows are TRow, made by newRow, and it enumerates them as TRow.</summary>
+	public class TypedTable<TRow> : DataTable, IEnumerable<TRow> where TRow : DataRow
+	{
+		readonly Func<DataRowBuilder, TRow> newRow;
+
+		protected TypedTable(Func<DataRowBuilder, TRow> newRow) { this.newRow = newRow; }
+
+		public IEnumerator<TRow> GetEnumerator() => Rows.Cast<TRow>().GetEnumerator();
+		IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
+		protected override Type GetRowType() => typeof(TRow);
+		protected override DataRow NewRowFromBuilder(DataRowBuilder builder) => newRow(builder);
 	}
 }

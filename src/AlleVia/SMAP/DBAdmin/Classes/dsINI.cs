@@ -1,8 +1,5 @@
-using System;
-using System.Collections;
-using System.Collections.Generic;
 using System.Data;
-using System.Linq;
+using AlleVia.SMAP.Base;
 
 namespace AlleVia.SMAP.DBAdmin.Classes
 {
@@ -25,9 +22,9 @@ namespace AlleVia.SMAP.DBAdmin.Classes
 		}
 
 		/// <summary>A folder or file row: checked, path, import mode (ImportMode as int), file or folder. Key: (Path, Type).</summary>
-		public class PathDataTable : DataTable, IEnumerable<PathRow>
+		public class PathDataTable : TypedTable<PathRow>
 		{
-			public PathDataTable()
+			public PathDataTable() : base(b => new PathRow(b))
 			{
 				TableName = "Path";
 				Columns.Add("Selected", typeof(bool));
@@ -49,11 +46,6 @@ namespace AlleVia.SMAP.DBAdmin.Classes
 
 			public PathRow FindByPathType(string path, int type) => (PathRow)Rows.Find(new object[] { path, type });
 			public void RemovePathRow(PathRow row) => Rows.Remove(row);
-			public IEnumerator<PathRow> GetEnumerator() => Rows.Cast<PathRow>().GetEnumerator();
-			IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
-			protected override DataTable CreateInstance() => new PathDataTable();
-			protected override Type GetRowType() => typeof(PathRow);
-			protected override DataRow NewRowFromBuilder(DataRowBuilder builder) => new PathRow(builder);
 		}
 
 		public class PathRow : DataRow
@@ -67,9 +59,9 @@ namespace AlleVia.SMAP.DBAdmin.Classes
 		}
 
 		/// <summary>Name/value pairs; Name is the key.</summary>
-		public class SettingDataTable : DataTable, IEnumerable<SettingRow>
+		public class SettingDataTable : TypedTable<SettingRow>
 		{
-			public SettingDataTable()
+			public SettingDataTable() : base(b => new SettingRow(b))
 			{
 				TableName = "Setting";
 				Columns.Add("Name", typeof(string));
@@ -86,11 +78,6 @@ namespace AlleVia.SMAP.DBAdmin.Classes
 			}
 
 			public SettingRow FindByName(string name) => (SettingRow)Rows.Find(name);
-			public IEnumerator<SettingRow> GetEnumerator() => Rows.Cast<SettingRow>().GetEnumerator();
-			IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
-			protected override DataTable CreateInstance() => new SettingDataTable();
-			protected override Type GetRowType() => typeof(SettingRow);
-			protected override DataRow NewRowFromBuilder(DataRowBuilder builder) => new SettingRow(builder);
 		}
 
 		public class SettingRow : DataRow
@@ -101,9 +88,9 @@ namespace AlleVia.SMAP.DBAdmin.Classes
 		}
 
 		/// <summary>The GUIDs of the properties shown in "Selected properties" mode.</summary>
-		public class SelPropDataTable : DataTable, IEnumerable<SelPropRow>
+		public class SelPropDataTable : TypedTable<SelPropRow>
 		{
-			public SelPropDataTable()
+			public SelPropDataTable() : base(b => new SelPropRow(b))
 			{
 				TableName = "SelProp";
 				Columns.Add("aGUID", typeof(string));
@@ -116,12 +103,6 @@ namespace AlleVia.SMAP.DBAdmin.Classes
 				Rows.Add(r);
 				return r;
 			}
-
-			public IEnumerator<SelPropRow> GetEnumerator() => Rows.Cast<SelPropRow>().GetEnumerator();
-			IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
-			protected override DataTable CreateInstance() => new SelPropDataTable();
-			protected override Type GetRowType() => typeof(SelPropRow);
-			protected override DataRow NewRowFromBuilder(DataRowBuilder builder) => new SelPropRow(builder);
 		}
 
 		public class SelPropRow : DataRow

@@ -1,18 +1,16 @@
 using System;
 using System.ComponentModel;
-using System.Collections;
-using System.Collections.Generic;
-using System.Linq;
 using System.Data;
+using AlleVia.SMAP.Base;
 
 namespace AlleVia.SMAP.Document
 {
 	/// <summary>Typed table of the category report: one row per category.</summary>
 	public class repTable : DataSet
 	{
-		public class CatDataTable : DataTable, IEnumerable<CatRow>
+		public class CatDataTable : TypedTable<CatRow>
 		{
-			public CatDataTable()
+			public CatDataTable() : base(b => new CatRow(b))
 			{
 				TableName = "Cat";
 				Columns.Add("id_cat", typeof(int));
@@ -35,12 +33,6 @@ namespace AlleVia.SMAP.Document
 				Rows.Add(r);
 				return r;
 			}
-
-			public IEnumerator<CatRow> GetEnumerator() => Rows.Cast<CatRow>().GetEnumerator();
-			IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
-			protected override DataTable CreateInstance() => new CatDataTable();
-			protected override Type GetRowType() => typeof(CatRow);
-			protected override DataRow NewRowFromBuilder(DataRowBuilder builder) => new CatRow(builder);
 		}
 
 		public class CatRow : DataRow

@@ -1,17 +1,16 @@
-using System;
 using System.Collections;
-using System.Collections.Generic;
 using System.Data;
 using System.Linq;
+using AlleVia.SMAP.Base;
 
 namespace AlleVia.SMAP.Document
 {
 	/// <summary>Typed table of the property report: id_prop, id_guid, Name, smap_type, Selected.</summary>
 	public class dsPropRep : DataSet
 	{
-		public class PropDataTable : DataTable, IEnumerable<PropRow>
+		public class PropDataTable : TypedTable<PropRow>
 		{
-			public PropDataTable()
+			public PropDataTable() : base(b => new PropRow(b))
 			{
 				TableName = "Prop";
 				Columns.Add("id_prop", typeof(int));
@@ -23,12 +22,6 @@ namespace AlleVia.SMAP.Document
 			}
 
 			public PropRow FindByid_prop(int id_prop) => (PropRow)Rows.Find(id_prop);
-
-			public IEnumerator<PropRow> GetEnumerator() => Rows.Cast<PropRow>().GetEnumerator();
-			IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
-			protected override DataTable CreateInstance() => new PropDataTable();
-			protected override Type GetRowType() => typeof(PropRow);
-			protected override DataRow NewRowFromBuilder(DataRowBuilder builder) => new PropRow(builder);
 		}
 
 		public class PropRow : DataRow

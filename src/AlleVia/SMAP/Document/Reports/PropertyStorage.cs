@@ -1,7 +1,5 @@
 using System;
 using System.ComponentModel;
-using System.Collections;
-using System.Collections.Generic;
 using System.Data;
 using System.IO;
 using System.Linq;
@@ -16,9 +14,9 @@ namespace AlleVia.SMAP.Document
 
 		public PropDataTable Prop => (PropDataTable)Tables["Prop"];
 
-		public class PropDataTable : DataTable, IEnumerable<PropRow>
+		public class PropDataTable : TypedTable<PropRow>
 		{
-			public PropDataTable()
+			public PropDataTable() : base(b => new PropRow(b))
 			{
 				TableName = "Prop";
 				Columns.Add("ID_Prop", typeof(int));
@@ -28,12 +26,6 @@ namespace AlleVia.SMAP.Document
 			}
 
 			public PropRow FindByID_Prop(int id) => (PropRow)Rows.Find(id);
-
-			public IEnumerator<PropRow> GetEnumerator() => Rows.Cast<PropRow>().GetEnumerator();
-			IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
-			protected override DataTable CreateInstance() => new PropDataTable();
-			protected override Type GetRowType() => typeof(PropRow);
-			protected override DataRow NewRowFromBuilder(DataRowBuilder builder) => new PropRow(builder);
 		}
 
 		public class PropRow : DataRow
