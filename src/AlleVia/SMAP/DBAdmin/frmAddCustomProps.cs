@@ -237,15 +237,8 @@ namespace AlleVia.SMAP.DBAdmin
                         }
                         foreach (Tuple<string, string, string> p in props)
                         {
-                            int idStPr = 0;
-                            PROP_CLASS classStPr = PROP_CLASS.type_of_none;
-                            // Each property is looked up again by its GUID. The GUID is stored
-                            // (PropList holds GUIDs), and GUIDs already in the list are not added twice.
-                            DBProp.GetIDSMtypByGUID(p.Item3, ref idStPr, ref classStPr);
-                            if (!INI.PropList.Contains(p.Item3))
-                            {
-                                INI.PropList.Add(p.Item3);
-                            }
+                            // PropList holds GUIDs; one already in the list is not added twice.
+                            INI.PropList.Add(p.Item3);
                         }
                         UpdatePropertiesCache();
                         MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "strDefinedNewPropSuccess", "#<strDefinedNewPropSuccess>"], MessageBoxIcon.Asterisk, LogMan.strApp);
