@@ -330,17 +330,15 @@ namespace AlleVia.SMAP.DBAdmin
 
         /// <summary>
         /// The worker polls this handler to ask whether to stop; the answer is whatever the Abort button
-        /// or a "No" reply has set. Only the UI thread pumps messages here: Mono crashes when a worker does.
+        /// or a "No" reply has set.
         /// </summary>
         private void OnAbortRequest(ref bool Abort)
         {
-            if (!InvokeRequired) System.Windows.Forms.Application.DoEvents();
             Abort = m_abort;
         }
 
         private void OnError(string file, string mess)
         {
-            if (!InvokeRequired) System.Windows.Forms.Application.DoEvents();
             // The key is the file and the message joined by a tab. The same error reported twice
             // for the same file is listed only once.
             string s = file + "\t" + mess;

@@ -44,8 +44,6 @@ namespace AlleVia.SMAP.DBAdmin.Generating
 			SubCountChange?.Invoke(0);
 			MainCountChange?.Invoke(iCats.Count);
 
-			// Only a thread that runs a message loop pumps it (this runs on frmProgress's worker).
-			if (System.Windows.Forms.Application.MessageLoop) System.Windows.Forms.Application.DoEvents();
 			// search all categories
 			foreach (int key in iCats)
 			{
