@@ -45,7 +45,7 @@ namespace AlleVia.SMAP.BulkPartAdder
 			var def = new PartDef { FilePath = Settings.StandardFolder };
 			using (var f = new frmPartEditor(def, Singleton<LRS>.Instance[NS, "lblFolder", "Folder"], true, PartDef.FolderOf))
 				if (f.ShowDialog(owner) != DialogResult.OK) return BulkAddResult.Cancel;
-			return Create(def, def.Branch.Substring(def.Branch.LastIndexOf('\\') + 1), owner);
+			return Create(def, Core.GetLastCat(def.Branch), owner);
 		}
 
 		/// <summary>

@@ -70,7 +70,7 @@ namespace AlleVia.SMAP.PartEditor
 				si.Read(file);
 				var s = si.stream;
 				d.Branch = d.OriginalBranch = s.Branch.Replace('/', '\\');
-				d.Specification = d.Branch.Substring(d.Branch.LastIndexOf('\\') + 1);
+				d.Specification = Core.GetLastCat(d.Branch);
 				d.Guid = s.GUID;
 				d.Version = s.Version;
 				d.StreamType = s.nStreamType;
