@@ -132,8 +132,7 @@ namespace AlleVia.SMAP.BulkPartAdder
 			}
 			catch (Exception e)
 			{
-				Log.Add(LogEvent.LV_ERRORS, source, e.Message);
-				MessageBox.Show(owner, source + "\n" + e.Message, Branding.AppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				PartEditorApp.Fail(owner, source, e);
 				return BulkAddResult.Failed;
 			}
 		}

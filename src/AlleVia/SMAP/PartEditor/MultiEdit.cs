@@ -161,8 +161,7 @@ namespace AlleVia.SMAP.PartEditor
 				}
 				catch (Exception ex)
 				{
-					Log.Add(LogEvent.LV_ERRORS, file, ex.Message);
-					MessageBox.Show(DialogParent, file + "\n" + ex.Message, Branding.AppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+					PartEditorApp.Fail(DialogParent, file, ex);
 				}
 			}
 			ProgressChanged?.Invoke(this, new ProgressEventArgs(new ProgressState { Text = "", Current = Steps }, new ProgressState { Text = "", Current = i }));

@@ -96,7 +96,7 @@ namespace AlleVia.SMAP.PartEditor
 			}
 			catch (Exception e)
 			{
-				Fail(file, e);
+				Fail(owner, file, e);
 				return EDIT_RESULT.eFailed;
 			}
 		}
@@ -144,7 +144,7 @@ namespace AlleVia.SMAP.PartEditor
 			}
 			catch (Exception e)
 			{
-				Fail(source, e);
+				Fail(owner, source, e);
 				return false;
 			}
 		}
@@ -158,7 +158,8 @@ namespace AlleVia.SMAP.PartEditor
 			return FileServer.GetFileNameWithoutExtension(file);
 		}
 
-		void Fail(string file, Exception e)
+		/// <summary>Logs the failure with the file as an error and shows it in a message box.</summary>
+		internal static void Fail(IWin32Window owner, string file, Exception e)
 		{
 			Log.Add(LogEvent.LV_ERRORS, file, e.Message);
 			MessageBox.Show(owner, file + "\n" + e.Message, Branding.AppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
