@@ -362,14 +362,6 @@ namespace C1.Win.C1FlexGrid
 			return r < 0 ? null : Rows[r];
 		}
 
-		/// <summary>Clears row styles and cell images, and the cells of an unbound grid.</summary>
-		public void Clear(ClearFlags flags)
-		{
-			foreach (RowState s in states.Values) { s.Style = null; s.Images = null; }
-			if (own != null) foreach (DataRow dr in own.Rows) dr.ItemArray = new object[own.Columns.Count];
-			Invalidate();
-		}
-
 		public void Sort(SortFlags flags, int col)
 		{
 			EndEdit(true);

@@ -17,7 +17,6 @@ namespace C1.Win.C1FlexGrid
 	public enum SelectionModeEnum { Default, Row, RowRange, ListBox }
 	public enum BorderStyleEnum { Flat, None, Single }
 	[Flags] public enum SortFlags { Ascending = 1, Descending = 2 }
-	[Flags] public enum ClearFlags { All = 7 }
 
 	public struct CellRange
 	{
