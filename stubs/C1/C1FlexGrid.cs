@@ -91,8 +91,6 @@ namespace C1.Win.C1FlexGrid
 							case "Width": cols[i].Width = int.Parse(val); break;
 							case "Name": cols[i].Name = val; break;
 							case "Caption": cols[i].Caption = val; break;
-							case "Visible": cols[i].Visible = bool.Parse(val); break;
-							case "AllowEditing": cols[i].AllowEditing = bool.Parse(val); break;
 						}
 				}
 			}
