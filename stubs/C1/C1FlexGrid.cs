@@ -158,13 +158,12 @@ namespace C1.Win.C1FlexGrid
 			get
 			{
 				if (r < fixedRows) return r == fixedRows - 1 ? cols[c].Caption : null;
-				object v = view[r - fixedRows].Row[cols[c].dc];
-				return v == DBNull.Value ? null : v;
+				return Value(DataRowAt(r), cols[c]);
 			}
 			set
 			{
 				if (r < fixedRows) { if (r == fixedRows - 1) cols[c].Caption = Convert.ToString(value); return; }
-				view[r - fixedRows].Row[cols[c].dc] = value ?? DBNull.Value;
+				DataRowAt(r)[cols[c].dc] = value ?? DBNull.Value;
 			}
 		}
 
@@ -285,6 +284,12 @@ namespace C1.Win.C1FlexGrid
 
 		internal DataRow DataRowAt(int r) => view[r - fixedRows].Row;
 
+		static object Value(DataRow dr, Column c)
+		{
+			object v = dr[c.dc];
+			return v == DBNull.Value ? null : v;
+		}
+
 		internal RowState State(int r, bool create)
 		{
 			RowState s;
@@ -305,11 +310,8 @@ namespace C1.Win.C1FlexGrid
 			return row >= fixedRows && r >= Math.Min(row, rowSel) && r <= Math.Max(row, rowSel);
 		}
 
-		bool IsCellSelected(int r, int c)
-		{
-			if (!IsRowSelected(r)) return false;
-			return SelectionMode != SelectionModeEnum.Default || (c >= Math.Min(col, colSel) && c <= Math.Max(col, colSel));
-		}
+		/// <summary>Whether a selected row's cell in column c is selected (the row modes select every column).</summary>
+		bool IsColSelected(int c) => SelectionMode != SelectionModeEnum.Default || (c >= Math.Min(col, colSel) && c <= Math.Max(col, colSel));
 
 		int IndexOf(DataRow dr)
 		{
@@ -454,10 +456,10 @@ namespace C1.Win.C1FlexGrid
 			}
 		}
 
-		/// <summary>Visible columns with their x and display width; ExtendLastCol widens the last one to the edge.</summary>
-		List<(Column c, int x, int w)> ColumnLayout()
+		/// <summary>Visible columns with their index, x and display width; ExtendLastCol widens the last one to the edge.</summary>
+		List<(Column c, int i, int x, int w)> ColumnLayout()
 		{
-			var list = new List<(Column, int, int)>();
+			var list = new List<(Column, int, int, int)>();
 			int x = area.Left - leftPx, last = cols.FindLastIndex(c => c.Visible);
 			for (int i = 0; i <= last; i++)
 			{
@@ -465,7 +467,7 @@ namespace C1.Win.C1FlexGrid
 				if (!c.Visible) continue;
 				int w = c.Width;
 				if (i == last && ExtendLastCol) w = Math.Max(w, area.Right - x);
-				list.Add((c, x, w));
+				list.Add((c, i, x, w));
 				x += w;
 			}
 			return list;
@@ -482,8 +484,8 @@ namespace C1.Win.C1FlexGrid
 		{
 			UpdateLayout();
 			int y = RowY(r);
-			foreach (var (cc, x, w) in ColumnLayout())
-				if (cc.Index == c && y != int.MinValue) return Rectangle.Intersect(new Rectangle(x, y, w, rowHeight), area);
+			foreach (var (_, i, x, w) in ColumnLayout())
+				if (i == c && y != int.MinValue) return Rectangle.Intersect(new Rectangle(x, y, w, rowHeight), area);
 			return Rectangle.Empty;
 		}
 
@@ -504,7 +506,7 @@ namespace C1.Win.C1FlexGrid
 			else ControlPaint.DrawBorder(g, outer, SystemColors.ControlDark, ButtonBorderStyle.Solid);
 		}
 
-		void DrawRow(Graphics g, int r, int pos, List<(Column c, int x, int w)> layout)
+		void DrawRow(Graphics g, int r, int pos, List<(Column c, int i, int x, int w)> layout)
 		{
 			int y = RowY(r);
 			bool fixedRow = r < fixedRows;
@@ -516,12 +518,14 @@ namespace C1.Win.C1FlexGrid
 			if (rs != null && !rs.ForeColor.IsEmpty) fore0 = rs.ForeColor;
 			Font font = rs?.Font ?? bs.Font ?? Font;
 			CellBorder bd = rs != null && rs.Border.set ? rs.Border : bs.Border;
-			foreach (var (c, x, w) in layout)
+			bool selRow = !fixedRow && HighLight != HighLightEnum.Never && IsRowSelected(r);
+			DataRow dr = fixedRow ? null : DataRowAt(r);
+			foreach (var (c, i, x, w) in layout)
 			{
 				var rc = new Rectangle(x, y, w, rowHeight);
 				if (rc.Right < area.Left || rc.Left > area.Right) continue;
 				Color back = back0, fore = fore0;
-				if (!fixedRow && HighLight != HighLightEnum.Never && IsCellSelected(r, c.Index))
+				if (selRow && IsColSelected(i))
 				{
 					back = Styles["Highlight"].BackColor;
 					fore = Styles["Highlight"].ForeColor;
@@ -541,7 +545,7 @@ namespace C1.Win.C1FlexGrid
 					g.DrawImage(img, new Rectangle(tr.Left, rc.Top + 1, s, s));
 					tr = Rectangle.FromLTRB(tr.Left + s + 2, tr.Top, tr.Right, tr.Bottom);
 				}
-				object v = fixedRow ? (r == fixedRows - 1 ? c.Caption : null) : this[r, c.Index];
+				object v = fixedRow ? (r == fixedRows - 1 ? c.Caption : null) : Value(dr, c);
 				if (!fixedRow && (v is bool || c.dc.DataType == typeof(bool)))
 				{
 					ControlPaint.DrawCheckBox(g, new Rectangle(rc.Left + (rc.Width - 13) / 2, rc.Top + (rc.Height - 13) / 2, 13, 13),
@@ -627,7 +631,7 @@ namespace C1.Win.C1FlexGrid
 			UpdateLayout();
 			if (!area.Contains(x, y)) return new HitTestInfo(-1, -1);
 			int c = -1, slot = (y - area.Top) / rowHeight, r;
-			foreach (var (cc, cx, w) in ColumnLayout()) if (x >= cx && x < cx + w) c = cc.Index;
+			foreach (var (_, i, cx, w) in ColumnLayout()) if (x >= cx && x < cx + w) c = i;
 			if (slot < fixedRows) r = slot;
 			else
 			{

@@ -161,7 +161,7 @@ namespace C1.Win.C1FlexGrid
 		public int DefaultSize { get => grid.rowHeight; set { grid.rowHeight = value; grid.Changed(false); } }
 		public Row this[int index] => new Row(grid, index);
 		/// <summary>Removes a data row from the grid's data (the bound table's row is deleted).</summary>
-		public void Remove(int index) => grid.view[index - grid.fixedRows].Delete();
+		public void Remove(int index) => grid.DataRowAt(index).Delete();
 		public IEnumerator<Row> GetEnumerator() { for (int i = 0; i < Count; i++) yield return this[i]; }
 		IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
 	}
