@@ -63,8 +63,8 @@ namespace CadSystem
 
         public static PartFile Load(string path)
         {
-            if (!IsPartFile(path)) throw new InvalidDataException("Not a part file: " + path);
-            var lines = File.ReadAllLines(path, Encoding.UTF8);
+            var lines = File.Exists(path) ? File.ReadAllLines(path, Encoding.UTF8) : new string[0];
+            if (lines.Length == 0 || !lines[0].StartsWith(Header + " ")) throw new InvalidDataException("Not a part file: " + path);
             var f = new PartFile { Kind = lines[0].Substring(Header.Length + 1).Trim() };
             string section = "";
             foreach (var line in lines.Skip(1))
