@@ -132,7 +132,6 @@ namespace CadSystem
         static bool useSmap;
 
         public static bool IsRunning { get; private set; }
-        public static bool Visible { get; private set; }
         /// <summary>Path of the open document, or null.</summary>
         public static string ActiveDocumentPath { get; private set; }
         public static PartFile ActiveDocument { get; private set; }
@@ -142,7 +141,6 @@ namespace CadSystem
         public static void Start(bool visible)
         {
             IsRunning = true;
-            Visible = visible;
         }
 
         public static void Quit()
@@ -173,8 +171,6 @@ namespace CadSystem
                 throw new InvalidOperationException("Not an occurrence of the open document: " + occurrence);
             selectSet.Add(occurrence);
         }
-
-        public static void ClearSelection() => selectSet.Clear();
 
         /// <summary>Writes a new part file from the given data.</summary>
         public static void Generate(string path, PartFile data)
