@@ -31,6 +31,13 @@ namespace DevComponents.DotNetBar
 			}
 		}
 
+		/// <summary>Fills the strip with the views of the items, in a row or (vertical) a column.</summary>
+		internal static void Stack(ToolStrip strip, eOrientation orientation, IEnumerable<BaseItem> items)
+		{
+			strip.LayoutStyle = orientation == eOrientation.Vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
+			Fill(strip.Items, items, false);
+		}
+
 		/// <summary>Shows the sub-items of <paramref name="item"/> when the view opens, unless PopupOpen cancels.</summary>
 		internal static void HookDropDown(ToolStripDropDownItem view, PopupItem item)
 		{
@@ -140,11 +147,7 @@ namespace DevComponents.DotNetBar
 			base.OnPaint(e);
 			e.Graphics.DrawLine(SystemPens.ControlDark, Width - 1, 2, Width - 1, Height - 3);
 		}
-		void IItemHost.RebuildItems()
-		{
-			strip.LayoutStyle = LayoutOrientation == eOrientation.Vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
-			ItemViews.Fill(strip.Items, Items, false);
-		}
+		void IItemHost.RebuildItems() => ItemViews.Stack(strip, LayoutOrientation, Items);
 		IEnumerable<BaseItem> IItemHost.HostedItems => Items;
 	}
 

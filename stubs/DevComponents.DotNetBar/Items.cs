@@ -274,7 +274,7 @@ namespace DevComponents.DotNetBar
 	}
 
 	/// <summary>Lays its sub-items out in a row or a column inside a bar.</summary>
-	public class ItemContainer : BaseItem, IItemHost
+	public class ItemContainer : BaseItem
 	{
 		readonly ToolStrip strip = ItemViews.NewStrip();
 		public ItemContainer() { strip.Dock = DockStyle.None; strip.CanOverflow = false; strip.BackColor = Color.Transparent; }
@@ -285,17 +285,15 @@ namespace DevComponents.DotNetBar
 
 		protected override ToolStripItem CreateView(bool inMenu)
 		{
-			((IItemHost)this).RebuildItems();
+			RebuildItems();
 			return new ToolStripControlHost(strip);
 		}
-		internal override void OnSubItemsChanged() => ((IItemHost)this).RebuildItems();
-		void IItemHost.RebuildItems()
+		internal override void OnSubItemsChanged() => RebuildItems();
+		void RebuildItems()
 		{
-			strip.LayoutStyle = LayoutOrientation == eOrientation.Vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
-			ItemViews.Fill(strip.Items, SubItems, false);
+			ItemViews.Stack(strip, LayoutOrientation, SubItems);
 			strip.Size = strip.GetPreferredSize(Size.Empty);
 		}
-		IEnumerable<BaseItem> IItemHost.HostedItems => Enumerable.Empty<BaseItem>();
 	}
 
 	/// <summary>An action shared by several items. Executed gets the invoking item as sender.</summary>
