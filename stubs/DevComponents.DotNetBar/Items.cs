@@ -192,20 +192,14 @@ namespace DevComponents.DotNetBar
 	/// <summary>A ribbon tab; selecting it shows its Panel.</summary>
 	public class RibbonTabItem : ButtonItem
 	{
-		bool tabChecked;
 		public RibbonPanel Panel { get; set; }
 		public new bool Checked
 		{
-			get => tabChecked;
-			set { tabChecked = value; Refresh(); if (value) (Host as RibbonControl)?.SelectTab(this); }
+			get => base.Checked;
+			set { base.Checked = value; if (value) (Host as RibbonControl)?.SelectTab(this); }
 		}
-		internal void SetChecked(bool value) { tabChecked = value; Refresh(); }
+		internal void SetChecked(bool value) => base.Checked = value;
 		protected override void OnClick(EventArgs e) { Checked = true; base.OnClick(e); }
-		protected override void UpdateView(ToolStripItem v)
-		{
-			base.UpdateView(v);
-			if (v is ToolStripButton b) b.Checked = tabChecked;
-		}
 	}
 
 	public class LabelItem : BaseItem
