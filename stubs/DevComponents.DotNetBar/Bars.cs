@@ -51,18 +51,16 @@ namespace DevComponents.DotNetBar
 			e.Cancel = coll.Count == 0;
 		}
 
-		static readonly HashSet<Form> hooked = new HashSet<Form>();
-
-		/// <summary>Once the host is on a form, the form's keys fire the items' shortcuts.</summary>
+		/// <summary>Once the host is on a form, the form's keys fire the items' shortcuts (one handler per form).</summary>
 		internal static void HookShortcuts(Control host)
 		{
 			host.HandleCreated += (s, e) =>
 			{
 				var f = host.FindForm();
-				if (f == null || !hooked.Add(f)) return;
+				if (f == null) return;
 				f.KeyPreview = true;
+				f.KeyDown -= OnKeyDown;
 				f.KeyDown += OnKeyDown;
-				f.Disposed += (s2, e2) => hooked.Remove(f);
 			};
 		}
 		static void OnKeyDown(object sender, KeyEventArgs e)
