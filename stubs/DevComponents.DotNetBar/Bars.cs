@@ -44,9 +44,9 @@ namespace DevComponents.DotNetBar
 			Fill(view.DropDownItems, item.SubItems, true);
 			view.DropDown.Opening += (s, e) => Open(e, view.DropDownItems, item);
 		}
-		internal static void Open(CancelEventArgs e, ToolStripItemCollection coll, PopupItem item)
+		internal static void Open(CancelEventArgs e, ToolStripItemCollection coll, BaseItem item)
 		{
-			if (!item.RaisePopupOpen()) { e.Cancel = true; return; }
+			if (item is PopupItem p && !p.RaisePopupOpen()) { e.Cancel = true; return; }
 			Fill(coll, item.SubItems, true);
 			e.Cancel = coll.Count == 0;
 		}
@@ -275,11 +275,7 @@ namespace DevComponents.DotNetBar
 		{
 			var menu = new ContextMenuStrip();
 			ItemViews.Fill(menu.Items, item.SubItems, true);
-			menu.Opening += (s, e) =>
-			{
-				if (item is PopupItem p) ItemViews.Open(e, menu.Items, p);
-				else { ItemViews.Fill(menu.Items, item.SubItems, true); e.Cancel = menu.Items.Count == 0; }
-			};
+			menu.Opening += (s, e) => ItemViews.Open(e, menu.Items, item);
 			control.ContextMenuStrip = menu;
 		}
 		internal override void RebuildItems() { }
