@@ -148,7 +148,7 @@ namespace DevComponents.DotNetBar
 
 	public class ButtonItem : PopupItem
 	{
-		Image image, imageSmall;
+		Image image, imageSmall, icon16, icon32;   // the icon as bitmaps, made when it is set
 		Icon icon;
 		bool check;
 		public ButtonItem() { }
@@ -156,7 +156,7 @@ namespace DevComponents.DotNetBar
 
 		public Image Image { get => image; set { image = value; Refresh(); } }
 		public Image ImageSmall { get => imageSmall; set { imageSmall = value; Refresh(); } }
-		public Icon Icon { get => icon; set { icon = value; Refresh(); } }
+		public Icon Icon { get => icon; set { icon = value; icon16 = IconImage(value, 16); icon32 = IconImage(value, 32); Refresh(); } }
 		public bool Checked { get => check; set { check = value; Refresh(); } }
 		public eImagePosition ImagePosition { get; set; }
 		public Size ImageFixedSize { get; set; }
@@ -179,7 +179,7 @@ namespace DevComponents.DotNetBar
 		{
 			base.UpdateView(v);
 			bool large = !(v is ToolStripMenuItem) && ImagePosition == eImagePosition.Top;
-			Image img = large ? image ?? IconImage(icon, 32) ?? imageSmall : imageSmall ?? image ?? IconImage(icon, 16);
+			Image img = large ? image ?? icon32 ?? imageSmall : imageSmall ?? image ?? icon16;
 			v.Image = img;
 			v.DisplayStyle = img != null ? ToolStripItemDisplayStyle.ImageAndText : ToolStripItemDisplayStyle.Text;
 			v.TextImageRelation = large ? TextImageRelation.ImageAboveText : TextImageRelation.ImageBeforeText;
@@ -204,11 +204,11 @@ namespace DevComponents.DotNetBar
 
 	public class LabelItem : BaseItem
 	{
-		Image image;
+		Image image, icon16;   // the icon as a bitmap, made when it is set
 		Icon icon;
 		int pl, pt, pr, pb;
 		public Image Image { get => image; set { image = value; Refresh(); } }
-		public Icon Icon { get => icon; set { icon = value; Refresh(); } }
+		public Icon Icon { get => icon; set { icon = value; icon16 = IconImage(value, 16); Refresh(); } }
 		public int ImageTextSpacing { get; set; }
 		public int PaddingLeft { get => pl; set { pl = value; Refresh(); } }
 		public int PaddingTop { get => pt; set { pt = value; Refresh(); } }
@@ -218,7 +218,7 @@ namespace DevComponents.DotNetBar
 		protected override void UpdateView(ToolStripItem v)
 		{
 			base.UpdateView(v);
-			v.Image = image ?? IconImage(icon, 16);
+			v.Image = image ?? icon16;
 			v.Padding = new Padding(pl, pt, pr, pb);
 		}
 	}
