@@ -63,8 +63,8 @@ namespace CadSystem
 
         public static PartFile Load(string path)
         {
-            if (!IsPartFile(path)) throw new InvalidDataException("Not a part file: " + path);
-            var lines = File.ReadAllLines(path, Encoding.UTF8);
+            var lines = File.Exists(path) ? File.ReadAllLines(path, Encoding.UTF8) : new string[0];
+            if (lines.Length == 0 || !lines[0].StartsWith(Header + " ")) throw new InvalidDataException("Not a part file: " + path);
             var f = new PartFile { Kind = lines[0].Substring(Header.Length + 1).Trim() };
             string section = "";
             foreach (var line in lines.Skip(1))
@@ -132,7 +132,6 @@ namespace CadSystem
         static bool useSmap;
 
         public static bool IsRunning { get; private set; }
-        public static bool Visible { get; private set; }
         /// <summary>Path of the open document, or null.</summary>
         public static string ActiveDocumentPath { get; private set; }
         public static PartFile ActiveDocument { get; private set; }
@@ -142,7 +141,6 @@ namespace CadSystem
         public static void Start(bool visible)
         {
             IsRunning = true;
-            Visible = visible;
         }
 
         public static void Quit()
@@ -173,8 +171,6 @@ namespace CadSystem
                 throw new InvalidOperationException("Not an occurrence of the open document: " + occurrence);
             selectSet.Add(occurrence);
         }
-
-        public static void ClearSelection() => selectSet.Clear();
 
         /// <summary>Writes a new part file from the given data.</summary>
         public static void Generate(string path, PartFile data)

@@ -31,31 +31,36 @@ namespace DevComponents.DotNetBar
 			}
 		}
 
+		/// <summary>Fills the strip with the views of the items, in a row or (vertical) a column.</summary>
+		internal static void Stack(ToolStrip strip, eOrientation orientation, IEnumerable<BaseItem> items)
+		{
+			strip.LayoutStyle = orientation == eOrientation.Vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
+			Fill(strip.Items, items, false);
+		}
+
 		/// <summary>Shows the sub-items of <paramref name="item"/> when the view opens, unless PopupOpen cancels.</summary>
 		internal static void HookDropDown(ToolStripDropDownItem view, PopupItem item)
 		{
 			Fill(view.DropDownItems, item.SubItems, true);
 			view.DropDown.Opening += (s, e) => Open(e, view.DropDownItems, item);
 		}
-		internal static void Open(CancelEventArgs e, ToolStripItemCollection coll, PopupItem item)
+		internal static void Open(CancelEventArgs e, ToolStripItemCollection coll, BaseItem item)
 		{
-			if (!item.RaisePopupOpen()) { e.Cancel = true; return; }
+			if (item is PopupItem p && !p.RaisePopupOpen()) { e.Cancel = true; return; }
 			Fill(coll, item.SubItems, true);
 			e.Cancel = coll.Count == 0;
 		}
 
-		static readonly HashSet<Form> hooked = new HashSet<Form>();
-
-		/// <summary>Once the host is on a form, the form's keys fire the items' shortcuts.</summary>
+		/// <summary>Once the host is on a form, the form's keys fire the items' shortcuts (one handler per form).</summary>
 		internal static void HookShortcuts(Control host)
 		{
 			host.HandleCreated += (s, e) =>
 			{
 				var f = host.FindForm();
-				if (f == null || !hooked.Add(f)) return;
+				if (f == null) return;
 				f.KeyPreview = true;
+				f.KeyDown -= OnKeyDown;
 				f.KeyDown += OnKeyDown;
-				f.Disposed += (s2, e2) => hooked.Remove(f);
 			};
 		}
 		static void OnKeyDown(object sender, KeyEventArgs e)
@@ -140,11 +145,7 @@ namespace DevComponents.DotNetBar
 			base.OnPaint(e);
 			e.Graphics.DrawLine(SystemPens.ControlDark, Width - 1, 2, Width - 1, Height - 3);
 		}
-		void IItemHost.RebuildItems()
-		{
-			strip.LayoutStyle = LayoutOrientation == eOrientation.Vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
-			ItemViews.Fill(strip.Items, Items, false);
-		}
+		void IItemHost.RebuildItems() => ItemViews.Stack(strip, LayoutOrientation, Items);
 		IEnumerable<BaseItem> IItemHost.HostedItems => Items;
 	}
 
@@ -274,11 +275,7 @@ namespace DevComponents.DotNetBar
 		{
 			var menu = new ContextMenuStrip();
 			ItemViews.Fill(menu.Items, item.SubItems, true);
-			menu.Opening += (s, e) =>
-			{
-				if (item is PopupItem p) ItemViews.Open(e, menu.Items, p);
-				else { ItemViews.Fill(menu.Items, item.SubItems, true); e.Cancel = menu.Items.Count == 0; }
-			};
+			menu.Opening += (s, e) => ItemViews.Open(e, menu.Items, item);
 			control.ContextMenuStrip = menu;
 		}
 		internal override void RebuildItems() { }

@@ -148,7 +148,7 @@ namespace DevComponents.DotNetBar
 
 	public class ButtonItem : PopupItem
 	{
-		Image image, imageSmall;
+		Image image, imageSmall, icon16, icon32;   // the icon as bitmaps, made when it is set
 		Icon icon;
 		bool check;
 		public ButtonItem() { }
@@ -156,7 +156,7 @@ namespace DevComponents.DotNetBar
 
 		public Image Image { get => image; set { image = value; Refresh(); } }
 		public Image ImageSmall { get => imageSmall; set { imageSmall = value; Refresh(); } }
-		public Icon Icon { get => icon; set { icon = value; Refresh(); } }
+		public Icon Icon { get => icon; set { icon = value; icon16 = IconImage(value, 16); icon32 = IconImage(value, 32); Refresh(); } }
 		public bool Checked { get => check; set { check = value; Refresh(); } }
 		public eImagePosition ImagePosition { get; set; }
 		public Size ImageFixedSize { get; set; }
@@ -179,7 +179,7 @@ namespace DevComponents.DotNetBar
 		{
 			base.UpdateView(v);
 			bool large = !(v is ToolStripMenuItem) && ImagePosition == eImagePosition.Top;
-			Image img = large ? image ?? IconImage(icon, 32) ?? imageSmall : imageSmall ?? image ?? IconImage(icon, 16);
+			Image img = large ? image ?? icon32 ?? imageSmall : imageSmall ?? image ?? icon16;
 			v.Image = img;
 			v.DisplayStyle = img != null ? ToolStripItemDisplayStyle.ImageAndText : ToolStripItemDisplayStyle.Text;
 			v.TextImageRelation = large ? TextImageRelation.ImageAboveText : TextImageRelation.ImageBeforeText;
@@ -192,29 +192,23 @@ namespace DevComponents.DotNetBar
 	/// <summary>A ribbon tab; selecting it shows its Panel.</summary>
 	public class RibbonTabItem : ButtonItem
 	{
-		bool tabChecked;
 		public RibbonPanel Panel { get; set; }
 		public new bool Checked
 		{
-			get => tabChecked;
-			set { tabChecked = value; Refresh(); if (value) (Host as RibbonControl)?.SelectTab(this); }
+			get => base.Checked;
+			set { base.Checked = value; if (value) (Host as RibbonControl)?.SelectTab(this); }
 		}
-		internal void SetChecked(bool value) { tabChecked = value; Refresh(); }
+		internal void SetChecked(bool value) => base.Checked = value;
 		protected override void OnClick(EventArgs e) { Checked = true; base.OnClick(e); }
-		protected override void UpdateView(ToolStripItem v)
-		{
-			base.UpdateView(v);
-			if (v is ToolStripButton b) b.Checked = tabChecked;
-		}
 	}
 
 	public class LabelItem : BaseItem
 	{
-		Image image;
+		Image image, icon16;   // the icon as a bitmap, made when it is set
 		Icon icon;
 		int pl, pt, pr, pb;
 		public Image Image { get => image; set { image = value; Refresh(); } }
-		public Icon Icon { get => icon; set { icon = value; Refresh(); } }
+		public Icon Icon { get => icon; set { icon = value; icon16 = IconImage(value, 16); Refresh(); } }
 		public int ImageTextSpacing { get; set; }
 		public int PaddingLeft { get => pl; set { pl = value; Refresh(); } }
 		public int PaddingTop { get => pt; set { pt = value; Refresh(); } }
@@ -224,7 +218,7 @@ namespace DevComponents.DotNetBar
 		protected override void UpdateView(ToolStripItem v)
 		{
 			base.UpdateView(v);
-			v.Image = image ?? IconImage(icon, 16);
+			v.Image = image ?? icon16;
 			v.Padding = new Padding(pl, pt, pr, pb);
 		}
 	}
@@ -274,7 +268,7 @@ namespace DevComponents.DotNetBar
 	}
 
 	/// <summary>Lays its sub-items out in a row or a column inside a bar.</summary>
-	public class ItemContainer : BaseItem, IItemHost
+	public class ItemContainer : BaseItem
 	{
 		readonly ToolStrip strip = ItemViews.NewStrip();
 		public ItemContainer() { strip.Dock = DockStyle.None; strip.CanOverflow = false; strip.BackColor = Color.Transparent; }
@@ -285,17 +279,15 @@ namespace DevComponents.DotNetBar
 
 		protected override ToolStripItem CreateView(bool inMenu)
 		{
-			((IItemHost)this).RebuildItems();
+			RebuildItems();
 			return new ToolStripControlHost(strip);
 		}
-		internal override void OnSubItemsChanged() => ((IItemHost)this).RebuildItems();
-		void IItemHost.RebuildItems()
+		internal override void OnSubItemsChanged() => RebuildItems();
+		void RebuildItems()
 		{
-			strip.LayoutStyle = LayoutOrientation == eOrientation.Vertical ? ToolStripLayoutStyle.VerticalStackWithOverflow : ToolStripLayoutStyle.HorizontalStackWithOverflow;
-			ItemViews.Fill(strip.Items, SubItems, false);
+			ItemViews.Stack(strip, LayoutOrientation, SubItems);
 			strip.Size = strip.GetPreferredSize(Size.Empty);
 		}
-		IEnumerable<BaseItem> IItemHost.HostedItems => Enumerable.Empty<BaseItem>();
 	}
 
 	/// <summary>An action shared by several items. Executed gets the invoking item as sender.</summary>
