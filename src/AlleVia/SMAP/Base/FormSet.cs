@@ -1,8 +1,8 @@
 using System;
-using System.Drawing;
 using System.Reflection;
 using System.Windows.Forms;
 using AlleVia.Common;
+using AlleVia.Common.UserInterfaces.Controls;
 
 namespace AlleVia.SMAP.Base
 {
@@ -25,13 +25,7 @@ namespace AlleVia.SMAP.Base
 			string name = Key(item, key);
 			if (item is Form f)
 			{
-				int[] b = Array.ConvertAll((GetIt2(app, name + ".Bounds", "") ?? "").Split(','), t => int.TryParse(t, out int n) ? n : -1);
-				if (b.Length != 4 || b[2] <= 0 || b[3] <= 0) return;
-				var r = new Rectangle(b[0], b[1], b[2], b[3]);
-				if (!Array.Exists(Screen.AllScreens, sc => sc.WorkingArea.IntersectsWith(r))) return;
-				f.StartPosition = FormStartPosition.Manual;
-				if (f.FormBorderStyle == FormBorderStyle.Sizable || f.FormBorderStyle == FormBorderStyle.SizableToolWindow) f.Bounds = r;
-				else f.Location = r.Location;
+				FormC.ApplyBounds(f, GetIt2(app, name + ".Bounds", ""));
 				return;
 			}
 			PropertyInfo p = StateProp(item);
@@ -50,8 +44,7 @@ namespace AlleVia.SMAP.Base
 			string name = Key(item, key);
 			if (item is Form f)
 			{
-				Rectangle r = f.WindowState == FormWindowState.Normal ? f.Bounds : f.RestoreBounds;
-				SaveIt(app, name + ".Bounds", r.X + "," + r.Y + "," + r.Width + "," + r.Height);
+				SaveIt(app, name + ".Bounds", FormC.BoundsText(f));
 				return;
 			}
 			PropertyInfo p = StateProp(item);

@@ -84,29 +84,42 @@ namespace AlleVia.Common.UserInterfaces.Controls
 		{
 			if (!Remembers)
 				return;
-			var b = (settings.Get(Section, "Bounds", "") ?? "").Split(',').Select(s => int.TryParse(s, out int v) ? v : -1).ToArray();
-			if (b.Length == 4 && b[2] > 0 && b[3] > 0)
-			{
-				var r = new Rectangle(b[0], b[1], b[2], b[3]);
-				if (Screen.AllScreens.Any(s => s.WorkingArea.IntersectsWith(r)))
-				{
-					StartPosition = FormStartPosition.Manual;
-					if (FormBorderStyle == FormBorderStyle.Sizable || FormBorderStyle == FormBorderStyle.SizableToolWindow)
-						Bounds = r;
-					else
-						Location = r.Location;
-				}
-			}
+			ApplyBounds(this, settings.Get(Section, "Bounds", ""));
 			if (settings.Get(Section, "WindowState", "") == nameof(FormWindowState.Maximized))
 				WindowState = FormWindowState.Maximized;
+		}
+
+		/// <summary>
+		/// Places the form at the bounds text "x,y,w,h" (as <see cref="BoundsText"/> writes it) if that is
+		/// valid and on some screen: size and place for a sizable form, else only the place.
+		/// </summary>
+		internal static void ApplyBounds(Form f, string text)
+		{
+			var b = (text ?? "").Split(',').Select(s => int.TryParse(s, out int v) ? v : -1).ToArray();
+			if (b.Length != 4 || b[2] <= 0 || b[3] <= 0)
+				return;
+			var r = new Rectangle(b[0], b[1], b[2], b[3]);
+			if (!Screen.AllScreens.Any(s => s.WorkingArea.IntersectsWith(r)))
+				return;
+			f.StartPosition = FormStartPosition.Manual;
+			if (f.FormBorderStyle == FormBorderStyle.Sizable || f.FormBorderStyle == FormBorderStyle.SizableToolWindow)
+				f.Bounds = r;
+			else
+				f.Location = r.Location;
+		}
+
+		/// <summary>The form's normal (not maximized or minimized) bounds as "x,y,w,h".</summary>
+		internal static string BoundsText(Form f)
+		{
+			Rectangle r = f.WindowState == FormWindowState.Normal ? f.Bounds : f.RestoreBounds;
+			return r.X + "," + r.Y + "," + r.Width + "," + r.Height;
 		}
 
 		protected override void OnFormClosed(FormClosedEventArgs e)
 		{
 			if (Remembers)
 			{
-				Rectangle r = WindowState == FormWindowState.Normal ? Bounds : RestoreBounds;
-				settings.Set(Section, "Bounds", r.X + "," + r.Y + "," + r.Width + "," + r.Height);
+				settings.Set(Section, "Bounds", BoundsText(this));
 				settings.Set(Section, "WindowState", WindowState == FormWindowState.Maximized ? nameof(FormWindowState.Maximized) : nameof(FormWindowState.Normal));
 				settings.Save();
 			}
