@@ -62,8 +62,8 @@ namespace AlleVia.SMAP.Base
 
 		internal static string Get(string key, string def) => Values.TryGetValue(key, out string v) && v.Length > 0 ? v : def;
 		static void Put(string key, object value) { Values[key] = Convert.ToString(value); }
-		static bool GetBool(string key, bool def) => bool.TryParse(Get(key, null), out bool b) ? b : def;
-		static T GetEnum<T>(string key, T def) where T : struct => Enum.TryParse(Get(key, null), true, out T e) ? e : def;
+		internal static bool GetBool(string key, bool def) => bool.TryParse(Get(key, null), out bool b) ? b : def;
+		internal static T GetEnum<T>(string key, T def) where T : struct => Enum.TryParse(Get(key, null), true, out T e) ? e : def;
 
 		/// <summary>A folder setting, "~" expanded, created when missing.</summary>
 		static string GetFolder(string key, string def)
@@ -170,7 +170,7 @@ namespace AlleVia.SMAP.Base
 		public static string AppName { get => appName ?? (appName = Settings.Get("AppName", "DBAdmin")); set => appName = value; }
 		public static BRANDING_TYPE BrandingType
 		{
-			get => type ?? (type = Enum.TryParse(Settings.Get("Branding", ""), true, out BRANDING_TYPE b) ? b : BRANDING_TYPE.ALLEVIA).Value;
+			get => type ?? (type = Settings.GetEnum("Branding", BRANDING_TYPE.ALLEVIA)).Value;
 			set => type = value;
 		}
 	}
@@ -183,7 +183,7 @@ namespace AlleVia.SMAP.Base
 		/// <summary>Another SMAP installation takes the role of this program (setting "UseSMAP").</summary>
 		public static bool UseSMAP
 		{
-			get => useSMAP ?? (useSMAP = bool.TryParse(Settings.Get("UseSMAP", ""), out bool b) && b).Value;
+			get => useSMAP ?? (useSMAP = Settings.GetBool("UseSMAP", false)).Value;
 			set => useSMAP = value;
 		}
 

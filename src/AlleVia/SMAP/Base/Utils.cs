@@ -72,7 +72,7 @@ namespace AlleVia.SMAP.Base
 		/// <summary>The user interface language (setting "LanguageUI").</summary>
 		public static Language LangUI
 		{
-			get => langUI ?? (langUI = Enum.TryParse(Settings.Get("LanguageUI", ""), true, out Language l) ? l : Settings.DefaultLanguage).Value;
+			get => langUI ?? (langUI = Settings.GetEnum("LanguageUI", Settings.DefaultLanguage)).Value;
 			set => langUI = value;
 		}
 
@@ -103,7 +103,7 @@ namespace AlleVia.SMAP.Base
 		/// <summary>The language of the catalogue's texts (setting "DbLanguage").</summary>
 		public static Language DbLanguage
 		{
-			get => dbLanguage ?? (dbLanguage = Enum.TryParse(Settings.Get("DbLanguage", ""), true, out Language l) ? l : Settings.DefaultLanguage).Value;
+			get => dbLanguage ?? (dbLanguage = Settings.GetEnum("DbLanguage", Settings.DefaultLanguage)).Value;
 			set => dbLanguage = value;
 		}
 
