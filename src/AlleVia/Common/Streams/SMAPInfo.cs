@@ -75,6 +75,18 @@ namespace AlleVia.Common.Streams
 
         public bool HasStream(string file) => PartFile.IsPartFile(file) && PartFile.Load(file).Streams.ContainsKey(StreamName);
 
+        /// <summary>
+        /// Reads the stream into <see cref="stream"/> when the file is a part file with one (loading it once);
+        /// false, <see cref="stream"/> left as it is, otherwise.
+        /// </summary>
+        public bool TryRead(string file)
+        {
+            if (!PartFile.IsPartFile(file) || !PartFile.Load(file).Streams.TryGetValue(StreamName, out var lines))
+                return false;
+            stream = SMAPStream.Parse(lines);
+            return true;
+        }
+
         /// <summary>Reads the stream into <see cref="stream"/>; throws when the file has none.</summary>
         public void Read(string file)
         {

@@ -90,8 +90,7 @@ namespace AlleVia.SMAP.Document
 			changed = false;
 			string file = FileServer.DownloadForRead(path);
 			var si = new SMAPInfo();
-			if (!si.HasStream(file)) return;
-			si.Read(file);
+			if (!si.TryRead(file)) return;
 			var s = si.stream;
 			ID = 0;
 			Branch = s.Branch.Replace('/', '\\');

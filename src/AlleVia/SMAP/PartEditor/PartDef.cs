@@ -65,9 +65,8 @@ namespace AlleVia.SMAP.PartEditor
 		{
 			var d = new PartDef { FilePath = file, Material = CadServer.CADMan.GetMaterial(file) };
 			var si = new SMAPInfo();
-			if (si.HasStream(file))
+			if (si.TryRead(file))
 			{
-				si.Read(file);
 				var s = si.stream;
 				d.Branch = d.OriginalBranch = s.Branch.Replace('/', '\\');
 				d.Specification = d.Branch.Substring(d.Branch.LastIndexOf('\\') + 1);
