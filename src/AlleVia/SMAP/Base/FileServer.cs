@@ -180,8 +180,6 @@ namespace AlleVia.SMAP.Base
 
 		public static void Move(string source, string target) { File.Move(source, target); }
 
-		public static void Copy(string source, string target, bool overwrite) { File.Copy(source, target, overwrite); }
-
 		public static void WriteToTextFile(string path, string text, bool append)
 		{
 			if (append) File.AppendAllText(path, text); else File.WriteAllText(path, text);
