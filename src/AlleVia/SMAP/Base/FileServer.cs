@@ -62,6 +62,10 @@ namespace AlleVia.SMAP.Base
 		public static string AddExtension(string name, string ext) => name + "." + (ext ?? "").TrimStart('.');
 
 		public static string GetTempDirectory() => TrimSlashRight(Path.GetTempPath());
+
+		/// <summary>A rooted path as it is, any other in the temp folder; null for null or "".</summary>
+		public static string InTempDirectory(string path) =>
+			string.IsNullOrEmpty(path) ? null : Path.IsPathRooted(path) ? path : BuildPath(GetTempDirectory(), path);
 		#endregion
 
 		#region queries

@@ -20,12 +20,7 @@ namespace AlleVia.SMAP.Document
 		[DefaultValue(null)]
 		public string SourceFileName { get; set; }
 
-		string FilePath(string file)
-		{
-			string f = file ?? SourceFileName;
-			if (string.IsNullOrEmpty(f)) return null;
-			return Path.IsPathRooted(f) ? f : FileServer.BuildPath(FileServer.GetTempDirectory(), f);
-		}
+		string FilePath(string file) => FileServer.InTempDirectory(file ?? SourceFileName);
 
 		/// <summary>Replaces the bookmarks by those of the file (null: SourceFileName).</summary>
 		public void LoadFile(string file)

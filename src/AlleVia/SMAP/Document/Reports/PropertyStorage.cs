@@ -48,12 +48,7 @@ namespace AlleVia.SMAP.Document
 		[DefaultValue(null)]
 		public string SourceFileName { get; set; }
 
-		string FilePath(object file)
-		{
-			string f = file as string ?? SourceFileName;
-			if (string.IsNullOrEmpty(f)) return null;
-			return Path.IsPathRooted(f) ? f : FileServer.BuildPath(FileServer.GetTempDirectory(), f);
-		}
+		string FilePath(object file) => FileServer.InTempDirectory(file as string ?? SourceFileName);
 
 		void ISupportInitialize.BeginInit() { BeginInit(); }
 
