@@ -117,7 +117,7 @@ namespace AlleVia.SMAP.Controls
 			foreach (DataRow r in t.Rows)
 			{
 				string s = r[1] as string ?? "";
-				if (Convert.ToInt32(r[2]) == 1) s = s.Substring(s.LastIndexOfAny(new[] { '\\', '/' }) + 1);   // the file name only
+				if (Convert.ToInt32(r[2]) == 1) s = FileServer.GetFileName(s);   // the file name only
 				if (rx.IsMatch(s)) ids.Add(Convert.ToInt32(r[0]));
 			}
 			var cats = new List<int>();
