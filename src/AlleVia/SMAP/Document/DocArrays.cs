@@ -52,7 +52,7 @@ namespace AlleVia.SMAP.Document
 
 		public DBDocArray() { }
 
-		/// <summary>Property definitions the documents read their values against.</summary>
+		/// <summary>Handed to the constructor of each new document (which does not use it); never set.</summary>
 		public I_PropArray Properties { get; set; }
 
 		/// <summary>Creates a document of this array's kind and adds it.</summary>

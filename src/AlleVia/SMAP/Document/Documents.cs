@@ -16,10 +16,9 @@ namespace AlleVia.SMAP.Document
 
 		public DBDocument() { }
 		public DBDocument(string aFilePath) { FilePath = aFilePath; }
-		public DBDocument(I_PropArray propDef) { PropDef = propDef; }
-		public DBDocument(string aFilePath, I_PropArray propDef) : this(aFilePath) { PropDef = propDef; }
-
-		protected I_PropArray PropDef { get; }
+		// the property set is not used (the values are read against DBCache); kept for the callers
+		public DBDocument(I_PropArray propDef) { }
+		public DBDocument(string aFilePath, I_PropArray propDef) : this(aFilePath) { }
 
 		public int ID { get; protected internal set; }
 		public int ID_Cat { get; set; }
