@@ -221,14 +221,14 @@ namespace AlleVia.SMAP.Document
 				string material = null;
 				foreach (var kv in Properties.Values)
 				{
-					var d = DocProperties.GetDef(kv.Key);
-					if (d == null || d.Class == PROP_CLASS.INPUT_USER) continue;
-					if (d.Class == PROP_CLASS.CAD_PROPERTY) { if (DocProperties.IsCad(d, CAD_ID.MATERIAL)) material = kv.Value; }
-					else if (d.Class == PROP_CLASS.FILE_PROPERTY || d.Class == PROP_CLASS.CUSTOM_PROPERTY) fileProps[d.Name] = kv.Value;
+					var d = DBCache.Find(kv.Key);
+					if (d == null || d.SmapType == PROP_CLASS.INPUT_USER) continue;
+					if (d.SmapType == PROP_CLASS.CAD_PROPERTY) { if (DocProperties.IsCad(d, CAD_ID.MATERIAL)) material = kv.Value; }
+					else if (d.SmapType == PROP_CLASS.FILE_PROPERTY || d.SmapType == PROP_CLASS.CUSTOM_PROPERTY) fileProps[d.Name] = kv.Value;
 					else
 					{
-						s.Properties.Add(new SMAPProp { GUID = d.Guid, Name = d.Name, Class = d.Class, Format = VAL_FORMAT.FreeForm });
-						values[d.Guid] = kv.Value;
+						s.Properties.Add(new SMAPProp { GUID = d.GUIDProp, Name = d.Name, Class = d.SmapType, Format = VAL_FORMAT.FreeForm });
+						values[d.GUIDProp] = kv.Value;
 					}
 				}
 				s.Variants.Add(values);
@@ -247,9 +247,6 @@ namespace AlleVia.SMAP.Document
 	/// <summary>Property values of one document, keyed by id_prop.</summary>
 	public class DocProperties
 	{
-		internal class Def { public string Name, Guid; public PROP_CLASS Class; }
-
-		static Dictionary<int, Def> defs = new Dictionary<int, Def>();
 		internal readonly Dictionary<int, string> Values = new Dictionary<int, string>();
 
 		public string this[int idProp] => Values.TryGetValue(idProp, out var v) ? v : null;
@@ -260,12 +257,10 @@ namespace AlleVia.SMAP.Document
 		public string GetCustom(string name) => Find(d => IsCustom(d, name));
 
 		/// <summary>A property the CAD system keeps itself: class CAD_PROPERTY, named after its CAD_ID (e.g. "Material").</summary>
-		internal static bool IsCad(Def d, CAD_ID id) => d.Class == PROP_CLASS.CAD_PROPERTY && string.Equals(d.Name, id.ToString(), StringComparison.OrdinalIgnoreCase);
+		internal static bool IsCad(PropDef d, CAD_ID id) => d.SmapType == PROP_CLASS.CAD_PROPERTY && string.Equals(d.Name, id.ToString(), StringComparison.OrdinalIgnoreCase);
 		/// <summary>A custom property: added in the catalogue (INPUT_USER) or a custom file property.</summary>
-		static bool IsCustom(Def d, string name) => (d.Class == PROP_CLASS.INPUT_USER || d.Class == PROP_CLASS.FILE_PROPERTY || d.Class == PROP_CLASS.CUSTOM_PROPERTY)
+		static bool IsCustom(PropDef d, string name) => (d.SmapType == PROP_CLASS.INPUT_USER || d.SmapType == PROP_CLASS.FILE_PROPERTY || d.SmapType == PROP_CLASS.CUSTOM_PROPERTY)
 			&& string.Equals(d.Name, name, StringComparison.OrdinalIgnoreCase);
-
-		internal static Def GetDef(int idProp) => defs.TryGetValue(idProp, out var d) ? d : null;
 
 		/// <summary>A value read from a part file: property GUID (null for a file property), name, class.</summary>
 		internal class Read
@@ -275,20 +270,16 @@ namespace AlleVia.SMAP.Document
 			public readonly PROP_CLASS Class;
 		}
 
-		string Find(Func<Def, bool> match)
+		string Find(Func<PropDef, bool> match)
 		{
 			foreach (var kv in Values)
-				if (defs.TryGetValue(kv.Key, out var d) && match(d)) return kv.Value ?? "";
+				if (DBCache.Find(kv.Key) is PropDef d && match(d)) return kv.Value ?? "";
 			return null;
 		}
 
 		/// <summary>Loads the values of the documents (d) that meet the condition: a document's own value wins over its category's.</summary>
 		internal static void LoadValues(List<StdDocument> docs, string where, params object[] args)
 		{
-			var nd = new Dictionary<int, Def>();
-			foreach (DataRow r in BaseDB.Select("SELECT id_prop, name, id_guid, smap_type FROM properties").Rows)
-				nd[Convert.ToInt32(r[0])] = new Def { Name = r[1] as string, Guid = r[2] as string, Class = (PROP_CLASS)Convert.ToInt32(r[3]) };
-			defs = nd;
 			var byId = docs.ToDictionary(d => d.ID);
 			foreach (var d in docs) d.Properties = new DocProperties();
 			var t = BaseDB.Select("SELECT d.id_doc, v.id_prop, v.value, 1 AS own FROM docpropvalues v JOIN documents d ON d.id_doc=v.id_doc WHERE " + where +
