@@ -20,8 +20,6 @@ namespace AlleVia.SMAP.Document
 				Columns.Add("Selected", typeof(bool)).DefaultValue = false;
 				PrimaryKey = new[] { Columns["id_prop"] };
 			}
-
-			public PropRow FindByid_prop(int id_prop) => (PropRow)Rows.Find(id_prop);
 		}
 
 		public class PropRow : DataRow
