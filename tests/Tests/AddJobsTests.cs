@@ -17,7 +17,6 @@ using Xunit;
 namespace Tests
 {
 	/// <summary>The jobs that add and update parts and the catalogue commands, behind the licence check.</summary>
-	[Collection("Catalogue database")]
 	public class AddJobsTests
 	{
 		/// <summary>Opens the main window and clicks the item while the handler answers the dialogs.</summary>

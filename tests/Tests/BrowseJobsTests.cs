@@ -21,7 +21,6 @@ using Xunit;
 namespace Tests
 {
 	/// <summary>Browsing, finding and the part commands of the main window, behind the licence check.</summary>
-	[Collection("Catalogue database")]
 	public class BrowseJobsTests
 	{
 		const string BoltGuid = "0123456789abcdef0123456789abcdef", LenGuid = "11112222333344445555666677778888";

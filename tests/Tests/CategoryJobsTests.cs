@@ -17,7 +17,6 @@ using Xunit;
 namespace Tests
 {
 	/// <summary>The category commands and settings dialogs of the main window, behind the licence check.</summary>
-	[Collection("Catalogue database")]
 	public class CategoryJobsTests
 	{
 		/// <summary>What Main does after the licence check.</summary>

@@ -19,7 +19,6 @@ namespace Tests
 	/// Jobs from the command line. Main runs only up to its licence check (it is refused there); the jobs
 	/// behind it start as Main does after the check: Mode RT, frmAdmin.ReadArgs (the switch parsing), frmAdmin.Run.
 	/// </summary>
-	[Collection("Catalogue database")]
 	public class CommandLineTests
 	{
 		static int Count(string sql, params object[] args) => Convert.ToInt32(BaseDB.Scalar(sql, args));

@@ -16,7 +16,6 @@ using Xunit;
 namespace Tests
 {
 	/// <summary>The program behind the licence check: what Main does after it (Mode, INI.Read, new frmAdmin()).</summary>
-	[Collection("Catalogue database")]
 	public class ProgramTests
 	{
 		static string[] PartNames(frmAdmin f)
