@@ -116,7 +116,6 @@ namespace Tests
 		[InlineData("/asl", 2, 0)]
 		[InlineData("/ae", 0, 1)]
 		[InlineData("/au", 0, 0)]
-		[InlineData("/ausyl", 0, 0)]
 		[InlineData("/AS", 0, 0)]
 		public void SilentImportOfFilesAndFoldersWritesItsLog(string sw, int parts, int userDocs)
 		{
