@@ -13,6 +13,7 @@ using AlleVia.SMAP.Utilities.Importing;
 using CadSystem;
 using DevComponents.DotNetBar;
 using Xunit;
+using static Tests.CatalogueRows;
 
 namespace Tests
 {
@@ -60,11 +61,6 @@ namespace Tests
 
 		/// <summary>Answers any dialog but the progress dialog, which closes itself.</summary>
 		static void Answer(Form d, DialogResult r = DialogResult.OK) { if (!(d is frmProgress)) Dialogs.Close(d, r); }
-
-		static int Count(string sql, params object[] p) => Convert.ToInt32(BaseDB.Select(sql, p).Rows[0][0]);
-
-		/// <summary>The first column of a query's rows, as text.</summary>
-		static string[] Column(string sql, params object[] p) => BaseDB.Select(sql, p).Rows.Cast<DataRow>().Select(r => Convert.ToString(r[0])).ToArray();
 
 		/// <summary>The resume files of an unfinished "Add parts" run of these files.</summary>
 		static void Unfinished(params string[] files)
@@ -191,7 +187,7 @@ namespace Tests
 		/// <summary>The delivered library (QuickDB in the SMAP folder): per category a multi-part source file of two parts.</summary>
 		static void MakeLibrary(TestCatalogue cat, params string[] branches)
 		{
-			string sql = File.ReadAllText(Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "quickdb.sql", SearchOption.AllDirectories).First()) + "INSERT INTO dbinfo VALUES ('version', '7');";
+			string rows = "INSERT INTO dbinfo VALUES ('version', '7');";
 			for (int i = 1; i <= branches.Length; i++)
 			{
 				string b = branches[i - 1], src = b + "/" + b + ".prt";
@@ -199,14 +195,10 @@ namespace Tests
 				s.Properties.Add(new SMAPProp { GUID = "p-len", Name = "Length", Class = PROP_CLASS.INPUT });
 				s.Variants.Add(new Dictionary<string, string> { { "p-len", "10" } }); s.Variants.Add(new Dictionary<string, string> { { "p-len", "20" } });
 				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(Path.Combine(cat.Std, src), s, null, "Steel");
-				sql += $"INSERT INTO categories VALUES ({i}, '{b}', '{b}', 2, 'g-{b}');" +
+				rows += $"INSERT INTO categories VALUES ({i}, '{b}', '{b}', 2, 'g-{b}');" +
 					$"INSERT INTO documents VALUES ({2 * i - 1}, {i}, '{b}/{b}_1.prt', '{src}', '{b}_1', 'd{2 * i - 1}'), ({2 * i}, {i}, '{b}/{b}_2.prt', '{src}', '{b}_2', 'd{2 * i}');";
 			}
-			using (var c = new Mono.Data.Sqlite.SqliteConnection("Data Source=" + Path.Combine(cat.Dir, AlleVia.SMAP.Base.DB.Executive.QuickDBTools.FileName) + ";Version=3"))
-			{
-				c.Open();
-				new Mono.Data.Sqlite.SqliteCommand(sql, c).ExecuteNonQuery();
-			}
+			cat.QuickDb(rows);
 		}
 
 		[Fact]

@@ -17,6 +17,7 @@ using CadSystem;
 using DevComponents.DotNetBar;
 using SMAP6.DBAdmin;
 using Xunit;
+using static Tests.CatalogueRows;
 
 namespace Tests
 {
@@ -105,8 +106,6 @@ namespace Tests
 			Application.DoEvents();
 		}
 
-		static object Scalar(string sql, params object[] args) => BaseDB.Scalar(sql, args);
-
 		[Fact]
 		public void G1_SelectingACategoryFillsTheGridAndTheStatusBar()
 		{
@@ -167,7 +166,7 @@ namespace Tests
 
 			find.Invoke(f.findManager, new object[] { false });
 			Assert.Equal("Bolts", f.ctrSTD.tvwCat.SelectedNode.Text);
-			Assert.Equal(new[] { Convert.ToInt32(Scalar("SELECT id_doc FROM documents WHERE partname='M8x30'")) }, f.ctrSTD.flexSTD.SelectedIDs);
+			Assert.Equal(new[] { Count("SELECT id_doc FROM documents WHERE partname='M8x30'") }, f.ctrSTD.flexSTD.SelectedIDs);
 
 			f.findManager.Text = "M8";
 			find.Invoke(f.findManager, new object[] { false });
@@ -242,7 +241,7 @@ namespace Tests
 			Run(() => f.btnLaunchPartEditor.RaiseClick(), edit);
 			Assert.Equal("35", Cell(f, "M8x30", "Length"));
 			Assert.Contains("Value.1." + LenGuid + "=35", File.ReadAllLines(files[1]));
-			Assert.Equal("Hex bolts", Scalar("SELECT specification FROM categories WHERE branch='Bolts'"));
+			Assert.Equal("Hex bolts", BaseDB.Scalar("SELECT specification FROM categories WHERE branch='Bolts'"));
 
 			// a double click on a selected row
 			var g = f.ctrSTD.flexSTD;
@@ -307,7 +306,7 @@ namespace Tests
 
 			Run(() => f.btnGeneratePart.RaiseClick());
 
-			Assert.Equal(2, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM documents WHERE status=@p0", (int)STATUS.GENERATED)));
+			Assert.Equal(2, Count("SELECT COUNT(*) FROM documents WHERE status=@p0", (int)STATUS.GENERATED));
 			Assert.Contains("Value.1." + LenGuid + "=12", File.ReadAllLines(Path.Combine(cat.Std, "Pins", "Pin_2.prt")));
 			Assert.False(CadApplication.IsRunning);
 		}
@@ -339,7 +338,7 @@ namespace Tests
 			Run(() => Key(f, Keys.Delete));
 
 			Assert.Equal(new[] { "M8x30" }, Rows(f));
-			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM documents WHERE filepath=@p0", files[0])));
+			Assert.Equal(0, Count("SELECT COUNT(*) FROM documents WHERE filepath=@p0", files[0]));
 			Assert.True(File.Exists(files[0]));
 			Assert.Equal("3", Label(f, "lblTotalPartsCount"));
 		}
@@ -357,7 +356,7 @@ namespace Tests
 
 			Assert.Single(seen);
 			Assert.False(File.Exists(files[2]));
-			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM categories WHERE branch='Nuts'")));
+			Assert.Equal(0, Count("SELECT COUNT(*) FROM categories WHERE branch='Nuts'"));
 			Assert.Equal(new[] { "BOLTS", "WASHERS" }, f.ctrSTD.tvwCat.NodesHT.Keys.Cast<string>().OrderBy(k => k));
 			Assert.Equal("2", Label(f, "lblTotalCatsCount"));
 		}
@@ -372,8 +371,8 @@ namespace Tests
 
 			f.mitSetPartPriority.SubItems[2].RaiseClick();
 
-			Assert.Equal(3, Convert.ToInt32(Scalar("SELECT priority FROM documents WHERE filepath=@p0", files[1])));
-			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT priority FROM documents WHERE filepath=@p0", files[0])));
+			Assert.Equal(3, Count("SELECT priority FROM documents WHERE filepath=@p0", files[1]));
+			Assert.Equal(0, Count("SELECT priority FROM documents WHERE filepath=@p0", files[0]));
 		}
 
 		[Fact]

@@ -13,6 +13,7 @@ using AlleVia.SMAP.DBAdmin;
 using AlleVia.SMAP.Document;
 using AlleVia.SMAP.Utilities.Importing;
 using Xunit;
+using static Tests.CatalogueRows;
 
 namespace Tests
 {
@@ -73,7 +74,7 @@ namespace Tests
 			{
 				Select(f, "Fasteners");
 				f.btnCategoryDelete.RaiseClick();
-				Assert.Equal(new[] { "FastenersX" }, BaseDB.Select("SELECT branch FROM categories").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+				Assert.Equal(new[] { "FastenersX" }, Column("SELECT branch FROM categories"));
 				Assert.Equal(1L, BaseDB.Scalar("SELECT COUNT(*) FROM documents"));
 				Assert.Equal(new[] { "FastenersX" }, f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Select(n => n.Text));
 				f.Close();

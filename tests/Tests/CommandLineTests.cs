@@ -10,8 +10,8 @@ using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.Base.DB.Executive;
 using AlleVia.SMAP.DBAdmin;
 using AlleVia.SMAP.Utilities.Importing;
-using Mono.Data.Sqlite;
 using Xunit;
+using static Tests.CatalogueRows;
 
 namespace Tests
 {
@@ -21,8 +21,6 @@ namespace Tests
 	/// </summary>
 	public class CommandLineTests
 	{
-		static int Count(string sql, params object[] args) => Convert.ToInt32(BaseDB.Scalar(sql, args));
-
 		static string[] ReadArgs(params string[] args) { string psw = ""; return frmAdmin.ReadArgs(args, ref psw); }
 
 		/// <summary>What Main does after the licence check (in RT mode): the switch parsing, then the run.</summary>
@@ -106,8 +104,7 @@ namespace Tests
 
 			Assert.Null(ReadArgs("/changepath", cat.Std, "/srv/parts"));
 
-			Assert.Equal(new[] { "/srv/parts/Bolts/M8x20.prt", "/srv/parts/Nuts/M8.prt" },
-				BaseDB.Select("SELECT filepath FROM documents ORDER BY filepath").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+			Assert.Equal(new[] { "/srv/parts/Bolts/M8x20.prt", "/srv/parts/Nuts/M8.prt" }, Column("SELECT filepath FROM documents ORDER BY filepath"));
 			Assert.Equal(1, Count("SELECT COUNT(*) FROM paths WHERE Path='/srv/parts'"));
 		}
 
@@ -158,17 +155,11 @@ namespace Tests
 		public void TheUpgradeCommandUpgradesFromTheLibraryForItsBrandOnly()
 		{
 			using var cat = new TestCatalogue("dbadmin_cmdline_upgrade");
-			string lib = Path.Combine(cat.Dir, "lib.db"), log = Path.Combine(cat.Dir, "logs", "upg.txt");
-			Directory.CreateDirectory(cat.Dir);
-			using (var c = new SqliteConnection("Data Source=" + lib + ";Version=3"))
-			{
-				c.Open();
-				new SqliteCommand(File.ReadAllText(Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "quickdb.sql", SearchOption.AllDirectories).First()) +
-					"INSERT INTO categories VALUES (1, 'Lib', 'Library', 1, 'g-lib');" +
-					"INSERT INTO documents VALUES (1, 1, 'Lib/l1.prt', 'Lib/src.prt', 'l1', 'd1'), (2, 1, 'Lib/l2.prt', 'Lib/src.prt', 'l2', 'd2');" +
-					"INSERT INTO properties VALUES (1, 'Author', 'p-auth', 300);" +
-					"INSERT INTO docpropvalues VALUES (1, 1, 'lib');", c).ExecuteNonQuery();
-			}
+			string log = Path.Combine(cat.Dir, "logs", "upg.txt");
+			string lib = cat.QuickDb("INSERT INTO categories VALUES (1, 'Lib', 'Library', 1, 'g-lib');" +
+				"INSERT INTO documents VALUES (1, 1, 'Lib/l1.prt', 'Lib/src.prt', 'l1', 'd1'), (2, 1, 'Lib/l2.prt', 'Lib/src.prt', 'l2', 'd2');" +
+				"INSERT INTO properties VALUES (1, 'Author', 'p-auth', 300);" +
+				"INSERT INTO docpropvalues VALUES (1, 1, 'lib');", "lib.db");
 			var oldBrand = Branding.BrandingType;
 			try
 			{
@@ -222,7 +213,7 @@ namespace Tests
 
 				Run(list);
 				Assert.Equal(("dbadmin_cmdline_list", "127.0.0.1"), (DbSettingsFromCmdInfo.cmdDBName, DbSettingsFromCmdInfo.cmdServer));
-				Assert.Equal(files, BaseDB.Select("SELECT filepath FROM documents ORDER BY filepath").Rows.Cast<System.Data.DataRow>().Select(r => (string)r[0]));
+				Assert.Equal(files, Column("SELECT filepath FROM documents ORDER BY filepath"));
 			}
 			finally
 			{

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Data;
 using System.IO;
 using System.Linq;
 using System.Windows.Forms;
@@ -9,6 +10,7 @@ using AlleVia.SMAP.Base.Cad;
 using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.Base.DB.Executive;
 using AlleVia.SMAP.Utilities.Importing;
+using Mono.Data.Sqlite;
 
 namespace Tests
 {
@@ -70,6 +72,53 @@ namespace Tests
 			Settings.WorkingFolder = oldWork;
 			Settings.SMAPFolder = oldSmap;
 			Settings.SettingsFolder = oldSet;
+		}
+	}
+
+	/// <summary>Catalogue rows, part files and the library database for the tests, beside TestCatalogue.</summary>
+	static class CatalogueRows
+	{
+		public static int Count(string sql, params object[] args) => Convert.ToInt32(BaseDB.Scalar(sql, args));
+
+		/// <summary>The first column of a query's rows, as text.</summary>
+		public static string[] Column(string sql, params object[] args) => BaseDB.Select(sql, args).Rows.Cast<DataRow>().Select(r => Convert.ToString(r[0])).ToArray();
+
+		public static int Cat(string branch, int version = 1) =>
+			BaseDB.Insert("INSERT INTO categories (branch, specification, aGUID, version) VALUES (@p0, @p1, @p2, @p3)",
+				branch, branch.Substring(branch.LastIndexOf('\\') + 1), "guid-" + branch, version);
+
+		/// <summary>A document row; the part name is the file name without extension unless given.</summary>
+		public static int Doc(int? cat, string fp, string name = null, STATUS status = STATUS.NOT_GENERATED, int type = 0) =>
+			BaseDB.Insert("INSERT INTO documents (id_cat, filepath, partname, status, type) VALUES (@p0, @p1, @p2, @p3, @p4)",
+				cat, fp, name ?? Path.GetFileNameWithoutExtension(fp), (int)status, type);
+
+		public static int Prop(string name, PROP_CLASS cls) => BaseDB.Insert("INSERT INTO properties (name, id_guid, smap_type) VALUES (@p0, @p1, @p2)", name, Guid.NewGuid().ToString(), (int)cls);
+
+		public static void Val(int doc, int prop, string v) => BaseDB.Execute("INSERT INTO docpropvalues (id_doc, id_prop, value) VALUES (@p0, @p1, @p2)", doc, prop, v);
+
+		/// <summary>Makes the part file rel below the standard folder: a stream with one "Length" variant, file property Author, material Steel.</summary>
+		public static string Part(this TestCatalogue catalogue, string rel, string branch, string guid, int version = 1, string length = "10")
+		{
+			string path = Path.Combine(catalogue.Std, rel);
+			var s = new SMAPStream { Branch = branch, GUID = guid, Version = version };
+			s.Properties.Add(new SMAPProp { GUID = "len-" + guid, Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.Number });
+			s.Variants.Add(new Dictionary<string, string> { { "len-" + guid, length } });
+			CadServer.CADMan.GeneratePart(path, s, new Dictionary<string, string> { { "Author", "admin" } }, "Steel");
+			return path;
+		}
+
+		/// <summary>Writes the library database (the tables of quickdb.sql with the given rows) into the SMAP folder, under the library's file name unless another is given.</summary>
+		public static string QuickDb(this TestCatalogue catalogue, string rows, string name = null)
+		{
+			string file = Path.Combine(catalogue.Dir, name ?? QuickDBTools.FileName);
+			Directory.CreateDirectory(catalogue.Dir);
+			string schema = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "quickdb.sql", SearchOption.AllDirectories).First();
+			using (var c = new SqliteConnection("Data Source=" + file + ";Version=3"))
+			{
+				c.Open();
+				new SqliteCommand(File.ReadAllText(schema) + rows, c).ExecuteNonQuery();
+			}
+			return file;
 		}
 	}
 
