@@ -272,13 +272,8 @@ namespace Tests
 		/// <summary>Registers the parts, then makes their files version 2 of their categories.</summary>
 		static string[] NewVersions(TestCatalogue cat, params string[] parts)
 		{
-			var files = cat.Register(parts);
-			foreach (string p in files)
-			{
-				string b = Path.GetFileName(Path.GetDirectoryName(p));
-				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = b, GUID = "g-" + b, Version = 2 }, null, "Steel");
-			}
-			return files;
+			cat.Register(parts);
+			return cat.MakeParts(2, parts);
 		}
 
 		[Fact]

@@ -39,7 +39,7 @@ namespace Tests
 				s.Variants.Add(new Dictionary<string, string> { { LenGuid, parts[i][2] } });
 				CadServer.CADMan.GeneratePart(files[i], s, new Dictionary<string, string> { { "Author", "ann" } }, "Steel");
 			}
-			new Import().Import_STD(new CountableWrapStringDict(files), false, false, "Adding", false, 1);
+			TestCatalogue.RegisterFiles(files);
 			CadServer.CADMan.Quit();
 			return files;
 		}

@@ -50,7 +50,7 @@ namespace Tests
 		{
 			var files = names.Select(n => Path.Combine(cat.Std, branch, "v" + version, n + ".prt")).ToArray();
 			foreach (string p in files) CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = branch, GUID = "g-" + branch, Version = version }, null, "Steel");
-			new Import().Import_STD(new CountableWrapStringDict(files), false, false, "Adding", false, 1);
+			TestCatalogue.RegisterFiles(files);
 		}
 
 		static void Select(frmAdmin f, string path) { f.ctrSTD.tvwCat.SelectedNode = Node(f, path); Application.DoEvents(); }

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Windows.Forms;
-using AlleVia.Common.Streams;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.Cad;
 using AlleVia.SMAP.Base.DB;
@@ -135,11 +134,11 @@ namespace Tests
 		public void SilentUpdateReadsTheRegisteredPartsAgain()
 		{
 			using var cat = new TestCatalogue("dbadmin_cmdline_update");
-			string[] files = cat.Register("Bolts/M8x20", "Bolts/M8x30");
+			string[] parts = { "Bolts/M8x20", "Bolts/M8x30" };
+			cat.Register(parts);
 			string user = UserPart(cat, "u1.prt");
 			new Import().Import_EXIST(user, "Adding", false);
-			foreach (string f in files)
-				CadServer.CADMan.GeneratePart(f, new SMAPStream { Branch = "Bolts", GUID = "g-Bolts", Version = 2 }, null, "Steel");
+			cat.MakeParts(2, parts);
 			File.Delete(user);
 
 			Run("/uu");

@@ -11,7 +11,6 @@ using AlleVia.SMAP.Controls;
 using AlleVia.SMAP.Document;
 using AlleVia.SMAP.GUIDS;
 using AlleVia.SMAP.PartEditor;
-using AlleVia.SMAP.Utilities.Importing;
 using Xunit;
 using static Tests.CatalogueRows;
 
@@ -37,7 +36,7 @@ namespace Tests
 			bool ok;
 			using (Answer(f => ((DataTable)Find<DataGridView>(f, "grid").DataSource).Rows.Add("Length", "INPUT", "", "40")))
 				ok = new PartEditorApp(null).AddSinglePart(ref path, PART_TYPE.PART_PENG_N, 0);
-			new Import().Import_STD(new CountableWrapStringDict(new[] { path }), false, false, "Adding", false, 1);
+			TestCatalogue.RegisterFiles(path);
 
 			Assert.True(ok);
 			Assert.Equal(Path.Combine(catalogue.Std, "Hex bolt", "Hex bolt.prt"), path);
@@ -70,7 +69,7 @@ namespace Tests
 		public void MultiEditWritesChangedFilePropertiesToFileAndCatalogue()
 		{
 			string a = catalogue.Part("Multi/a.prt", "Multi", "g-multi"), b = catalogue.Part("Multi/b.prt", "Multi", "g-multi");
-			new Import().Import_STD(new CountableWrapStringDict(new[] { a, b }), false, false, "Adding", false, 1);
+			TestCatalogue.RegisterFiles(a, b);
 			var docs = new MultiDocArray();
 			docs.Filter.DocFilter.Add(new DocDNFTerm());
 			docs.onFilterChanged();

@@ -45,21 +45,26 @@ namespace Tests
 		public string Std => Path.Combine(Dir, "Standard");
 
 		/// <summary>Makes part files "Branch/Name" (one category per branch, GUID "g-Branch", version 1) through the CAD stand-in.</summary>
-		public string[] MakeParts(params string[] parts)
+		public string[] MakeParts(params string[] parts) => MakeParts(1, parts);
+
+		/// <summary>Makes (or rewrites) part files "Branch/Name" as the given version of their categories.</summary>
+		public string[] MakeParts(int version, params string[] parts)
 		{
 			var files = parts.Select(p => Path.Combine(Std, p + ".prt")).ToArray();
 			foreach (string p in files)
 			{
 				string cat = Path.GetFileName(Path.GetDirectoryName(p));
-				CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = cat, GUID = "g-" + cat, Version = 1 }, null, "Steel");
+				CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = cat, GUID = "g-" + cat, Version = version }, null, "Steel");
 			}
 			return files;
 		}
 
 		/// <summary>Makes the part files and registers them as the program does.</summary>
-		public string[] Register(params string[] parts)
+		public string[] Register(params string[] parts) => RegisterFiles(MakeParts(parts));
+
+		/// <summary>Registers the part files as the program does.</summary>
+		public static string[] RegisterFiles(params string[] files)
 		{
-			var files = MakeParts(parts);
 			new Import().Import_STD(new CountableWrapStringDict(files), false, false, "Adding", false, 1);
 			return files;
 		}

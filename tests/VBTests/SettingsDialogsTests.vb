@@ -5,7 +5,6 @@ Imports AlleVia.SMAP.Base
 Imports AlleVia.SMAP.Base.Cad
 Imports AlleVia.SMAP.Base.DB
 Imports AlleVia.SMAP.DBAdmin
-Imports AlleVia.SMAP.Utilities.Importing
 Imports C1.Win.C1FlexGrid
 Imports Tests
 Imports Xunit
@@ -32,7 +31,7 @@ Public Class SettingsDialogsTests
             files.Add(Path.Combine(Settings.StandardFolder, "Bolts", "M8x" & mm & ".prt"))
             CadServer.CADMan.GeneratePart(files.Last(), s, Nothing, "Steel")
         Next
-        Call New Import().Import_STD(New CountableWrapStringDict(files.ToArray()), False, False, "Adding", False, 1)
+        TestCatalogue.RegisterFiles(files.ToArray())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
