@@ -5,7 +5,6 @@ using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
-using AlleVia.Common.Streams;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.DBAdmin;
@@ -191,10 +190,7 @@ namespace Tests
 			for (int i = 1; i <= branches.Length; i++)
 			{
 				string b = branches[i - 1], src = b + "/" + b + ".prt";
-				var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = b, GUID = "g-" + b, Version = 2 };
-				s.Properties.Add(new SMAPProp { GUID = "p-len", Name = "Length", Class = PROP_CLASS.INPUT });
-				s.Variants.Add(new Dictionary<string, string> { { "p-len", "10" } }); s.Variants.Add(new Dictionary<string, string> { { "p-len", "20" } });
-				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(Path.Combine(cat.Std, src), s, null, "Steel");
+				cat.MakeMultiPart(b + "/" + b, 2, 2);
 				rows += $"INSERT INTO categories VALUES ({i}, '{b}', '{b}', 2, 'g-{b}');" +
 					$"INSERT INTO documents VALUES ({2 * i - 1}, {i}, '{b}/{b}_1.prt', '{src}', '{b}_1', 'd{2 * i - 1}'), ({2 * i}, {i}, '{b}/{b}_2.prt', '{src}', '{b}_2', 'd{2 * i}');";
 			}

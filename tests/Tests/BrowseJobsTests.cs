@@ -293,13 +293,7 @@ namespace Tests
 		public void P5_GenerateWritesTheSelectedParts()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p5");
-			string src = Path.Combine(cat.Std, "Pins", "Pin.prt");
-			var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = "Pins", GUID = "g-Pins", Version = 1 };
-			s.Properties.Add(new SMAPProp { GUID = LenGuid, Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.FreeForm });
-			s.Variants.Add(new Dictionary<string, string> { { LenGuid, "10" } });
-			s.Variants.Add(new Dictionary<string, string> { { LenGuid, "12" } });
-			CadServer.CADMan.GeneratePart(src, s, null, "Steel");
-			new Import().Import_STD(new CountableWrapStringDict(new[] { src }), false, false, "Adding", true, 1);
+			var pins = cat.RegisterMultiPart("Pins/Pin", 2);
 			CadServer.CADMan.Quit();
 			using var f = Open();
 			Select(f, "Pin_1", "Pin_2");
@@ -307,7 +301,7 @@ namespace Tests
 			Run(() => f.btnGeneratePart.RaiseClick());
 
 			Assert.Equal(2, Count("SELECT COUNT(*) FROM documents WHERE status=@p0", (int)STATUS.GENERATED));
-			Assert.Contains("Value.1." + LenGuid + "=12", File.ReadAllLines(Path.Combine(cat.Std, "Pins", "Pin_2.prt")));
+			Assert.Contains("Value.1.p-len=20", File.ReadAllLines(pins[1]));
 			Assert.False(CadApplication.IsRunning);
 		}
 

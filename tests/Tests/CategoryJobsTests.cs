@@ -11,7 +11,6 @@ using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.Controls;
 using AlleVia.SMAP.DBAdmin;
 using AlleVia.SMAP.Document;
-using AlleVia.SMAP.Utilities.Importing;
 using Xunit;
 using static Tests.CatalogueRows;
 
@@ -29,18 +28,6 @@ namespace Tests
 			f.Show();
 			Application.DoEvents();
 			return f;
-		}
-
-		/// <summary>A multi-part file "Branch/Name" with n variants, registered so that each variant is a part still to generate.</summary>
-		static string[] RegisterTable(TestCatalogue cat, string part, int n)
-		{
-			string file = Path.Combine(cat.Std, part + ".prt"), branch = Path.GetFileName(Path.GetDirectoryName(file));
-			var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = branch, GUID = "g-" + branch, Version = 1 };
-			s.Properties.Add(new SMAPProp { GUID = "p-len", Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.FreeForm });
-			for (int i = 1; i <= n; i++) s.Variants.Add(new Dictionary<string, string> { ["p-len"] = (10 * i).ToString() });
-			CadServer.CADMan.GeneratePart(file, s, null, "Steel");
-			new Import().Import_STD(new CountableWrapStringDict(new[] { file }), false, false, "Adding", true, 1);
-			return Enumerable.Range(1, n).Select(i => Path.Combine(Path.GetDirectoryName(file), Path.GetFileNameWithoutExtension(file) + "_" + i + ".prt")).ToArray();
 		}
 
 		static CatNode Node(frmAdmin f, string path) => (CatNode)f.ctrSTD.tvwCat.NodesHT[path.ToUpper()];
@@ -174,8 +161,8 @@ namespace Tests
 		public void GenerateCategoryWritesItsPartFilesAndMarksThemGenerated()
 		{
 			using var cat = new TestCatalogue("dbadmin_catjobs_gen");
-			var screws = RegisterTable(cat, "Screws/Table", 2);
-			var nuts = RegisterTable(cat, "Nuts/Table", 1);
+			var screws = cat.RegisterMultiPart("Screws/Table", 2);
+			var nuts = cat.RegisterMultiPart("Nuts/Table", 1);
 			using (var f = Open())
 			{
 				f.ctrSTD.tvwCat.SelectedNode = Node(f, "Screws");

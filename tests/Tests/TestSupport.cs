@@ -59,6 +59,25 @@ namespace Tests
 			return files;
 		}
 
+		/// <summary>Makes the multi-part file "Branch/Name" (GUID "g-Branch") with n variants, Length 10, 20, ...</summary>
+		public string MakeMultiPart(string part, int n, int version = 1)
+		{
+			string file = Path.Combine(Std, part + ".prt"), branch = Path.GetFileName(Path.GetDirectoryName(file));
+			var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = branch, GUID = "g-" + branch, Version = version };
+			s.Properties.Add(new SMAPProp { GUID = "p-len", Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.FreeForm });
+			for (int i = 1; i <= n; i++) s.Variants.Add(new Dictionary<string, string> { ["p-len"] = (10 * i).ToString() });
+			CadServer.CADMan.GeneratePart(file, s, null, "Steel");
+			return file;
+		}
+
+		/// <summary>Makes the multi-part file and registers it so that each variant is a part still to generate; returns the parts' files.</summary>
+		public string[] RegisterMultiPart(string part, int n)
+		{
+			string file = MakeMultiPart(part, n);
+			new Import().Import_STD(new CountableWrapStringDict(new[] { file }), false, false, "Adding", true, 1);
+			return Enumerable.Range(1, n).Select(i => Path.Combine(Path.GetDirectoryName(file), Path.GetFileNameWithoutExtension(file) + "_" + i + ".prt")).ToArray();
+		}
+
 		/// <summary>Makes the part files and registers them as the program does.</summary>
 		public string[] Register(params string[] parts) => RegisterFiles(MakeParts(parts));
 
