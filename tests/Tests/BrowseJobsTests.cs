@@ -107,11 +107,15 @@ namespace Tests
 		}
 
 		[Fact]
-		public void G1_SelectingACategoryFillsTheGridAndTheStatusBar()
+		public void G1_TheWindowShowsTheCategoriesAndSelectingOneFillsTheGridAndTheStatusBar()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_g1");
 			Catalogue(cat);
 			using var f = Open();
+			var tree = f.ctrSTD.tvwCat;
+			Assert.Equal(new[] { "Bolts", "Nuts", "Washers" }, tree.Nodes.Cast<TreeNode>().Select(n => n.Text));
+			Assert.Equal("Bolts", tree.SelectedNode.Text);
+			Assert.Equal(new[] { "M8x20", "M8x30" }, Rows(f));
 
 			SelectCat(f, "NUTS");
 
@@ -306,12 +310,14 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P6_UpdateReadsTheSelectedPartsFromTheirFiles()
+		public void P6_UpdateReadsTheSelectedPartsFromTheirFilesAndKeepsTheUsersColumnWidths()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p6");
 			var files = Catalogue(cat);
 			using var f = Open();
 			f.cmbShowItems.SelectedIndex = 1;
+			var cols = f.ctrSTD.flexSTD.Cols;
+			foreach (C1.Win.C1FlexGrid.Column c in cols) c.Width = 77;
 			CadServer.CADMan.SetFileProperties(files[0], new Dictionary<string, string> { { "Author", "carl" } });
 			CadServer.CADMan.SetFileProperties(files[1], new Dictionary<string, string> { { "Author", "dora" } });
 			Select(f, "M8x20");
@@ -319,6 +325,7 @@ namespace Tests
 			f.btnUpdate.RaiseClick();
 
 			Assert.Equal(new[] { "carl", "ann" }, new[] { Cell(f, "M8x20", "Author"), Cell(f, "M8x30", "Author") });
+			Assert.All(cols.Cast<C1.Win.C1FlexGrid.Column>(), c => Assert.Equal(77, c.Width));
 		}
 
 		[Fact]
@@ -390,22 +397,6 @@ namespace Tests
 
 			Assert.Equal(new[] { "Part name", "Coating" }, Cols(f));
 			Assert.Equal(new[] { "Zinc", "Zinc" }, new[] { Cell(f, "M8x20", "Coating"), Cell(f, "M8x30", "Coating") });
-		}
-
-		[Fact]
-		public void GridCommandsKeepTheUsersColumnWidths()
-		{
-			using var cat = new TestCatalogue("dbadmin_browse_cols");
-			Catalogue(cat);
-			using var f = Open();
-			f.cmbShowItems.SelectedIndex = 1;
-			var cols = f.ctrSTD.flexSTD.Cols;
-			foreach (C1.Win.C1FlexGrid.Column c in cols) c.Width = 77;
-			Select(f, "M8x20");
-
-			f.btnUpdate.RaiseClick();
-
-			Assert.All(cols.Cast<C1.Win.C1FlexGrid.Column>(), c => Assert.Equal(77, c.Width));
 		}
 
 		[Fact]
