@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Data;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.DB;
@@ -13,6 +12,7 @@ using CadSystem;
 using DevComponents.DotNetBar;
 using Xunit;
 using static Tests.CatalogueRows;
+using static Tests.MainWindow;
 
 namespace Tests
 {
@@ -26,12 +26,8 @@ namespace Tests
 		/// <summary>Opens the main window and does the user's action while the handler answers the dialogs.</summary>
 		static void Run(Action<frmAdmin> act, Action<Form> handler, Action<frmAdmin> check = null)
 		{
-			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
-			INI.Read();
-			using (var f = new frmAdmin())
+			using (var f = Open())
 			{
-				f.Show();
-				Application.DoEvents();
 				var worker = new List<string>();
 				using (var d = new Dialogs(x => { if (x.InvokeRequired) { worker.Add(x.GetType().Name); x.BeginInvoke(new Action(() => Dialogs.Close(x, DialogResult.Cancel))); } else handler(x); }))
 				{
@@ -49,13 +45,6 @@ namespace Tests
 					Assert.NotNull(fired);
 				}
 			}
-		}
-
-		/// <summary>A control of a form or control by its field (or, in VB, property) name.</summary>
-		static T Field<T>(object o, string name)
-		{
-			const BindingFlags all = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance;
-			return (T)(o.GetType().GetField(name, all)?.GetValue(o) ?? o.GetType().GetProperty(name, all).GetValue(o));
 		}
 
 		/// <summary>Answers any dialog but the progress dialog, which closes itself.</summary>
@@ -172,14 +161,7 @@ namespace Tests
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8", "Nuts/M10");
 			Unfinished(files[3]);
 			File.WriteAllText(Path.Combine(cat.Std, "Bolts", "readme.txt"), "");
-			var drop = new DataObject(DataFormats.FileDrop, new[] { Path.Combine(cat.Std, "Bolts"), files[2] });
-			Run(f =>
-			{
-				var e = new DragEventArgs(drop, 0, 0, 0, DragDropEffects.All, DragDropEffects.None);
-				typeof(Control).GetMethod("OnDragEnter", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(f, new object[] { e });
-				Assert.Equal(DragDropEffects.Link, e.Effect);
-				typeof(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(f, new object[] { e });
-			}, d => { Answer(d, DialogResult.Yes); });
+			Run(f => Assert.Equal(DragDropEffects.Link, Drop(f, Path.Combine(cat.Std, "Bolts"), files[2])), d => { Answer(d, DialogResult.Yes); });
 			Assert.Equal(files.Take(3).OrderBy(x => x), Column("SELECT filepath FROM documents").OrderBy(x => x));
 		}
 
@@ -226,9 +208,9 @@ namespace Tests
 			{
 				if (d.GetType().Name == "frmPartEditor")
 				{
-					d.Controls.Find("txtBranch", true)[0].Text = "Washers";
-					((NumericUpDown)d.Controls.Find("nudVariants", true)[0]).Value = 3;
-					((DataTable)((DataGridView)d.Controls.Find("grid", true)[0]).DataSource).Rows.Add("Size", "INPUT", "", "M8", "M10", "M12");
+					Find<TextBox>(d, "txtBranch").Text = "Washers";
+					Find<NumericUpDown>(d, "nudVariants").Value = 3;
+					((DataTable)Find<DataGridView>(d, "grid").DataSource).Rows.Add("Size", "INPUT", "", "M8", "M10", "M12");
 					((Button)d.AcceptButton).PerformClick();
 				}
 				else Answer(d);
@@ -318,7 +300,7 @@ namespace Tests
 			Field<Button>(d, "btnStart").PerformClick();
 			var close = Field<Button>(d, "btnClose");
 			for (int i = 0; i < 1000 && !close.Visible; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(10); }
-			Assert.Empty(((ListBox)steps[2].Controls.Find("lstErrors", true)[0]).Items);
+			Assert.Empty(Find<ListBox>(steps[2], "lstErrors").Items);
 			close.PerformClick();
 		}
 
@@ -347,7 +329,7 @@ namespace Tests
 			MakeLibrary(cat, "Pins", "Rivets");
 			Run(f =>
 			{
-				f.ctrSTD.tvwCat.SelectedNode = (AlleVia.SMAP.Document.CatNode)f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Single(n => n.Text == "Pins");
+				SelectCategory(f, "Pins");
 				Field<BaseItem>(f, "mitUpgradeCategory").RaiseClick();
 			}, d =>
 			{

@@ -18,6 +18,7 @@ using DevComponents.DotNetBar;
 using SMAP6.DBAdmin;
 using Xunit;
 using static Tests.CatalogueRows;
+using static Tests.MainWindow;
 
 namespace Tests
 {
@@ -45,18 +46,9 @@ namespace Tests
 		}
 
 		/// <summary>What Main does after the licence check; the grid starts with the characteristics.</summary>
-		static frmAdmin Open()
-		{
-			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
-			INI.Read();
-			INI.StdMode = STD.STDPState.MerksOnly;
-			var f = new frmAdmin();
-			f.Show();
-			Application.DoEvents();
-			return f;
-		}
+		static frmAdmin Open() => MainWindow.Open(STD.STDPState.MerksOnly);
 
-		static string Label(frmAdmin f, string name) => ((LabelItem)typeof(frmAdmin).GetField(name, Any).GetValue(f)).Text;
+		static string Label(frmAdmin f, string name) => Field<LabelItem>(f, name).Text;
 
 		static string[] Rows(frmAdmin f)
 		{
@@ -71,8 +63,6 @@ namespace Tests
 		}
 
 		static string[] Cols(frmAdmin f) => f.ctrSTD.flexSTD.Cols.Cast<C1.Win.C1FlexGrid.Column>().Where(c => c.Visible).Select(c => c.Caption).ToArray();
-
-		static void SelectCat(frmAdmin f, string key) => f.ctrSTD.tvwCat.SelectedNode = (CatNode)f.ctrSTD.tvwCat.NodesHT[key];
 
 		/// <summary>Selects the grid rows of these parts, as a click and Ctrl+clicks do.</summary>
 		static void Select(frmAdmin f, params string[] parts)
@@ -98,11 +88,9 @@ namespace Tests
 			}
 		}
 
-		static T Find<T>(Form f, string name) where T : Control => (T)f.Controls.Find(name, true).Single();
-
 		static void Key(frmAdmin f, Keys k)
 		{
-			typeof(Control).GetMethod("OnKeyDown", Any).Invoke(f, new object[] { new KeyEventArgs(k) });
+			Call(f, "OnKeyDown", new KeyEventArgs(k));
 			Application.DoEvents();
 		}
 
@@ -117,7 +105,7 @@ namespace Tests
 			Assert.Equal("Bolts", tree.SelectedNode.Text);
 			Assert.Equal(new[] { "M8x20", "M8x30" }, Rows(f));
 
-			SelectCat(f, "NUTS");
+			SelectCategory(f, "Nuts");
 
 			Assert.Equal(new[] { "M8" }, Rows(f));
 			Assert.Equal(new[] { "1", "1", "3", "4" }, new[] { "lblSelCatsCount", "lblSelPartsCount", "lblTotalCatsCount", "lblTotalPartsCount" }.Select(n => Label(f, n)));
@@ -251,7 +239,7 @@ namespace Tests
 			var g = f.ctrSTD.flexSTD;
 			Select(f, "M8x20");
 			Cursor.Position = g.PointToScreen(new System.Drawing.Point(40, Enumerable.Range(0, g.Height).First(y => g.HitTest(40, y).Row == 1)));
-			Run(() => typeof(Control).GetMethod("OnDoubleClick", Any).Invoke(g, new object[] { EventArgs.Empty }), edit);
+			Run(() => Call(g, "OnDoubleClick", EventArgs.Empty), edit);
 			Assert.Equal("35", Cell(f, "M8x20", "Length"));
 		}
 
@@ -350,7 +338,7 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_browse_p8");
 			var files = Catalogue(cat);
 			using var f = Open();
-			SelectCat(f, "NUTS");
+			SelectCategory(f, "Nuts");
 			Select(f, "M8");
 
 			var seen = Run(() => Key(f, Keys.Shift | Keys.Delete));

@@ -13,25 +13,13 @@ using AlleVia.SMAP.DBAdmin;
 using AlleVia.SMAP.Document;
 using Xunit;
 using static Tests.CatalogueRows;
+using static Tests.MainWindow;
 
 namespace Tests
 {
 	/// <summary>The category commands and settings dialogs of the main window, behind the licence check.</summary>
 	public class CategoryJobsTests
 	{
-		/// <summary>What Main does after the licence check.</summary>
-		static frmAdmin Open()
-		{
-			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
-			INI.Read();
-			var f = new frmAdmin();
-			f.Show();
-			Application.DoEvents();
-			return f;
-		}
-
-		static CatNode Node(frmAdmin f, string path) => (CatNode)f.ctrSTD.tvwCat.NodesHT[path.ToUpper()];
-
 		/// <summary>Makes and registers part files "Branch/Name" with the category branch given (sub-branches by '/') and version.</summary>
 		static void Register(TestCatalogue cat, string branch, int version, params string[] names)
 		{
@@ -39,15 +27,6 @@ namespace Tests
 			foreach (string p in files) CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = branch, GUID = "g-" + branch, Version = version }, null, "Steel");
 			TestCatalogue.RegisterFiles(files);
 		}
-
-		static void Select(frmAdmin f, string path) { f.ctrSTD.tvwCat.SelectedNode = Node(f, path); Application.DoEvents(); }
-
-		static object Field(object o, string name) => o.GetType().GetField(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(o);
-
-		static T Item<T>(frmAdmin f, string name) => (T)Field(f, name);
-
-		static void Call(object o, string method, params object[] args) =>
-			o.GetType().GetMethod(method, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(o, args);
 
 		[Fact]
 		public void DeleteCategoryRemovesItAndItsSubCategoriesOnly()
@@ -59,7 +38,7 @@ namespace Tests
 			using (var f = Open())
 			using (var d = new Dialogs(w => Dialogs.Close(w, DialogResult.Yes)))
 			{
-				Select(f, "Fasteners");
+				SelectCategory(f, "Fasteners");
 				f.btnCategoryDelete.RaiseClick();
 				Assert.Equal(new[] { "FastenersX" }, Column("SELECT branch FROM categories"));
 				Assert.Equal(1L, BaseDB.Scalar("SELECT COUNT(*) FROM documents"));
@@ -77,7 +56,7 @@ namespace Tests
 			Register(cat, "Pins", 1, "A");
 			using (var f = Open())
 			{
-				Select(f, "Fasteners");
+				SelectCategory(f, "Fasteners");
 				f.btnCategorySetPriority.SubItems[2].RaiseClick();
 				Assert.Equal(new[] { "Fasteners\\Nuts 3", "Fasteners\\Screws 3", "Pins 0" },
 					BaseDB.Select("SELECT branch, priority FROM categories ORDER BY branch").Rows.Cast<System.Data.DataRow>().Select(r => r[0] + " " + r[1]));
@@ -105,7 +84,7 @@ namespace Tests
 				else if (!(w is SMAP6.DBAdmin.frmPropsProgress)) Dialogs.Close(w, DialogResult.OK);
 			}))
 			{
-				Select(f, "Fasteners");
+				SelectCategory(f, "Fasteners");
 				f.btnCategoryAddCutomProp.RaiseClick();
 				Assert.Equal(new[] { "Fasteners\\Nuts ACME", "Fasteners\\Screws ACME" },
 					BaseDB.Select("SELECT c.branch, v.value FROM catpropvalues v JOIN categories c ON c.id_cat=v.id_cat JOIN properties p ON p.id_prop=v.id_prop WHERE p.name='Supplier' ORDER BY c.branch").Rows.Cast<System.Data.DataRow>().Select(r => r[0] + " " + r[1]));
@@ -147,11 +126,11 @@ namespace Tests
 			using (var f = Open())
 			{
 				var top = Node(f, "Fasteners");
-				Select(f, "Fasteners");
+				SelectCategory(f, "Fasteners");
 				top.Collapse(false);
-				Item<DevComponents.DotNetBar.BaseItem>(f, "mitCatExpand").RaiseClick();
+				Field<DevComponents.DotNetBar.BaseItem>(f, "mitCatExpand").RaiseClick();
 				Assert.True(top.IsExpanded && Node(f, "Fasteners\\Screws").IsExpanded);
-				Item<DevComponents.DotNetBar.BaseItem>(f, "mitCatCollapse").RaiseClick();
+				Field<DevComponents.DotNetBar.BaseItem>(f, "mitCatCollapse").RaiseClick();
 				Assert.False(top.IsExpanded || Node(f, "Fasteners\\Screws").IsExpanded);
 				f.Close();
 			}
@@ -165,7 +144,7 @@ namespace Tests
 			var nuts = cat.RegisterMultiPart("Nuts/Table", 1);
 			using (var f = Open())
 			{
-				f.ctrSTD.tvwCat.SelectedNode = Node(f, "Screws");
+				SelectCategory(f, "Screws");
 				f.btnCategoryGenerate.RaiseClick();
 				Assert.All(screws, p => Assert.True(File.Exists(p)));
 				Assert.False(File.Exists(nuts[0]));
@@ -198,10 +177,7 @@ namespace Tests
 				f.btnLogFile.RaiseClick();
 				Assert.True(INI.bLog);
 				Assert.Equal(log, INI.sLogPath);
-				var drop = new DragEventArgs(new DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.All, DragDropEffects.None);
-				var call = (Action<string, DragEventArgs>)((m, e) => typeof(Control).GetMethod(m, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(f, new object[] { e }));
-				call("OnDragEnter", drop);
-				call("OnDragDrop", drop);
+				Drop(f, files);
 				f.Close();
 			}
 			INI.bLog = false;
@@ -216,7 +192,7 @@ namespace Tests
 			cat.Register("Bolts/M8x20");
 			using (var f = Open())
 			{
-				var box = Item<CheckBoxItemC>(f, "chkReadSEInfo");
+				var box = Field<CheckBoxItemC>(f, "chkReadSEInfo");
 				Assert.False(box.Visible);   // the CAD stand-in is no SolidEdge
 				Assert.False(f._bReadSEInfo);
 				box.Visible = true;          // as under SolidEdge
@@ -243,7 +219,7 @@ namespace Tests
 			using (var f = Open())
 			{
 				Assert.Equal(new[] { "Nuts/0", "Screws/2" }, top(f));
-				var options = Item<CatViewerSettingsItem>(f, "catViewerSettings");
+				var options = Field<CatViewerSettingsItem>(f, "catViewerSettings");
 				options.SubItems[1].RaiseClick();   // original categories
 				Assert.Equal(new[] { "Nuts/0", "Screws (1)/0", "Screws (2)/0" }, top(f));
 				options.SubItems[3].RaiseClick();   // merge branches
@@ -272,14 +248,14 @@ namespace Tests
 			using (var f = Open())
 			using (var d = new Dialogs(w => { about.Add(string.Join("|", w.Controls.Cast<Control>().SelectMany(c => c.Controls.Cast<Control>()).Select(c => c.Text))); Dialogs.Close(w, DialogResult.OK); }))
 			{
-				var look = Item<StyleOptionButton>(f, "btnAppearance");
+				var look = Field<StyleOptionButton>(f, "btnAppearance");
 				look.SubItems[1].RaiseClick();
 				Assert.Equal(look.SubItems[1].Tag.ToString(), BaseSettings.SettingsManagerRoaming.Get("Appearance", "Style", null));
 				Call(f, "OnKeyDown", new KeyEventArgs(Keys.F1));
-				Item<HelpButtonC>(f, "btnHelpSwitch").RaiseClick();
+				Field<HelpButtonC>(f, "btnHelpSwitch").RaiseClick();
 				Assert.Equal("False", BaseSettings.SettingsManagerRoaming.Get("Help", "ShowHelp", null));
 				Call(f, "OnKeyDown", new KeyEventArgs(Keys.F1));
-				Item<ToolStripMenuItemC>(f, "btnAbout").RaiseClick();
+				Field<ToolStripMenuItemC>(f, "btnAbout").RaiseClick();
 				f.Close();
 			}
 			Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", null);
@@ -309,7 +285,7 @@ namespace Tests
 				else Dialogs.Close(w, DialogResult.No);
 			}))
 			{
-				Select(f, "Screws");
+				SelectCategory(f, "Screws");
 				f.btnCategoryGenerateAll.RaiseClick();   // says all are generated
 				f.btnCategoryDelete.RaiseClick();        // answered No
 				f.btnLogFile.RaiseClick();

@@ -13,6 +13,7 @@ using AlleVia.SMAP.GUIDS;
 using AlleVia.SMAP.PartEditor;
 using Xunit;
 using static Tests.CatalogueRows;
+using static Tests.MainWindow;
 
 namespace Tests
 {
@@ -24,8 +25,6 @@ namespace Tests
 
 		/// <summary>Answers every dialog: fills it in, then closes it with OK.</summary>
 		static Dialogs Answer(Action<Form> fill) => new Dialogs(f => { fill(f); Dialogs.Close(f, DialogResult.OK); });
-
-		static T Find<T>(Form f, string name) where T : Control => (T)f.Controls.Find(name, true).Single();
 
 		[Fact]
 		public void AddSinglePartWritesAPartThatRegisters()

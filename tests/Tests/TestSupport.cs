@@ -3,12 +3,15 @@ using System.Collections.Generic;
 using System.Data;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using AlleVia.Common.Streams;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.Cad;
 using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.Base.DB.Executive;
+using AlleVia.SMAP.DBAdmin;
+using AlleVia.SMAP.Document;
 using AlleVia.SMAP.Utilities.Importing;
 using Mono.Data.Sqlite;
 
@@ -144,6 +147,52 @@ namespace Tests
 			}
 			return file;
 		}
+	}
+
+	/// <summary>The main window as Main opens it, and what the user reaches in it and in the program's forms.</summary>
+	public static class MainWindow
+	{
+		/// <summary>What Main does after the licence check; with a mode, the grid starts with its columns.</summary>
+		public static frmAdmin Open(STD.STDPState? mode = null)
+		{
+			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
+			INI.Read();
+			if (mode != null) INI.StdMode = mode.Value;
+			var f = new frmAdmin();
+			f.Show();
+			Application.DoEvents();
+			return f;
+		}
+
+		/// <summary>The category node of the branch (sub-branches by '\').</summary>
+		public static CatNode Node(frmAdmin f, string branch) => (CatNode)f.ctrSTD.tvwCat.NodesHT[branch.ToUpper()];
+
+		/// <summary>Selects the category node of the branch, as a click does.</summary>
+		public static void SelectCategory(frmAdmin f, string branch) { f.ctrSTD.tvwCat.SelectedNode = Node(f, branch); Application.DoEvents(); }
+
+		/// <summary>A control of a form or control by its field (or, in VB, property) name.</summary>
+		public static T Field<T>(object o, string name)
+		{
+			const BindingFlags all = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance;
+			return (T)(o.GetType().GetField(name, all)?.GetValue(o) ?? o.GetType().GetProperty(name, all).GetValue(o));
+		}
+
+		/// <summary>Calls a protected method, such as the event methods (OnKeyDown) that the user's input calls.</summary>
+		public static void Call(object o, string method, params object[] args) =>
+			o.GetType().GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(o, args);
+
+		/// <summary>Drags the files or folders onto the window and drops them; returns the effect the window offered when they entered.</summary>
+		public static DragDropEffects Drop(frmAdmin f, params string[] paths)
+		{
+			var e = new DragEventArgs(new DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.All, DragDropEffects.None);
+			Call(f, "OnDragEnter", e);
+			var offered = e.Effect;
+			Call(f, "OnDragDrop", e);
+			return offered;
+		}
+
+		/// <summary>The one control of that name in the form or control.</summary>
+		public static T Find<T>(Control c, string name) where T : Control => (T)c.Controls.Find(name, true).Single();
 	}
 
 	/// <summary>

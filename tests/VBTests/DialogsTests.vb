@@ -7,6 +7,7 @@ Imports AlleVia.SMAP.Document
 Imports C1.Win.C1FlexGrid
 Imports SMAP6.DBAdmin
 Imports Tests
+Imports Tests.MainWindow
 Imports Xunit
 
 Public Class DialogsTests
@@ -18,10 +19,6 @@ Public Class DialogsTests
         db.Dispose()
     End Sub
 
-    Private Shared Function Grid(f As Form, name As String) As C1FlexGrid
-        Return CType(f.Controls.Find(name, True)(0), C1FlexGrid)
-    End Function
-
     <Fact>
     Public Sub PriorityNamesEditedInTheGridReplaceTheStoredOnes()
         Dim lang As String = CInt(Core.DbLanguage).ToString()
@@ -29,7 +26,7 @@ Public Class DialogsTests
         PriorityDisp.Reload()
         Using f As New frmPrior()
             f.Show()
-            Dim g = Grid(f, "C1FlexGrid1")
+            Dim g = Find(Of C1FlexGrid)(f, "C1FlexGrid1")
             Assert.Equal("Old", g(3, lang))
             g(3, lang) = "High"
             g(5, lang) = Nothing
@@ -54,7 +51,7 @@ Public Class DialogsTests
         Dim coll As New StringDictionary()
         coll.Add("1", "unexpected error")
         Using f As New frmShowList()
-            Dim g = Grid(f, "flexList")
+            Dim g = Find(Of C1FlexGrid)(f, "flexList")
             f.m_LoadData(errs)
             Assert.Equal(3, g.Rows.Count)
             Assert.Equal({"/std/a.par", "locked", "/std/b.par", "no stream"}, {g(1, "Path"), g(1, "Message"), g(2, "Path"), g(2, "Message")})

@@ -7,6 +7,7 @@ Imports AlleVia.SMAP.Base.DB
 Imports AlleVia.SMAP.DBAdmin
 Imports C1.Win.C1FlexGrid
 Imports Tests
+Imports Tests.MainWindow
 Imports Xunit
 
 ' The tests share the static settings (catalogue name, folders): one at a time.
@@ -38,16 +39,6 @@ Public Class SettingsDialogsTests
         db.Dispose()
     End Sub
 
-    ''' <summary>What Main does after the licence check.</summary>
-    Private Shared Function OpenMain() As frmAdmin
-        frmAdmin.Mode = frmAdmin.SMAP_MODE.RT
-        INI.Read()
-        Dim f As New frmAdmin()
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
-
     ''' <summary>Clicks the item and lets answer fill in and close the dialog it opens.</summary>
     Private Shared Sub Run(item As DevComponents.DotNetBar.BaseItem, answer As Action(Of Form))
         Using New Dialogs(answer)
@@ -55,13 +46,9 @@ Public Class SettingsDialogsTests
         End Using
     End Sub
 
-    Private Shared Function Find(Of T As Control)(f As Form, name As String) As T
-        Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
-
     <Fact>
     Public Sub TickedPropertiesBecomeTheGridColumnsAndFullPathShowsThePathColumn()
-        Using f = OpenMain()
+        Using f = MainWindow.Open()
             f.cmbShowItems.SelectedIndex = 2 ' selected properties
             Run(f.btnSelectedProperties, Sub(d)
                                                 Dim g = Find(Of C1FlexGrid)(d, "flexProp")
@@ -84,7 +71,7 @@ Public Class SettingsDialogsTests
     <Fact>
     Public Sub PriorityNamesAndTheirUseAreSavedToTheCatalogueAndSettings()
         Dim lang As String = CInt(Core.DbLanguage).ToString()
-        Using f = OpenMain()
+        Using f = MainWindow.Open()
             Run(f.btnPriorities, Sub(d)
                                         Dim g = Find(Of C1FlexGrid)(d, "C1FlexGrid1")
                                         g(3, lang) = "High"
