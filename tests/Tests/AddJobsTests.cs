@@ -3,9 +3,7 @@ using System.Collections.Generic;
 using System.Data;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Windows.Forms;
-using AlleVia.Common.Streams;
 using AlleVia.SMAP.Base;
 using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.DBAdmin;
@@ -13,11 +11,12 @@ using AlleVia.SMAP.Utilities.Importing;
 using CadSystem;
 using DevComponents.DotNetBar;
 using Xunit;
+using static Tests.CatalogueRows;
+using static Tests.MainWindow;
 
 namespace Tests
 {
 	/// <summary>The jobs that add and update parts and the catalogue commands, behind the licence check.</summary>
-	[Collection("Catalogue database")]
 	public class AddJobsTests
 	{
 		/// <summary>Opens the main window and clicks the item while the handler answers the dialogs.</summary>
@@ -27,12 +26,8 @@ namespace Tests
 		/// <summary>Opens the main window and does the user's action while the handler answers the dialogs.</summary>
 		static void Run(Action<frmAdmin> act, Action<Form> handler, Action<frmAdmin> check = null)
 		{
-			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
-			INI.Read();
-			using (var f = new frmAdmin())
+			using (var f = Open())
 			{
-				f.Show();
-				Application.DoEvents();
 				var worker = new List<string>();
 				using (var d = new Dialogs(x => { if (x.InvokeRequired) { worker.Add(x.GetType().Name); x.BeginInvoke(new Action(() => Dialogs.Close(x, DialogResult.Cancel))); } else handler(x); }))
 				{
@@ -52,20 +47,8 @@ namespace Tests
 			}
 		}
 
-		/// <summary>A control of a form or control by its field (or, in VB, property) name.</summary>
-		static T Field<T>(object o, string name)
-		{
-			const BindingFlags all = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance;
-			return (T)(o.GetType().GetField(name, all)?.GetValue(o) ?? o.GetType().GetProperty(name, all).GetValue(o));
-		}
-
 		/// <summary>Answers any dialog but the progress dialog, which closes itself.</summary>
 		static void Answer(Form d, DialogResult r = DialogResult.OK) { if (!(d is frmProgress)) Dialogs.Close(d, r); }
-
-		static int Count(string sql, params object[] p) => Convert.ToInt32(BaseDB.Select(sql, p).Rows[0][0]);
-
-		/// <summary>The first column of a query's rows, as text.</summary>
-		static string[] Column(string sql, params object[] p) => BaseDB.Select(sql, p).Rows.Cast<DataRow>().Select(r => Convert.ToString(r[0])).ToArray();
 
 		/// <summary>The resume files of an unfinished "Add parts" run of these files.</summary>
 		static void Unfinished(params string[] files)
@@ -178,36 +161,22 @@ namespace Tests
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8", "Nuts/M10");
 			Unfinished(files[3]);
 			File.WriteAllText(Path.Combine(cat.Std, "Bolts", "readme.txt"), "");
-			var drop = new DataObject(DataFormats.FileDrop, new[] { Path.Combine(cat.Std, "Bolts"), files[2] });
-			Run(f =>
-			{
-				var e = new DragEventArgs(drop, 0, 0, 0, DragDropEffects.All, DragDropEffects.None);
-				typeof(Control).GetMethod("OnDragEnter", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(f, new object[] { e });
-				Assert.Equal(DragDropEffects.Link, e.Effect);
-				typeof(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(f, new object[] { e });
-			}, d => { Answer(d, DialogResult.Yes); });
+			Run(f => Assert.Equal(DragDropEffects.Link, Drop(f, Path.Combine(cat.Std, "Bolts"), files[2])), d => { Answer(d, DialogResult.Yes); });
 			Assert.Equal(files.Take(3).OrderBy(x => x), Column("SELECT filepath FROM documents").OrderBy(x => x));
 		}
 
 		/// <summary>The delivered library (QuickDB in the SMAP folder): per category a multi-part source file of two parts.</summary>
 		static void MakeLibrary(TestCatalogue cat, params string[] branches)
 		{
-			string sql = File.ReadAllText(Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "quickdb.sql", SearchOption.AllDirectories).First()) + "INSERT INTO dbinfo VALUES ('version', '7');";
+			string rows = "INSERT INTO dbinfo VALUES ('version', '7');";
 			for (int i = 1; i <= branches.Length; i++)
 			{
 				string b = branches[i - 1], src = b + "/" + b + ".prt";
-				var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = b, GUID = "g-" + b, Version = 2 };
-				s.Properties.Add(new SMAPProp { GUID = "p-len", Name = "Length", Class = PROP_CLASS.INPUT });
-				s.Variants.Add(new Dictionary<string, string> { { "p-len", "10" } }); s.Variants.Add(new Dictionary<string, string> { { "p-len", "20" } });
-				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(Path.Combine(cat.Std, src), s, null, "Steel");
-				sql += $"INSERT INTO categories VALUES ({i}, '{b}', '{b}', 2, 'g-{b}');" +
+				cat.MakeMultiPart(b + "/" + b, 2, 2);
+				rows += $"INSERT INTO categories VALUES ({i}, '{b}', '{b}', 2, 'g-{b}');" +
 					$"INSERT INTO documents VALUES ({2 * i - 1}, {i}, '{b}/{b}_1.prt', '{src}', '{b}_1', 'd{2 * i - 1}'), ({2 * i}, {i}, '{b}/{b}_2.prt', '{src}', '{b}_2', 'd{2 * i}');";
 			}
-			using (var c = new Mono.Data.Sqlite.SqliteConnection("Data Source=" + Path.Combine(cat.Dir, AlleVia.SMAP.Base.DB.Executive.QuickDBTools.FileName) + ";Version=3"))
-			{
-				c.Open();
-				new Mono.Data.Sqlite.SqliteCommand(sql, c).ExecuteNonQuery();
-			}
+			cat.QuickDb(rows);
 		}
 
 		[Fact]
@@ -239,9 +208,9 @@ namespace Tests
 			{
 				if (d.GetType().Name == "frmPartEditor")
 				{
-					d.Controls.Find("txtBranch", true)[0].Text = "Washers";
-					((NumericUpDown)d.Controls.Find("nudVariants", true)[0]).Value = 3;
-					((DataTable)((DataGridView)d.Controls.Find("grid", true)[0]).DataSource).Rows.Add("Size", "INPUT", "", "M8", "M10", "M12");
+					Find<TextBox>(d, "txtBranch").Text = "Washers";
+					Find<NumericUpDown>(d, "nudVariants").Value = 3;
+					((DataTable)Find<DataGridView>(d, "grid").DataSource).Rows.Add("Size", "INPUT", "", "M8", "M10", "M12");
 					((Button)d.AcceptButton).PerformClick();
 				}
 				else Answer(d);
@@ -281,13 +250,8 @@ namespace Tests
 		/// <summary>Registers the parts, then makes their files version 2 of their categories.</summary>
 		static string[] NewVersions(TestCatalogue cat, params string[] parts)
 		{
-			var files = cat.Register(parts);
-			foreach (string p in files)
-			{
-				string b = Path.GetFileName(Path.GetDirectoryName(p));
-				AlleVia.SMAP.Base.Cad.CadServer.CADMan.GeneratePart(p, new SMAPStream { Branch = b, GUID = "g-" + b, Version = 2 }, null, "Steel");
-			}
-			return files;
+			cat.Register(parts);
+			return cat.MakeParts(2, parts);
 		}
 
 		[Fact]
@@ -336,7 +300,7 @@ namespace Tests
 			Field<Button>(d, "btnStart").PerformClick();
 			var close = Field<Button>(d, "btnClose");
 			for (int i = 0; i < 1000 && !close.Visible; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(10); }
-			Assert.Empty(((ListBox)steps[2].Controls.Find("lstErrors", true)[0]).Items);
+			Assert.Empty(Find<ListBox>(steps[2], "lstErrors").Items);
 			close.PerformClick();
 		}
 
@@ -365,7 +329,7 @@ namespace Tests
 			MakeLibrary(cat, "Pins", "Rivets");
 			Run(f =>
 			{
-				f.ctrSTD.tvwCat.SelectedNode = (AlleVia.SMAP.Document.CatNode)f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Single(n => n.Text == "Pins");
+				SelectCategory(f, "Pins");
 				Field<BaseItem>(f, "mitUpgradeCategory").RaiseClick();
 			}, d =>
 			{

@@ -17,11 +17,12 @@ using CadSystem;
 using DevComponents.DotNetBar;
 using SMAP6.DBAdmin;
 using Xunit;
+using static Tests.CatalogueRows;
+using static Tests.MainWindow;
 
 namespace Tests
 {
 	/// <summary>Browsing, finding and the part commands of the main window, behind the licence check.</summary>
-	[Collection("Catalogue database")]
 	public class BrowseJobsTests
 	{
 		const string BoltGuid = "0123456789abcdef0123456789abcdef", LenGuid = "11112222333344445555666677778888";
@@ -39,24 +40,15 @@ namespace Tests
 				s.Variants.Add(new Dictionary<string, string> { { LenGuid, parts[i][2] } });
 				CadServer.CADMan.GeneratePart(files[i], s, new Dictionary<string, string> { { "Author", "ann" } }, "Steel");
 			}
-			new Import().Import_STD(new CountableWrapStringDict(files), false, false, "Adding", false, 1);
+			TestCatalogue.RegisterFiles(files);
 			CadServer.CADMan.Quit();
 			return files;
 		}
 
 		/// <summary>What Main does after the licence check; the grid starts with the characteristics.</summary>
-		static frmAdmin Open()
-		{
-			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
-			INI.Read();
-			INI.StdMode = STD.STDPState.MerksOnly;
-			var f = new frmAdmin();
-			f.Show();
-			Application.DoEvents();
-			return f;
-		}
+		static frmAdmin Open() => MainWindow.Open(STD.STDPState.MerksOnly);
 
-		static string Label(frmAdmin f, string name) => ((LabelItem)typeof(frmAdmin).GetField(name, Any).GetValue(f)).Text;
+		static string Label(frmAdmin f, string name) => Field<LabelItem>(f, name).Text;
 
 		static string[] Rows(frmAdmin f)
 		{
@@ -71,8 +63,6 @@ namespace Tests
 		}
 
 		static string[] Cols(frmAdmin f) => f.ctrSTD.flexSTD.Cols.Cast<C1.Win.C1FlexGrid.Column>().Where(c => c.Visible).Select(c => c.Caption).ToArray();
-
-		static void SelectCat(frmAdmin f, string key) => f.ctrSTD.tvwCat.SelectedNode = (CatNode)f.ctrSTD.tvwCat.NodesHT[key];
 
 		/// <summary>Selects the grid rows of these parts, as a click and Ctrl+clicks do.</summary>
 		static void Select(frmAdmin f, params string[] parts)
@@ -98,24 +88,24 @@ namespace Tests
 			}
 		}
 
-		static T Find<T>(Form f, string name) where T : Control => (T)f.Controls.Find(name, true).Single();
-
 		static void Key(frmAdmin f, Keys k)
 		{
-			typeof(Control).GetMethod("OnKeyDown", Any).Invoke(f, new object[] { new KeyEventArgs(k) });
+			Call(f, "OnKeyDown", new KeyEventArgs(k));
 			Application.DoEvents();
 		}
 
-		static object Scalar(string sql, params object[] args) => BaseDB.Scalar(sql, args);
-
 		[Fact]
-		public void G1_SelectingACategoryFillsTheGridAndTheStatusBar()
+		public void G1_TheWindowShowsTheCategoriesAndSelectingOneFillsTheGridAndTheStatusBar()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_g1");
 			Catalogue(cat);
 			using var f = Open();
+			var tree = f.ctrSTD.tvwCat;
+			Assert.Equal(new[] { "Bolts", "Nuts", "Washers" }, tree.Nodes.Cast<TreeNode>().Select(n => n.Text));
+			Assert.Equal("Bolts", tree.SelectedNode.Text);
+			Assert.Equal(new[] { "M8x20", "M8x30" }, Rows(f));
 
-			SelectCat(f, "NUTS");
+			SelectCategory(f, "Nuts");
 
 			Assert.Equal(new[] { "M8" }, Rows(f));
 			Assert.Equal(new[] { "1", "1", "3", "4" }, new[] { "lblSelCatsCount", "lblSelPartsCount", "lblTotalCatsCount", "lblTotalPartsCount" }.Select(n => Label(f, n)));
@@ -168,7 +158,7 @@ namespace Tests
 
 			find.Invoke(f.findManager, new object[] { false });
 			Assert.Equal("Bolts", f.ctrSTD.tvwCat.SelectedNode.Text);
-			Assert.Equal(new[] { Convert.ToInt32(Scalar("SELECT id_doc FROM documents WHERE partname='M8x30'")) }, f.ctrSTD.flexSTD.SelectedIDs);
+			Assert.Equal(new[] { Count("SELECT id_doc FROM documents WHERE partname='M8x30'") }, f.ctrSTD.flexSTD.SelectedIDs);
 
 			f.findManager.Text = "M8";
 			find.Invoke(f.findManager, new object[] { false });
@@ -243,13 +233,13 @@ namespace Tests
 			Run(() => f.btnLaunchPartEditor.RaiseClick(), edit);
 			Assert.Equal("35", Cell(f, "M8x30", "Length"));
 			Assert.Contains("Value.1." + LenGuid + "=35", File.ReadAllLines(files[1]));
-			Assert.Equal("Hex bolts", Scalar("SELECT specification FROM categories WHERE branch='Bolts'"));
+			Assert.Equal("Hex bolts", BaseDB.Scalar("SELECT specification FROM categories WHERE branch='Bolts'"));
 
 			// a double click on a selected row
 			var g = f.ctrSTD.flexSTD;
 			Select(f, "M8x20");
 			Cursor.Position = g.PointToScreen(new System.Drawing.Point(40, Enumerable.Range(0, g.Height).First(y => g.HitTest(40, y).Row == 1)));
-			Run(() => typeof(Control).GetMethod("OnDoubleClick", Any).Invoke(g, new object[] { EventArgs.Empty }), edit);
+			Run(() => Call(g, "OnDoubleClick", EventArgs.Empty), edit);
 			Assert.Equal("35", Cell(f, "M8x20", "Length"));
 		}
 
@@ -295,31 +285,27 @@ namespace Tests
 		public void P5_GenerateWritesTheSelectedParts()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p5");
-			string src = Path.Combine(cat.Std, "Pins", "Pin.prt");
-			var s = new SMAPStream { nStreamType = STREAM_TYPE.stream_multi, Branch = "Pins", GUID = "g-Pins", Version = 1 };
-			s.Properties.Add(new SMAPProp { GUID = LenGuid, Name = "Length", Class = PROP_CLASS.INPUT, Format = VAL_FORMAT.FreeForm });
-			s.Variants.Add(new Dictionary<string, string> { { LenGuid, "10" } });
-			s.Variants.Add(new Dictionary<string, string> { { LenGuid, "12" } });
-			CadServer.CADMan.GeneratePart(src, s, null, "Steel");
-			new Import().Import_STD(new CountableWrapStringDict(new[] { src }), false, false, "Adding", true, 1);
+			var pins = cat.RegisterMultiPart("Pins/Pin", 2);
 			CadServer.CADMan.Quit();
 			using var f = Open();
 			Select(f, "Pin_1", "Pin_2");
 
 			Run(() => f.btnGeneratePart.RaiseClick());
 
-			Assert.Equal(2, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM documents WHERE status=@p0", (int)STATUS.GENERATED)));
-			Assert.Contains("Value.1." + LenGuid + "=12", File.ReadAllLines(Path.Combine(cat.Std, "Pins", "Pin_2.prt")));
+			Assert.Equal(2, Count("SELECT COUNT(*) FROM documents WHERE status=@p0", (int)STATUS.GENERATED));
+			Assert.Contains("Value.1.p-len=20", File.ReadAllLines(pins[1]));
 			Assert.False(CadApplication.IsRunning);
 		}
 
 		[Fact]
-		public void P6_UpdateReadsTheSelectedPartsFromTheirFiles()
+		public void P6_UpdateReadsTheSelectedPartsFromTheirFilesAndKeepsTheUsersColumnWidths()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p6");
 			var files = Catalogue(cat);
 			using var f = Open();
 			f.cmbShowItems.SelectedIndex = 1;
+			var cols = f.ctrSTD.flexSTD.Cols;
+			foreach (C1.Win.C1FlexGrid.Column c in cols) c.Width = 77;
 			CadServer.CADMan.SetFileProperties(files[0], new Dictionary<string, string> { { "Author", "carl" } });
 			CadServer.CADMan.SetFileProperties(files[1], new Dictionary<string, string> { { "Author", "dora" } });
 			Select(f, "M8x20");
@@ -327,6 +313,7 @@ namespace Tests
 			f.btnUpdate.RaiseClick();
 
 			Assert.Equal(new[] { "carl", "ann" }, new[] { Cell(f, "M8x20", "Author"), Cell(f, "M8x30", "Author") });
+			Assert.All(cols.Cast<C1.Win.C1FlexGrid.Column>(), c => Assert.Equal(77, c.Width));
 		}
 
 		[Fact]
@@ -340,7 +327,7 @@ namespace Tests
 			Run(() => Key(f, Keys.Delete));
 
 			Assert.Equal(new[] { "M8x30" }, Rows(f));
-			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM documents WHERE filepath=@p0", files[0])));
+			Assert.Equal(0, Count("SELECT COUNT(*) FROM documents WHERE filepath=@p0", files[0]));
 			Assert.True(File.Exists(files[0]));
 			Assert.Equal("3", Label(f, "lblTotalPartsCount"));
 		}
@@ -351,14 +338,14 @@ namespace Tests
 			using var cat = new TestCatalogue("dbadmin_browse_p8");
 			var files = Catalogue(cat);
 			using var f = Open();
-			SelectCat(f, "NUTS");
+			SelectCategory(f, "Nuts");
 			Select(f, "M8");
 
 			var seen = Run(() => Key(f, Keys.Shift | Keys.Delete));
 
 			Assert.Single(seen);
 			Assert.False(File.Exists(files[2]));
-			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM categories WHERE branch='Nuts'")));
+			Assert.Equal(0, Count("SELECT COUNT(*) FROM categories WHERE branch='Nuts'"));
 			Assert.Equal(new[] { "BOLTS", "WASHERS" }, f.ctrSTD.tvwCat.NodesHT.Keys.Cast<string>().OrderBy(k => k));
 			Assert.Equal("2", Label(f, "lblTotalCatsCount"));
 		}
@@ -373,8 +360,8 @@ namespace Tests
 
 			f.mitSetPartPriority.SubItems[2].RaiseClick();
 
-			Assert.Equal(3, Convert.ToInt32(Scalar("SELECT priority FROM documents WHERE filepath=@p0", files[1])));
-			Assert.Equal(0, Convert.ToInt32(Scalar("SELECT priority FROM documents WHERE filepath=@p0", files[0])));
+			Assert.Equal(3, Count("SELECT priority FROM documents WHERE filepath=@p0", files[1]));
+			Assert.Equal(0, Count("SELECT priority FROM documents WHERE filepath=@p0", files[0]));
 		}
 
 		[Fact]
@@ -398,22 +385,6 @@ namespace Tests
 
 			Assert.Equal(new[] { "Part name", "Coating" }, Cols(f));
 			Assert.Equal(new[] { "Zinc", "Zinc" }, new[] { Cell(f, "M8x20", "Coating"), Cell(f, "M8x30", "Coating") });
-		}
-
-		[Fact]
-		public void GridCommandsKeepTheUsersColumnWidths()
-		{
-			using var cat = new TestCatalogue("dbadmin_browse_cols");
-			Catalogue(cat);
-			using var f = Open();
-			f.cmbShowItems.SelectedIndex = 1;
-			var cols = f.ctrSTD.flexSTD.Cols;
-			foreach (C1.Win.C1FlexGrid.Column c in cols) c.Width = 77;
-			Select(f, "M8x20");
-
-			f.btnUpdate.RaiseClick();
-
-			Assert.All(cols.Cast<C1.Win.C1FlexGrid.Column>(), c => Assert.Equal(77, c.Width));
 		}
 
 		[Fact]

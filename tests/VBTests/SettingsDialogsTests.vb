@@ -5,9 +5,9 @@ Imports AlleVia.SMAP.Base
 Imports AlleVia.SMAP.Base.Cad
 Imports AlleVia.SMAP.Base.DB
 Imports AlleVia.SMAP.DBAdmin
-Imports AlleVia.SMAP.Utilities.Importing
 Imports C1.Win.C1FlexGrid
 Imports Tests
+Imports Tests.MainWindow
 Imports Xunit
 
 ' The tests share the static settings (catalogue name, folders): one at a time.
@@ -32,22 +32,12 @@ Public Class SettingsDialogsTests
             files.Add(Path.Combine(Settings.StandardFolder, "Bolts", "M8x" & mm & ".prt"))
             CadServer.CADMan.GeneratePart(files.Last(), s, Nothing, "Steel")
         Next
-        Call New Import().Import_STD(New CountableWrapStringDict(files.ToArray()), False, False, "Adding", False, 1)
+        TestCatalogue.RegisterFiles(files.ToArray())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         db.Dispose()
     End Sub
-
-    ''' <summary>What Main does after the licence check.</summary>
-    Private Shared Function OpenMain() As frmAdmin
-        frmAdmin.Mode = frmAdmin.SMAP_MODE.RT
-        INI.Read()
-        Dim f As New frmAdmin()
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
 
     ''' <summary>Clicks the item and lets answer fill in and close the dialog it opens.</summary>
     Private Shared Sub Run(item As DevComponents.DotNetBar.BaseItem, answer As Action(Of Form))
@@ -56,13 +46,9 @@ Public Class SettingsDialogsTests
         End Using
     End Sub
 
-    Private Shared Function Find(Of T As Control)(f As Form, name As String) As T
-        Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
-
     <Fact>
     Public Sub TickedPropertiesBecomeTheGridColumnsAndFullPathShowsThePathColumn()
-        Using f = OpenMain()
+        Using f = MainWindow.Open()
             f.cmbShowItems.SelectedIndex = 2 ' selected properties
             Run(f.btnSelectedProperties, Sub(d)
                                                 Dim g = Find(Of C1FlexGrid)(d, "flexProp")
@@ -85,7 +71,7 @@ Public Class SettingsDialogsTests
     <Fact>
     Public Sub PriorityNamesAndTheirUseAreSavedToTheCatalogueAndSettings()
         Dim lang As String = CInt(Core.DbLanguage).ToString()
-        Using f = OpenMain()
+        Using f = MainWindow.Open()
             Run(f.btnPriorities, Sub(d)
                                         Dim g = Find(Of C1FlexGrid)(d, "C1FlexGrid1")
                                         g(3, lang) = "High"
