@@ -8,6 +8,7 @@ dotnet build DBAdmin.sln -c Release -nologo -v q
 RUNNER=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe
 export MONO_IOMAP=all
 OUT=$(mktemp -d)
+export TMPDIR=$(mktemp -d)   # the tests' temp folder: no settings saved by an earlier run of the program
 set +e
 RC=0
 for dll in tests/*/bin/Release/net48/*Tests.dll; do

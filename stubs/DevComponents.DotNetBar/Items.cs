@@ -303,7 +303,7 @@ namespace DevComponents.DotNetBar
 
 		public string Name { get; set; } = "";
 		public eShortcut Shortcut { get; set; }
-		public string Text { get => text; set { text = value ?? ""; Apply(i => i.Text = text); } }
+		public string Text { get => text; set { text = value ?? ""; if (text != "") Apply(i => i.Text = text); } }
 		public bool Enabled { get => enabled; set { enabled = value; Apply(i => i.Enabled = value); } }
 		public bool Visible { get => visible; set { visible = value; Apply(i => i.Visible = value); } }
 		public Image Image { get => image; set { image = value; if (value != null) Apply(i => { if (i is ButtonItem b) b.Image = value; }); } }

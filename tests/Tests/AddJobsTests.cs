@@ -209,6 +209,7 @@ namespace Tests
 				if (d.GetType().Name == "frmPartEditor")
 				{
 					Find<TextBox>(d, "txtBranch").Text = "Washers";
+					Find<TextBox>(d, "txtSpec").Text = "DIN 125";
 					Find<NumericUpDown>(d, "nudVariants").Value = 3;
 					((DataTable)Find<DataGridView>(d, "grid").DataSource).Rows.Add("Size", "INPUT", "", "M8", "M10", "M12");
 					((Button)d.AcceptButton).PerformClick();
@@ -217,6 +218,7 @@ namespace Tests
 			}, f => Assert.Contains("Washers", f.ctrSTD.tvwCat.Nodes.Cast<TreeNode>().Select(n => n.Text)));
 			var made = Column("SELECT d.filepath FROM documents d JOIN categories c ON c.id_cat=d.id_cat WHERE c.branch='Washers' AND d.status=@p0", (int)STATUS.GENERATED);
 			Assert.Equal(3, made.Count(File.Exists));
+			Assert.Equal("DIN 125", BaseDB.Scalar("SELECT specification FROM categories WHERE branch='Washers'"));
 		}
 
 		[Fact]

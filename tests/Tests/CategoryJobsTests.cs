@@ -125,6 +125,7 @@ namespace Tests
 			Register(cat, "Fasteners/Nuts", 1, "M8");
 			using (var f = Open())
 			{
+				Assert.All(new[] { "mitCatExpand", "mitCatCollapse" }, n => Assert.NotEmpty(Field<DevComponents.DotNetBar.BaseItem>(f, n).Text));
 				var top = Node(f, "Fasteners");
 				SelectCategory(f, "Fasteners");
 				top.Collapse(false);

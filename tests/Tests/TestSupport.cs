@@ -152,10 +152,11 @@ namespace Tests
 	/// <summary>The main window as Main opens it, and what the user reaches in it and in the program's forms.</summary>
 	public static class MainWindow
 	{
-		/// <summary>What Main does after the licence check; with a mode, the grid starts with its columns.</summary>
+		/// <summary>What Main does after the licence check, in a new process; with a mode, the grid starts with its columns.</summary>
 		public static frmAdmin Open(STD.STDPState? mode = null)
 		{
 			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
+			typeof(INI).TypeInitializer.Invoke(null, null);   // INI's settings as a new process has them
 			INI.Read();
 			if (mode != null) INI.StdMode = mode.Value;
 			var f = new frmAdmin();

@@ -115,6 +115,8 @@ namespace AlleVia.SMAP.BulkPartAdder
 				bool changed = false;
 				cat.ReadSmapInfo(source, ref changed, true, false);
 				cat.Synchronize(ref changed);
+				if (def.Specification.Length > 0)
+					BaseDB.Execute("UPDATE categories SET specification=@p1 WHERE id_cat=@p0", cat.ID, def.Specification);
 				var docs = new MultiDocArray();
 				foreach (DictionaryEntry e in cat) docs.InnerAdd((DBDocument)e.Value);
 				if (generate != null) generate(docs);
