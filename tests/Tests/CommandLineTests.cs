@@ -22,11 +22,12 @@ namespace Tests
 	{
 		static string[] ReadArgs(params string[] args) { string psw = ""; return frmAdmin.ReadArgs(args, ref psw); }
 
-		/// <summary>What Main does after the licence check (in RT mode): the switch parsing, then the run.</summary>
+		/// <summary>What Main does after the licence check (in RT mode), in a new process: the switch parsing, then the run.</summary>
 		static void Run(params string[] args)
 		{
 			string psw = "";
 			frmAdmin.Mode = frmAdmin.SMAP_MODE.RT;
+			typeof(INI).TypeInitializer.Invoke(null, null);   // INI's settings as a new process has them
 			args = frmAdmin.ReadArgs(args, ref psw);
 			frmAdmin.Run(args, psw);
 		}
