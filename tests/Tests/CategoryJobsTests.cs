@@ -181,6 +181,12 @@ namespace Tests
 				Drop(f, files);
 				f.Close();
 			}
+			INI.Write();   // as Main does after the window
+			// A saved value that can't be read: the next start takes the default settings.
+			string saved = Path.Combine(FileServer.GetTempDirectory(), "adminSet7.user");
+			File.WriteAllText(saved, File.ReadAllText(saved).Replace(">True<", ">maybe<"));
+			using (var f = Open()) f.Close();
+			Assert.NotEqual(log, INI.sLogPath);
 			INI.bLog = false;
 			string text = File.ReadAllText(log);
 			Assert.All(files, p => Assert.Contains(p, text));

@@ -86,6 +86,7 @@ namespace AlleVia.SMAP.DBAdmin
                     str = str.Replace("/", "_");
                 }
                 str = str.Replace(":", "_").Replace(" ", "_");
+                ds.Clear();
                 ds.Setting.AddSettingRow("sLogPath", FileServer.BuildPath(Settings.SMAPFolder, "DBAdmin_log_" + str + ".txt"));
                 ds.Setting.AddSettingRow("sAdd1PathU", "");
                 ds.Setting.AddSettingRow("sAdd1PathS", "");
