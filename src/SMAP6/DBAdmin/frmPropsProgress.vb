@@ -59,6 +59,8 @@ Public Class frmPropsProgress
 
                             Me.DialogResult = DialogResult.OK
                         End Sub)
+                    ' Rethrows the action's exception, so the returned task fails when the action did.
+                    a.Wait()
 
                 End Sub)
     End Function

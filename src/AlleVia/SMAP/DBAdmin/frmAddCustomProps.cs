@@ -228,7 +228,7 @@ namespace AlleVia.SMAP.DBAdmin
 
                     _active = true;
                     this.SetControls();
-                    if (res)
+                    if (res && !t.IsFaulted)
                     {
                         // PropList may not exist yet, so it is created on first use.
                         if (INI.PropList == null)
