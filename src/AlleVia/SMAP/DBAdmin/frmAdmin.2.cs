@@ -22,11 +22,11 @@ namespace AlleVia.SMAP.DBAdmin
     {
         #region accessors
         /// <summary>
-        /// The option counts as on only while the checkbox is visible, which happens only under
-        /// SolidEdge and not under Teamcenter Standard branding, where it is hidden and forced
-        /// checked.
+        /// The option counts as on while the checkbox is visible and checked, which happens only
+        /// under SolidEdge, and always under Teamcenter Standard branding, where it is hidden and
+        /// forced checked.
         /// </summary>
-        internal bool _bReadSEInfo => chkReadSEInfo.Visible && chkReadSEInfo.Checked;
+        internal bool _bReadSEInfo => (chkReadSEInfo.Visible || Branding.BrandingType == BRANDING_TYPE.TeamcenterStandard) && chkReadSEInfo.Checked;
         #endregion
 
         public frmAdmin()
