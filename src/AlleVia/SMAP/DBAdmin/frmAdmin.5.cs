@@ -342,8 +342,8 @@ namespace AlleVia.SMAP.DBAdmin
                     // Bind runs in finally so the tree and grid reflect whatever was registered,
                     // even if registration threw.
                     ctrSTD.Bind();
+                    DB.Administrative.setGroupImport(false);
                 }
-                DB.Administrative.setGroupImport(false);
                 // Document property values are rebuilt from scratch once the import has finished.
                 DB.Administrative.deleteDataInDocPropVals();
                 DB.Administrative.insertDataIntoDocPropVals();
@@ -369,6 +369,7 @@ namespace AlleVia.SMAP.DBAdmin
             }
             catch (System.Exception)
             {
+                Cursor = Cursors.Default;
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
             fLog.Dispose();
