@@ -673,7 +673,7 @@ namespace AlleVia.SMAP.DBAdmin
 
 		public DialogResult Register_STD(RegisterStandardOptions regOpts)
 		{
-			this.m_Importer = new Import();
+			this.m_Importer = new Import(regOpts.Update);
 			// The options are written before the run, so an interrupted run can be resumed from
 			// them.
 			regOpts.Write();
@@ -705,7 +705,7 @@ namespace AlleVia.SMAP.DBAdmin
 			if (RunOrg)
 				m_Importer.OrganizerReaderNeeded += new Import.OrganizerReaderNeededEventHandler(OnOrganizerReaderNeeded);
 
-			State = PrgState.USER;
+			State = PrgState.EXUSER;
 			_WithLinks = scanLinks;
 			var dr = ShowDialog();
 			if (files.Count > 1)
