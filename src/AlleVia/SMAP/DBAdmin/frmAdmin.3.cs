@@ -552,9 +552,7 @@ namespace AlleVia.SMAP.DBAdmin
                 prg = new frmProgress(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dbaRegisterStdParts", "Registering..."]);
                 prg.bSupress = bSupress;
 
-                // Group import mode is switched on only around the registration itself. If
-                // registering throws, the catch is reached before setGroupImport(false) runs, so
-                // the mode stays on.
+                // Group import mode is switched on only around the registration itself.
                 Base.DB.Administrative.setGroupImport(true);
                 try
                 {
@@ -567,8 +565,8 @@ namespace AlleVia.SMAP.DBAdmin
                 finally
                 {
                     ctrSTD.Bind();
+                    Base.DB.Administrative.setGroupImport(false);
                 }
-                Base.DB.Administrative.setGroupImport(false);
 
                 // The document property values are rebuilt after a bulk import by deleting them
                 // all and inserting them again. The order matters: inserting first would leave the
@@ -597,6 +595,7 @@ namespace AlleVia.SMAP.DBAdmin
             }
             catch (System.Exception)
             {
+                Cursor = Cursors.Default;
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning,
                     MessageBoxDefaultButton.Button1, (MessageBoxOptions)0x40000);
             }
@@ -708,8 +707,8 @@ namespace AlleVia.SMAP.DBAdmin
                 finally
                 {
                     ctrSTD.Bind();
+                    Base.DB.Administrative.setGroupImport(false);
                 }
-                Base.DB.Administrative.setGroupImport(false);
 
                 Base.DB.Administrative.deleteDataInDocPropVals();
                 Base.DB.Administrative.insertDataIntoDocPropVals();
@@ -746,6 +745,7 @@ namespace AlleVia.SMAP.DBAdmin
             }
             catch (System.Exception)
             {
+                Cursor = Cursors.Default;
                 MsgBox.Create().Show(Singleton<LRS>.Instance["AlleVia.SMAP.DBAdmin", "dba.MySQLConnectError", "#<dba.MySQLConnectError>"], TextHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning,
                     MessageBoxDefaultButton.Button1, (MessageBoxOptions)0x40000);
             }
