@@ -153,7 +153,7 @@ Public Class frmAddCustomProps
                   End Select
 
               End Sub, Action), Me).ContinueWith(
-        CType(Sub()
+        CType(Sub(t As Task)
                   ' The continuation may run off the UI thread, so all UI work is marshalled
                   ' through SafeInvoke.
                   Me.SafeInvoke(CType(Sub()
@@ -168,7 +168,7 @@ Public Class frmAddCustomProps
                                           End Try
                                           _active = True
                                           SetControls()
-                                          If bResult Then
+                                          If bResult AndAlso Not t.IsFaulted Then
                                               'check whether the new props are standard ones
                                               Dim properties As PROP_CLASS
                                               If INI.PropList Is Nothing Then
