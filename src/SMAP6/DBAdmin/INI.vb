@@ -47,6 +47,7 @@ Public Class INI
 			ReadImp()
 			CHeckPAths()
 		Catch ex As Exception
+			ds.Clear()
 			ds.Setting.AddSettingRow("sLogPath", "")
 			ds.Setting.AddSettingRow("sAdd1PathU", "")
 			ds.Setting.AddSettingRow("sAdd1PathS", "")
