@@ -95,7 +95,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void G1_TheWindowShowsTheCategoriesAndSelectingOneFillsTheGridAndTheStatusBar()
+		public void TheWindowShowsTheCategoriesAndSelectingOneFillsTheGridAndTheStatusBar()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_g1");
 			Catalogue(cat);
@@ -113,7 +113,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void G2_ShowItemsSwitchesTheColumns()
+		public void ShowItemsSwitchesTheColumns()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_g2");
 			Catalogue(cat);
@@ -130,7 +130,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void G3_ThePreviewShowsTheSelectedPart()
+		public void ThePreviewShowsTheSelectedPart()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_g3");
 			Catalogue(cat);
@@ -148,7 +148,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void G4_FindSelectsTheMatchingCategoryAndPart()
+		public void FindSelectsTheMatchingCategoryAndPart()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_g4");
 			Catalogue(cat);
@@ -168,7 +168,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P1_EditFilePropertiesWritesTheFilesAndTheCatalogue()
+		public void EditFilePropertiesWritesTheFilesAndTheCatalogue()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p1");
 			var files = Catalogue(cat);
@@ -191,7 +191,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P1_APartOpenForWritingIsLeftOutAndStaysSelected()
+		public void APartOpenForWritingIsLeftOutAndStaysSelected()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p1b");
 			var files = Catalogue(cat);
@@ -216,7 +216,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P2_ThePartEditorEditsTheSelectedPart()
+		public void ThePartEditorEditsTheSelectedPart()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p2");
 			var files = Catalogue(cat);
@@ -244,7 +244,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P3_ExtendPartsRegistersTheNewVariants()
+		public void ExtendPartsRegistersTheNewVariants()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p3");
 			Catalogue(cat);
@@ -268,7 +268,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P4_F3OpensTheSelectedPartInTheCadSystem()
+		public void F3OpensTheSelectedPartInTheCadSystem()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p4");
 			var files = Catalogue(cat);
@@ -282,7 +282,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P5_GenerateWritesTheSelectedParts()
+		public void GenerateWritesTheSelectedParts()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p5");
 			var pins = cat.RegisterMultiPart("Pins/Pin", 2);
@@ -298,7 +298,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P6_UpdateReadsTheSelectedPartsFromTheirFilesAndKeepsTheUsersColumnWidths()
+		public void UpdateReadsTheSelectedPartsFromTheirFilesAndKeepsTheUsersColumnWidths()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p6");
 			var files = Catalogue(cat);
@@ -317,7 +317,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P7_DelRemovesThePartFromTheCatalogueOnly()
+		public void DelRemovesThePartFromTheCatalogueOnly()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p7");
 			var files = Catalogue(cat);
@@ -333,7 +333,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P8_ShiftDelDeletesTheFileToo_H1_AndTheEmptiedCategoryGoes()
+		public void ShiftDelDeletesTheFileTooAndTheEmptiedCategoryGoes()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p8");
 			var files = Catalogue(cat);
@@ -351,7 +351,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P9_APartPriorityFromTheMenuIsStored()
+		public void APartPriorityFromTheMenuIsStored()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p9");
 			var files = Catalogue(cat);
@@ -365,7 +365,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void P10_NewCustomPropertiesAppearUnderSelectedProperties()
+		public void NewCustomPropertiesAppearUnderSelectedProperties()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_p10");
 			Catalogue(cat);
@@ -388,7 +388,7 @@ namespace Tests
 		}
 
 		[Fact]
-		public void H2_ClosingSavesTheWindowAndReleasesTheSingleInstanceLock()
+		public void ClosingSavesTheWindowAndReleasesTheSingleInstanceLock()
 		{
 			using var cat = new TestCatalogue("dbadmin_browse_h2");
 			Catalogue(cat);
