@@ -363,9 +363,9 @@ namespace AlleVia.SMAP.DBAdmin
             ReadColumns();
         }
 
-        private void SetEnableReports(bool jak)
+        private void SetEnableReports(bool enable)
         {
-            ctrSTD.DocGroupReport1.Enabled = jak;
+            ctrSTD.DocGroupReport1.Enabled = enable;
         }
 
         private void AddOne()
