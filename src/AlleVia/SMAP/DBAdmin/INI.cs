@@ -95,10 +95,9 @@ namespace AlleVia.SMAP.DBAdmin
                 ds.Setting.AddSettingRow("bShowFullPath", "false");
                 ds.Setting.AddSettingRow("bLog", "true");
                 ds.Setting.AddSettingRow("StdSelected", "true");
-                // 0 and 1 are stored as the integer values of the STDPState modes that FillProps
-                // reads back.
-                ds.Setting.AddSettingRow("StdMode", 0.ToString());
-                ds.Setting.AddSettingRow("UserMode", 1.ToString());
+                // The modes are stored as the integer values that FillProps reads back.
+                ds.Setting.AddSettingRow("StdMode", ((int) STD.STDPState.MerksOnly).ToString());
+                ds.Setting.AddSettingRow("UserMode", ((int) STD.STDPState.stdProps).ToString());
                 // The HashSet drops duplicate folders, but the comparison is case sensitive.
                 HashSet<string> set = new HashSet<string>();
                 foreach (string str2 in Settings.StandardFoldersAll)
