@@ -61,7 +61,7 @@ namespace Tests
 		[Fact]
 		public void AddOnePartRegistersTheChosenFile()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g5");
+			using var cat = new TestCatalogue("dbadmin_addparts_one");
 			cat.Register("Bolts/M8x20");
 			string file = cat.MakeParts("Nuts/M8")[0];
 			Run(f => f.btnAddPart, d =>
@@ -75,7 +75,7 @@ namespace Tests
 		[Fact]
 		public void AFileWithoutStreamAsksAndOpensThePartEditor()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g5q");
+			using var cat = new TestCatalogue("dbadmin_addparts_nostream");
 			cat.Register("Bolts/M8x20");
 			string file = Path.Combine(cat.Std, "Washers", "W8.prt");
 			Directory.CreateDirectory(Path.GetDirectoryName(file));
@@ -93,7 +93,7 @@ namespace Tests
 		[Fact]
 		public void AddOnePartMakesANewPipingPartFromTheCadSelection()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g5n");
+			using var cat = new TestCatalogue("dbadmin_addparts_pipe");
 			cat.Register("Bolts/M8x20");
 			string pipe = Path.Combine(cat.Dir, "Work", "P20.prt"), asm = Path.Combine(cat.Dir, "Work", "Plant.asm");
 			CadApplication.Start(false);
@@ -129,7 +129,7 @@ namespace Tests
 		[Fact]
 		public void AddPartsRegistersTheFilesOfTheTickedFoldersByTypeAndSubFolders()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g6");
+			using var cat = new TestCatalogue("dbadmin_addparts_more");
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8");
 			new PartFile { Kind = "assembly" }.Save(Path.Combine(cat.Std, "Bolts", "Set.asm"));
 			Run(f => f.btnAddParts, d =>
@@ -144,7 +144,7 @@ namespace Tests
 		[Fact]
 		public void AddPartsResumesAnInterruptedRunAtItsPosition()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g6r");
+			using var cat = new TestCatalogue("dbadmin_addparts_resume");
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/M8x30", "Nuts/M8");
 			Unfinished(files);
 			RegisterStandardOptions.ProgressPosition = 2;
@@ -157,7 +157,7 @@ namespace Tests
 		[Fact]
 		public void DroppedFoldersAndFilesAreRegisteredEvenBesideAnUnfinishedRun()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g7");
+			using var cat = new TestCatalogue("dbadmin_addparts_drop");
 			var files = cat.MakeParts("Bolts/M8x20", "Bolts/Hex/M10", "Nuts/M8", "Nuts/M10");
 			Unfinished(files[3]);
 			File.WriteAllText(Path.Combine(cat.Std, "Bolts", "readme.txt"), "");
@@ -182,7 +182,7 @@ namespace Tests
 		[Fact]
 		public void AddFromLibrariesRegistersThePartsOfTheCheckedCategories()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g8");
+			using var cat = new TestCatalogue("dbadmin_addparts_libs");
 			cat.Register("Bolts/M8x20");
 			MakeLibrary(cat, "Pins", "Rivets");
 			Run(f => f.btnAddFromLibs, d =>
@@ -202,7 +202,7 @@ namespace Tests
 		[Fact]
 		public void StandardPartsAssistantGeneratesAndRegistersTheNewParts()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g9");
+			using var cat = new TestCatalogue("dbadmin_addparts_assistant");
 			cat.Register("Bolts/M8x20");
 			Run(f => f.btnSPAssistant, d =>
 			{
@@ -224,15 +224,15 @@ namespace Tests
 		[Fact]
 		public void DatabaseManagerCreatesACatalogueAndSwitchesToIt()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g11");
+			using var cat = new TestCatalogue("dbadmin_addparts_dbman");
 			cat.Register("Bolts/M8x20");
-			BaseDB.Execute("DROP DATABASE IF EXISTS dbadmin_addparts_g11new");
+			BaseDB.Execute("DROP DATABASE IF EXISTS dbadmin_addparts_dbmannew");
 			Run(f => f.btnDBManager, d =>
 			{
 				if (d is AlleVia.SMAP.Controls.frmDB db)
 				{
-					Assert.Equal("dbadmin_addparts_g11", db.DbSelect1.SelectedDBName);
-					Field<TextBox>(db.DbSelect1, "txtNew").Text = "dbadmin_addparts_g11new";
+					Assert.Equal("dbadmin_addparts_dbman", db.DbSelect1.SelectedDBName);
+					Field<TextBox>(db.DbSelect1, "txtNew").Text = "dbadmin_addparts_dbmannew";
 					Field<Button>(db.DbSelect1, "btnCreate").PerformClick();
 					db.chbWriteSAC.Checked = false;
 					((Button)db.AcceptButton).PerformClick();
@@ -240,9 +240,9 @@ namespace Tests
 				else Answer(d);
 			}, f =>
 			{
-				Assert.Equal("dbadmin_addparts_g11new", Settings.DBName);
+				Assert.Equal("dbadmin_addparts_dbmannew", Settings.DBName);
 				Assert.Empty(f.ctrSTD.tvwCat.Nodes);
-				Assert.Contains("dbadmin_addparts_g11new", f.Text);
+				Assert.Contains("dbadmin_addparts_dbmannew", f.Text);
 			});
 		}
 
@@ -259,7 +259,7 @@ namespace Tests
 		[Fact]
 		public void UpdateOfTheSelectedCategoriesReadsOnlyTheirFiles()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g12s");
+			using var cat = new TestCatalogue("dbadmin_addparts_updsel");
 			var files = NewVersions(cat, "Bolts/M8x20", "Nuts/M8");
 			Run(f => f.btnUpdateDB, d =>
 			{
@@ -277,7 +277,7 @@ namespace Tests
 		[Fact]
 		public void UpdateOfAllPartsReadsEveryFile()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g12a");
+			using var cat = new TestCatalogue("dbadmin_addparts_updall");
 			var files = NewVersions(cat, "Bolts/M8x20", "Nuts/M8");
 			Run(f => f.btnUpdateDB, d =>
 			{
@@ -313,7 +313,7 @@ namespace Tests
 		[Fact]
 		public void UpgradeWizardAddsAndUpdatesTheLibraryParts()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g13");
+			using var cat = new TestCatalogue("dbadmin_addparts_upgrade");
 			cat.Register("Bolts/M8x20", "Pins/Pins_1");
 			MakeLibrary(cat, "Pins", "Rivets");
 			Run(f => Field<BaseItem>(f, "btnUpgradeDatabase"), d =>
@@ -326,7 +326,7 @@ namespace Tests
 		[Fact]
 		public void UpgradeOfTheSelectedCategoryLeavesTheOthers()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g14");
+			using var cat = new TestCatalogue("dbadmin_addparts_upgsel");
 			cat.Register("Bolts/M8x20", "Pins/Pins_1", "Rivets/Rivets_1");
 			MakeLibrary(cat, "Pins", "Rivets");
 			Run(f =>
@@ -343,7 +343,7 @@ namespace Tests
 		[Fact]
 		public void CompactIsOfferedOnlyForAccessCatalogues()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g15");
+			using var cat = new TestCatalogue("dbadmin_addparts_compact");
 			var visible = new List<bool>();
 			try
 			{
@@ -360,7 +360,7 @@ namespace Tests
 		[Fact]
 		public void ChangePathsMovesTheStoredPathsOfPartsAndFolders()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g17");
+			using var cat = new TestCatalogue("dbadmin_addparts_chpath");
 			var files = cat.Register("Bolts/M8x20", "Nuts/M8");
 			new Import().SavePaths2DB(new CountableWrapStringDict(new[] { cat.Std }));
 			string moved = Path.Combine(cat.Dir, "Moved");
@@ -383,7 +383,7 @@ namespace Tests
 		[Fact]
 		public void MigrationToManagedStorageMovesTheSingleStandardFilesWithALog()
 		{
-			using var cat = new TestCatalogue("dbadmin_addparts_g18");
+			using var cat = new TestCatalogue("dbadmin_addparts_migrate");
 			var files = cat.Register("Bolts/M8x20", "Nuts/M8");
 			MakeLibrary(cat, "Rivets");
 			string log = Path.Combine(cat.Dir, "tc.txt");

@@ -97,7 +97,7 @@ namespace Tests
 		[Fact]
 		public void TheWindowShowsTheCategoriesAndSelectingOneFillsTheGridAndTheStatusBar()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_g1");
+			using var cat = new TestCatalogue("dbadmin_browse_tree");
 			Catalogue(cat);
 			using var f = Open();
 			var tree = f.ctrSTD.tvwCat;
@@ -115,7 +115,7 @@ namespace Tests
 		[Fact]
 		public void ShowItemsSwitchesTheColumns()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_g2");
+			using var cat = new TestCatalogue("dbadmin_browse_show");
 			Catalogue(cat);
 			using var f = Open();
 			INI.PropList = new OrderedGuidSet();
@@ -132,7 +132,7 @@ namespace Tests
 		[Fact]
 		public void ThePreviewShowsTheSelectedPart()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_g3");
+			using var cat = new TestCatalogue("dbadmin_browse_preview");
 			Catalogue(cat);
 			using var f = Open();
 			string dir = (string)typeof(PreviewTab).GetField("viewPath", Any).GetValue(null), pic = Path.Combine(dir, "en" + BoltGuid + "_front.png");
@@ -150,7 +150,7 @@ namespace Tests
 		[Fact]
 		public void FindSelectsTheMatchingCategoryAndPart()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_g4");
+			using var cat = new TestCatalogue("dbadmin_browse_find");
 			Catalogue(cat);
 			using var f = Open();
 			var find = typeof(FindManagerItem).GetMethod("Find", Any);
@@ -170,7 +170,7 @@ namespace Tests
 		[Fact]
 		public void EditFilePropertiesWritesTheFilesAndTheCatalogue()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p1");
+			using var cat = new TestCatalogue("dbadmin_browse_props");
 			var files = Catalogue(cat);
 			using var f = Open();
 			f.cmbShowItems.SelectedIndex = 1;
@@ -193,7 +193,7 @@ namespace Tests
 		[Fact]
 		public void APartOpenForWritingIsLeftOutAndStaysSelected()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p1b");
+			using var cat = new TestCatalogue("dbadmin_browse_locked");
 			var files = Catalogue(cat);
 			using var f = Open();
 			CadServer.CADMan.CAD_Get_Object();
@@ -218,7 +218,7 @@ namespace Tests
 		[Fact]
 		public void ThePartEditorEditsTheSelectedPart()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p2");
+			using var cat = new TestCatalogue("dbadmin_browse_editor");
 			var files = Catalogue(cat);
 			using var f = Open();
 			Select(f, "M8x30");
@@ -246,7 +246,7 @@ namespace Tests
 		[Fact]
 		public void ExtendPartsRegistersTheNewVariants()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p3");
+			using var cat = new TestCatalogue("dbadmin_browse_extend");
 			Catalogue(cat);
 			using var f = Open();
 			Select(f, "M8x20", "M8x30");
@@ -270,7 +270,7 @@ namespace Tests
 		[Fact]
 		public void F3OpensTheSelectedPartInTheCadSystem()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p4");
+			using var cat = new TestCatalogue("dbadmin_browse_open");
 			var files = Catalogue(cat);
 			using var f = Open();
 			Select(f, "M8x30");
@@ -284,7 +284,7 @@ namespace Tests
 		[Fact]
 		public void GenerateWritesTheSelectedParts()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p5");
+			using var cat = new TestCatalogue("dbadmin_browse_generate");
 			var pins = cat.RegisterMultiPart("Pins/Pin", 2);
 			CadServer.CADMan.Quit();
 			using var f = Open();
@@ -300,7 +300,7 @@ namespace Tests
 		[Fact]
 		public void UpdateReadsTheSelectedPartsFromTheirFilesAndKeepsTheUsersColumnWidths()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p6");
+			using var cat = new TestCatalogue("dbadmin_browse_update");
 			var files = Catalogue(cat);
 			using var f = Open();
 			f.cmbShowItems.SelectedIndex = 1;
@@ -319,7 +319,7 @@ namespace Tests
 		[Fact]
 		public void DelRemovesThePartFromTheCatalogueOnly()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p7");
+			using var cat = new TestCatalogue("dbadmin_browse_remove");
 			var files = Catalogue(cat);
 			using var f = Open();
 			Select(f, "M8x20");
@@ -335,7 +335,7 @@ namespace Tests
 		[Fact]
 		public void ShiftDelDeletesTheFileTooAndTheEmptiedCategoryGoes()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p8");
+			using var cat = new TestCatalogue("dbadmin_browse_delete");
 			var files = Catalogue(cat);
 			using var f = Open();
 			SelectCategory(f, "Nuts");
@@ -353,7 +353,7 @@ namespace Tests
 		[Fact]
 		public void APartPriorityFromTheMenuIsStored()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p9");
+			using var cat = new TestCatalogue("dbadmin_browse_priority");
 			var files = Catalogue(cat);
 			using var f = Open();
 			Select(f, "M8x30");
@@ -367,7 +367,7 @@ namespace Tests
 		[Fact]
 		public void NewCustomPropertiesAppearUnderSelectedProperties()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_p10");
+			using var cat = new TestCatalogue("dbadmin_browse_custom");
 			Catalogue(cat);
 			using var f = Open();
 			INI.PropList = new OrderedGuidSet();
@@ -390,7 +390,7 @@ namespace Tests
 		[Fact]
 		public void ClosingSavesTheWindowAndReleasesTheSingleInstanceLock()
 		{
-			using var cat = new TestCatalogue("dbadmin_browse_h2");
+			using var cat = new TestCatalogue("dbadmin_browse_close");
 			Catalogue(cat);
 			Directory.CreateDirectory(Settings.SettingsFolder);
 			Assert.True(Utils.AcquireSingleInstance());
