@@ -136,8 +136,10 @@ namespace Tests
 			Catalogue(cat);
 			using var f = Open();
 			string dir = (string)typeof(PreviewTab).GetField("viewPath", Any).GetValue(null), pic = Path.Combine(dir, "en" + BoltGuid + "_front.png");
+			// a file named by the bare GUID is no view of the category and spoils none of the others
+			string bare = Path.Combine(dir, BoltGuid + ".png");
 			Directory.CreateDirectory(dir);
-			using (var b = new System.Drawing.Bitmap(8, 8)) b.Save(pic);
+			using (var b = new System.Drawing.Bitmap(8, 8)) { b.Save(pic); b.Save(bare); }
 
 			Select(f, "M8x30");
 
@@ -145,6 +147,7 @@ namespace Tests
 			Assert.Equal(pic, view.Filepath);
 			Assert.EndsWith("M8x30.prt", Label(f, "lblFilePath"));
 			File.Delete(pic);
+			File.Delete(bare);
 		}
 
 		[Fact]

@@ -59,7 +59,11 @@ Public Class PreviewTab
         AllowPageSelection = False
 
         Try
+            Dim oldPages = TabPages.Cast(Of TabPage)().ToArray()
             TabPages.Clear()
+            For Each oldPage As TabPage In oldPages
+                oldPage.Dispose()
+            Next
             ' A document without a category shows no tabs.
             If catID <= 0 Then Exit Sub
 
@@ -81,7 +85,7 @@ Public Class PreviewTab
                     ' the first finds nothing.
                     For Each lang As String In {LRS.LangToSymbol(Core.DbLanguage), LRS.LangToSymbol(Settings.DefaultLanguage)}
                         For Each p As String In imgs
-                            If FileServer.GetFileNameWithoutExtension(p).Substring(0, iNameLength) = lang & cat.GUIDVer.GUID Then
+                            If FileServer.GetFileNameWithoutExtension(p).StartsWith(lang & cat.GUIDVer.GUID, StringComparison.Ordinal) Then
                                 aiv_path.Add(p)
                             End If
                         Next
@@ -129,7 +133,7 @@ Public Class PreviewTab
                 TabPages.Add(tp)
             Next
         Catch ex As Exception
-
+            Trace.TraceError(ex.ToString())
         Finally
             AllowPageSelection = hidePages
             Me.SelectedIndex = 0
