@@ -500,7 +500,7 @@ Namespace SMAP6.DBAdmin
                 Dim fp As String = Me.tvwCat.SelectedNode.FullPath.ToUpper
                 Dim need_rel As Boolean = False
                 For Each kvp As DictionaryEntry In Me.tvwCat.NodesHT
-                    If CStr(kvp.Key).StartsWith(fp) OrElse CStr(kvp.Key) = fp Then
+                    If CStr(kvp.Key).StartsWith(fp & "\") OrElse CStr(kvp.Key) = fp Then
                         Dim n As CatNode = kvp.Value
                         If n.Nodes.Count = 0 Then
                             If CatViewer.VersionBranchesMode = CatViewer.VersionBranchesModeEnum.Locations Then
@@ -1026,13 +1026,15 @@ Namespace SMAP6.DBAdmin
                                 qf.SetValues(AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("strFileIsLinked", "#<strFileIsLinked>"), DirectCast(D, FileDocument).DisplayPath, AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("strDeleting", "#<strDeleting>"), AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("strFile", "#<strFile>"), AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("strLeaveFile", "#<strLeaveFile>"))
                                 qf.chDoNotShow.Visible = True
                                 qf.chDoNotShow.Text = AlleVia.Common.Singleton(Of AlleVia.Common.LRS).Instance("strDNSagain", "#<strDNSagain>")
-                                If qf.ShowDialog = DialogResult.Yes Then
+                                Dim answer As DialogResult = qf.ShowDialog
+                                If answer = DialogResult.Yes Then
                                     If Not qf.chbQuest.Checked Then
                                         DirectCast(D, FileDocument).Delete()
                                     End If
                                     D.DB_Delete()
                                 End If
                                 If qf.chDoNotShow.Checked Then DoNotShow = True
+                                If answer <> DialogResult.Yes Then Continue For
                             Else
                                 DirectCast(D, FileDocument).Delete()
                                 D.DB_Delete()
@@ -1107,7 +1109,7 @@ Namespace SMAP6.DBAdmin
 
 
             For Each DCT As DictionaryEntry In tvwCat.NodesHT
-                If CStr(DCT.Key).StartsWith(fp) OrElse CStr(DCT.Key) = fp Then
+                If CStr(DCT.Key).StartsWith(fp & "\") OrElse CStr(DCT.Key) = fp Then
                     Dim node As CatNode = DirectCast(DCT.Value, CatNode)
                     If node.Nodes.Count = 0 Then
                         If CatViewer.VersionBranchesMode = CatViewer.VersionBranchesModeEnum.Locations Then
@@ -1130,7 +1132,7 @@ Namespace SMAP6.DBAdmin
             End If
         End Sub
 
-        Private Sub mnuFlex_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFlex.Click
+        Private Sub mnuFlex_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFlex.Opening
             SetFlexPopupMenu()
         End Sub
 
@@ -1386,7 +1388,7 @@ Namespace SMAP6.DBAdmin
                             End If
                         Else
                             If FileServer.IsReadOnly(CType(sDoc, FileDocument).FilePath) Then
-                                If Not ReadOnly_Files.ContainsKey(sDoc.SourceFP) Then
+                                If Not ReadOnly_Files.ContainsKey(CType(sDoc, FileDocument).FilePath) Then
                                     FileServer.ClearReadOnly(CType(sDoc, FileDocument).FilePath)
                                     ReadOnly_Files.Add(CType(sDoc, FileDocument).FilePath, line)
                                 End If
@@ -1439,6 +1441,7 @@ Namespace SMAP6.DBAdmin
                 End If
                 Me.Cursor = Cursors.Default
             End If
+            fEdit.Dispose()
 
         End Sub
 
@@ -1727,7 +1730,8 @@ Namespace SMAP6.DBAdmin
 
                         End Try
                         If D.SourceFP <> "#" Then
-                            DestCat.GetISmapDoc(-2).SourceFP = D.SourceFP
+                            Dim genDoc As I_SMAPDocument = DestCat.GetISmapDoc(-2)
+                            If Not genDoc Is Nothing Then genDoc.SourceFP = D.SourceFP
                         End If
                         DestCat.Synchronize(changedstate)
                     End If
@@ -1775,6 +1779,7 @@ Namespace SMAP6.DBAdmin
             If ap.ShowDialog(Me) = DialogResult.OK Then
                 LoadCatNode(SelectedIDCat)
             End If
+            ap.Dispose()
 
 
         End Sub
