@@ -194,6 +194,7 @@ Public Class Silent
             If Not l(n).Trim.StartsWith("#") Then
                 ' Splits at the first space only, so the path may itself contain spaces.
                 com = l(n).Split(New Char() {" "c}, 2)
+                links = False
                 If resolveML("/" & com(0), links, m) Then
                     ' A switch with no path is ignored.
                     If com.Length > 1 Then
