@@ -164,7 +164,7 @@ Partial Class frmAdd1
         '
         Me.rbSTD1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.rbSTD1.Checked = True
+        Me.rbSTD1.Checked = False
         Me.rbSTD1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.rbSTD1.Location = New System.Drawing.Point(292, 24)
         Me.lrAdd1.SetLRSable(Me.rbSTD1, AlleVia.Common.LRSOption.yes)
