@@ -17,8 +17,7 @@ Friend Class frmAddMore
         GetSet(Me.chbLinksSTD)
         GetSet(Me.chbSubfolder)
         State = ImportMode.Standard
-        ' This runs after State is assigned, because the State setter would overwrite the tick
-        ' again.
+        ' This runs after State is assigned and leaves the tick clear when logging is off.
         If INI.bLog = False Then Me.chbLog.Checked = False
         Me.ctrCAD.SetByCAD()
         ' In the resource text, "(.)" becomes a new line with a bullet, and "|" becomes a plain
@@ -37,9 +36,8 @@ Friend Class frmAddMore
             Me.m_state = Value
             DisableAll()
             Me.chbLog.Enabled = INI.bLog
-            ' The box is ticked whenever a log path is set, even if logging is off. The
-            ' constructor clears it afterwards in that case.
-            Me.chbLog.Checked = INI.sLogPath.Trim <> ""
+            ' The box is ticked when logging is on and a log path is set.
+            Me.chbLog.Checked = INI.bLog AndAlso INI.sLogPath.Trim <> ""
             LoadPathsByType(Me.m_state)
             Me.chbLinksSTD.Enabled = True
             Me.ctrCAD.Enabled = True
@@ -132,23 +130,24 @@ Friend Class frmAddMore
         End If
     End Sub
     Private Sub btnAddManual_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAddManual.Click
-        Dim dlg As New frmAddManual
-        Dim Result As DialogResult
-        Result = dlg.ShowDialog(Me)
-        If Result = DialogResult.OK Then
-            Dim N As String = dlg.Path
-            If ValidateSelectedPath(N) Then
-                If INI.Paths.FindByPathType(N, CInt(m_state)) Is Nothing Then
-                    Try
-                        INI.Paths.AddPathRow(True, N, CInt(m_state))
-                    Catch ex As Exception
-                    End Try
-                Else
-                    INI.Paths.FindByPathType(N, CInt(m_state)).Selected = True
+        Using dlg As New frmAddManual
+            Dim Result As DialogResult
+            Result = dlg.ShowDialog(Me)
+            If Result = DialogResult.OK Then
+                Dim N As String = dlg.Path
+                If ValidateSelectedPath(N) Then
+                    If INI.Paths.FindByPathType(N, CInt(m_state)) Is Nothing Then
+                        Try
+                            INI.Paths.AddPathRow(True, N, CInt(m_state))
+                        Catch ex As Exception
+                        End Try
+                    Else
+                        INI.Paths.FindByPathType(N, CInt(m_state)).Selected = True
+                    End If
+                    Me.testEnable()
                 End If
-                Me.testEnable()
             End If
-        End If
+        End Using
     End Sub
 
     Private Function ValidateSelectedPath(ByVal path As String) As Boolean
