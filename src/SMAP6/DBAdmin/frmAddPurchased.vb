@@ -246,6 +246,7 @@ Public Class frmAddPurchased
             Me.brsDeliveryPath2.Enabled = True
             Me.lblCurrentDB.Enabled = True
             Me.lblDeliveryDB.Enabled = True
+            Me.btnBrowseDatabase.Enabled = True
             FilesExistsForSI()
         Else
             Me.brsDeliveryPath1.Enabled = False
@@ -742,21 +743,22 @@ Public Class frmAddPurchased
                         DB.Executive.LocalDbSupport.TryConnWithSqlLocalDB(attachCon)
                     End Using
                     dsChanges = New DataSet()
-                    Dim sqlCon = New SqlConnection(attachedConString)
-                    DB.Executive.LocalDbSupport.TryConnWithSqlLocalDB(sqlCon)
-                    sqlCmd.Connection = sqlCon
-                    sqlCmd.CommandText = "SELECT * FROM ChangeList"
-                    sqlAdap.SelectCommand = sqlCmd
-                    Try
-                        sqlAdap.Fill(dsChanges)
-                    Catch ex As Exception
-                    End Try
-                    ' If ChangeList could not be read, the DataSet has no tables. This line then
-                    ' throws, and the outer Catch marks the check as failed.
-                    Dim dt As DataTable = dsChanges.Tables(0)
+                    Using sqlCon = New SqlConnection(attachedConString)
+                        DB.Executive.LocalDbSupport.TryConnWithSqlLocalDB(sqlCon)
+                        sqlCmd.Connection = sqlCon
+                        sqlCmd.CommandText = "SELECT * FROM ChangeList"
+                        sqlAdap.SelectCommand = sqlCmd
+                        Try
+                            sqlAdap.Fill(dsChanges)
+                        Catch ex As Exception
+                        End Try
+                        ' If ChangeList could not be read, the DataSet has no tables. This line then
+                        ' throws, and the outer Catch marks the check as failed.
+                        Dim dt As DataTable = dsChanges.Tables(0)
 
-                    Me.brsDeliveryPath1.txtPath.BackColor = Color.Azure
-                    Me.brsDeliveryPath2.txtPath.BackColor = Color.Azure
+                        Me.brsDeliveryPath1.txtPath.BackColor = Color.Azure
+                        Me.brsDeliveryPath2.txtPath.BackColor = Color.Azure
+                    End Using
                 End If
             Next
         Catch ex As Exception
@@ -808,10 +810,9 @@ Public Class frmAddPurchased
                     Dim versionMatch = ddbVersionRegex.Match(ddbPath)
 
                     If (versionMatch.Success) Then
-                        ' Value(1) and Value(2) are the second and third characters of the whole
-                        ' match, not the regex groups. For "V18_2.ddb" they are "1" and "8", so
-                        ' the stored version is 18.
-                        DDB.Add(ddbPath, CInt(versionMatch.Value(1) & versionMatch.Value(2)))
+                        ' The first regex group holds the version number. For "V18_2.ddb" it is
+                        ' "18", so the stored version is 18.
+                        DDB.Add(ddbPath, CInt(versionMatch.Groups(1).Value))
                     Else
                         Continue For
                     End If
