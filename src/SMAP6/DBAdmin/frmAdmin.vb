@@ -330,9 +330,9 @@ Public Class frmAdmin
 		tbGenerAll.Enabled = ctrSTD.tvwCat.Nodes.Count > 0
 		tbGenerCat.Enabled = enb
 		tbDeleteCat.Enabled = enb
-		mnuGenerateCat.Enabled = ctrSTD.tvwCat.Nodes.Count > 0
+		mnuGenerateCat.Enabled = enb
 		mnuDeleteCat.Enabled = enb
-		mnuGenerateAll.Enabled = enb
+		mnuGenerateAll.Enabled = ctrSTD.tvwCat.Nodes.Count > 0
 		mnuPriorityCat.Enabled = enb
 		mnuAddCustomCat.Enabled = enb
         mnuRenameVersion.Enabled = enb
@@ -742,6 +742,7 @@ Public Class frmAdmin
 			' und Module neu organisieren
 			DBInfo.Write()
 			ctrSTD.Bind()
+			ctrSTD.CreatePriorityMenus(mnuPriority, mnuPriorityCat)
 			ctrSTD.CreatePriorityMenus(ctrSTD.mnuFxPrior, ctrSTD.mnuTVPrior)
 			LoadDBinfo(True)
 			Text = TextHeader & " [" & DBInfo.DisplayName() & "]"
@@ -826,6 +827,7 @@ Public Class frmAdmin
         Dim frm As New frmChangePath
         Dim ds As New DataSet
 
+        Try
         If frm.ShowDialog() = DialogResult.OK Then
             Application.DoEvents()
 			Dim i As Integer
@@ -841,6 +843,7 @@ Public Class frmAdmin
 			frms.pcbIcon.Image = Icon.ToBitmap
 			frms.Show()
 			Application.DoEvents()
+			Try
             Cursor = Cursors.WaitCursor
 			sOld = frm.cmbOld.Text
 			sNew = frm.brsNew.Text
@@ -930,15 +933,18 @@ Public Class frmAdmin
                 admin_updatePath(frm.cmbOld.Text, frm.brsNew.Text)
             End If
 
-            frm.Dispose()
-
+			Finally
 			frms.Hide()
 			frms.Dispose()
 
             Cursor = Cursors.Default
+			End Try
 			Application.DoEvents()
 			ctrSTD.Bind()
 		End If
+        Finally
+            frm.Dispose()
+        End Try
     End Sub
 
     Private Sub mnuDBExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDBExit.Click
@@ -1225,6 +1231,7 @@ Public Class frmAdmin
 		Dim ret As Boolean = True
 
 		For Each d As String In flsls
+			ret = True
 			Try
 				ds.ReadXml(d)
 			Catch ex As Exception
