@@ -72,7 +72,7 @@ Public Class frmChangePath
             If xHasManagedPath Then
                 xHasManagedPath = False
                 For Each TCPath As String In collTCPaths
-                    If TCPath = cmbOld.Text Then
+                    If TCPath.TrimEnd("\"c) = cmbOld.Text.TrimEnd("\"c) Then
                         xHasManagedPath = True
                         Exit For
                     End If
