@@ -125,6 +125,7 @@ Public Class frmVersionOptions
         ' The form is hidden rather than closed, so the same instance can be shown again.
         e.Cancel = True 'cancel close and use it as hide
         FormSet.SaveSet(Me)
+        readReg()
         Hide()
         MyBase.OnClosing(e)
     End Sub
