@@ -1559,6 +1559,7 @@ namespace AlleVia.SMAP.DBAdmin
 				// category received properties.
 				if (frm.ShowDialog(this) == System.Windows.Forms.DialogResult.OK && current_affected)
 					this.LoadCatNode(this.SelectedIDCat);
+				frm.Dispose();
 			}
 		}
 
@@ -1575,6 +1576,7 @@ namespace AlleVia.SMAP.DBAdmin
 				var frm = new frmAddCustomProps() { Mode = frmAddCustomProps.AddingMode.Documents, Ids = id_docs };
 				if (frm.ShowDialog(this) == System.Windows.Forms.DialogResult.OK)
 					this.LoadCatNode(this.SelectedIDCat);
+				frm.Dispose();
 			}
 		}
 
