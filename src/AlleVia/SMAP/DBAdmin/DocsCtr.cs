@@ -528,7 +528,9 @@ namespace AlleVia.SMAP.DBAdmin
                 // "#" means no source path, so the existing source is kept.
                 if (D.SourceFP != "#")
                 {
-                    C.GetISmapDoc(-2).SourceFP = D.SourceFP;
+                    var genDoc = C.GetISmapDoc(-2);
+                    if (genDoc != null)
+                        genDoc.SourceFP = D.SourceFP;
                 }
 
                 C.Synchronize(ref SmapInfoAvailable);
