@@ -9,6 +9,7 @@ using AlleVia.SMAP.Base.DB;
 using AlleVia.SMAP.Base.DB.Executive;
 using AlleVia.SMAP.DBAdmin;
 using AlleVia.SMAP.Utilities.Importing;
+using CadSystem;
 using Xunit;
 using static Tests.CatalogueRows;
 
@@ -198,10 +199,14 @@ namespace Tests
 		public void AListFileGivesTheCataloguePasswordAndImportsItsStructureLines()
 		{
 			using var cat = new TestCatalogue("dbadmin_cmdline_list");
-			string[] files = cat.MakeParts("Bolts/M8x20", "Nuts/M8");
+			string[] files = cat.MakeParts("Bolts/M8x20", "Nuts/M8", "Washers/W8");
 			string user = UserPart(cat, "u1.prt"), list = Path.Combine(cat.Dir, "jobs.txt");
+			// the links of a line's files are checked only where that line asks for it
+			var washer = PartFile.Load(files[2]);
+			washer.Occurrences.Add(Path.Combine(cat.Dir, "gone.prt"));
+			washer.Save(files[2]);
 			File.WriteAllText(list, string.Join("\r\n", "psw secret", "db dbadmin_cmdline_list", "srv 127.0.0.1", "# as " + cat.Std,
-				"as \"" + Path.Combine(cat.Std, "Bolts") + "\"", "ae " + user, "asl " + files[1]));
+				"as \"" + Path.Combine(cat.Std, "Bolts") + "\"", "ae " + user, "asl " + files[1], "as " + files[2]));
 			Settings.DBName = "dbadmin_cmdline_none";
 			Settings.UsePasswordDB = true;
 			Settings.PasswordDB = "secret";
@@ -214,6 +219,7 @@ namespace Tests
 				Run(list);
 				Assert.Equal(("dbadmin_cmdline_list", "127.0.0.1"), (DbSettingsFromCmdInfo.cmdDBName, DbSettingsFromCmdInfo.cmdServer));
 				Assert.Equal(files, Column("SELECT filepath FROM documents ORDER BY filepath"));
+				Assert.DoesNotContain("strIMMissingLinks", File.ReadAllText(Directory.GetFiles(cat.Dir, "DBAdmin_log_*.txt").Single()));
 			}
 			finally
 			{

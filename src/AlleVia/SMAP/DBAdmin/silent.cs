@@ -271,6 +271,7 @@ namespace AlleVia.SMAP.DBAdmin
 				if (!lines[i].Trim().StartsWith("#"))
 				{
 					spLine = lines[i].Split(new char[] { ' ' }, 2);
+					withlinks = false;
 					if (resolveML("/" + spLine[0], ref withlinks, ref iModa))
 					{
 						if (spLine.Length > 1)
