@@ -226,6 +226,7 @@ namespace Tests
 		{
 			using var cat = new TestCatalogue("dbadmin_addparts_dbman");
 			cat.Register("Bolts/M8x20");
+			BaseDB.Execute("INSERT INTO priority (id, lang, name) VALUES (3, @p0, 'High')", ((int)Core.DbLanguage).ToString());
 			BaseDB.Execute("DROP DATABASE IF EXISTS dbadmin_addparts_dbmannew");
 			Run(f => f.btnDBManager, d =>
 			{
@@ -243,6 +244,8 @@ namespace Tests
 				Assert.Equal("dbadmin_addparts_dbmannew", Settings.DBName);
 				Assert.Empty(f.ctrSTD.tvwCat.Nodes);
 				Assert.Contains("dbadmin_addparts_dbmannew", f.Text);
+				// the priority menus name the new catalogue's priorities, no longer the old one's
+				Assert.NotEqual("High", f.btnSetPartPriority.SubItems[2].Text);
 			});
 		}
 

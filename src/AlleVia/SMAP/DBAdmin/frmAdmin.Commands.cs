@@ -531,6 +531,15 @@ namespace AlleVia.SMAP.DBAdmin
                 }
             }
         }
+        /// <summary>Builds the four priority menus again with the catalogue's current priority names.</summary>
+        private void recreateMenuPriority()
+        {
+            foreach (var b in new[] { btnCategorySetPriority, btnSetPartPriority, mitSetCatPriority, mitSetPartPriority })
+            {
+                b.SubItems.Clear();
+                createMenuPriority(b);
+            }
+        }
         private void priorityHandler(object sender, EventArgs e)
         {
             ButtonItemC button = sender as ButtonItemC;

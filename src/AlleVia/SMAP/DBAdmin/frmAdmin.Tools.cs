@@ -221,6 +221,7 @@ namespace AlleVia.SMAP.DBAdmin
                     Administrative.DBInfo.Write();
                 ctrSTD.resetPreview();
                 ctrSTD.Bind();
+                recreateMenuPriority();
                 LoadDBinfo();
                 setCheckboxReadSEInfo();
                 this.Text = TextHeader + " [" + AlleVia.SMAP.Base.DB.Administrative.DBInfo.DisplayName() + "]";
@@ -440,11 +441,7 @@ namespace AlleVia.SMAP.DBAdmin
             if (newForm.ShowDialog() == System.Windows.Forms.DialogResult.OK)
             {
                 newForm.UpdateToDB();
-                foreach (var b in new[] { btnCategorySetPriority, btnSetPartPriority, mitSetCatPriority, mitSetPartPriority })
-                {
-                    b.SubItems.Clear();
-                    createMenuPriority(b);
-                }
+                recreateMenuPriority();
                 System.Windows.Forms.Application.DoEvents();
                 Cursor = Cursors.WaitCursor;
                 ctrSTD.RefreshData();
