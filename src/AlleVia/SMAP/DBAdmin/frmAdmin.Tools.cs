@@ -378,59 +378,63 @@ namespace AlleVia.SMAP.DBAdmin
                 System.Windows.Forms.Application.DoEvents();
                 Cursor = Cursors.WaitCursor;
 
-                OldPath = newForm.cmbOld.Text;
-                NewPath = newForm.brsNew.Text;
-                ds = Administrative.admin_ChangePathLoader(newForm.cmbOld.Text);
-
-                for (i = 0; i <= ds.Tables[0].Rows.Count - 1; i++)
+                try
                 {
-                    try
+                    OldPath = newForm.cmbOld.Text;
+                    NewPath = newForm.brsNew.Text;
+                    ds = Administrative.admin_ChangePathLoader(newForm.cmbOld.Text);
+
+                    for (i = 0; i <= ds.Tables[0].Rows.Count - 1; i++)
                     {
-                        FPNewS = "#";
-                        sFPs = Convert.ToString(ds.Tables[0].Rows[i]["sourcefilepath"]);
-                        FilePath2DB = Convert.ToString(ds.Tables[0].Rows[i]["filepath"]);
-                        // The source path markers "#" and "#@" mean there is no source path to
-                        // move. In that case only the stored file path is rewritten from the old
-                        // root to the new root, and FPNewS stays "#".
-                        if (!((sFPs == "#") | (sFPs == "#@")))
+                        try
                         {
-                            // The source file's grandparent folder marks the part of filepath that
-                            // follows the source. Example: source "C:\Old\Std\Cat\a.ipt" gives
-                            // "C:\Old\Std". That prefix in filepath is replaced by the grandparent
-                            // of the moved source path.
-                            sFP = FileServer.GetParentFolderName(FileServer.GetParentFolderName(sFPs));
-                            FPNewS = ReplaceCS(sFPs, OldPath, NewPath);
-                            sNewS = FileServer.GetParentFolderName(FileServer.GetParentFolderName(FPNewS));
-                            nfilePath = ReplaceCS(FilePath2DB, sFP, sNewS);
+                            FPNewS = "#";
+                            sFPs = Convert.ToString(ds.Tables[0].Rows[i]["sourcefilepath"]);
+                            FilePath2DB = Convert.ToString(ds.Tables[0].Rows[i]["filepath"]);
+                            // The source path markers "#" and "#@" mean there is no source path to
+                            // move. In that case only the stored file path is rewritten from the old
+                            // root to the new root, and FPNewS stays "#".
+                            if (!((sFPs == "#") | (sFPs == "#@")))
+                            {
+                                // The source file's grandparent folder marks the part of filepath that
+                                // follows the source. Example: source "C:\Old\Std\Cat\a.ipt" gives
+                                // "C:\Old\Std". That prefix in filepath is replaced by the grandparent
+                                // of the moved source path.
+                                sFP = FileServer.GetParentFolderName(FileServer.GetParentFolderName(sFPs));
+                                FPNewS = ReplaceCS(sFPs, OldPath, NewPath);
+                                sNewS = FileServer.GetParentFolderName(FileServer.GetParentFolderName(FPNewS));
+                                nfilePath = ReplaceCS(FilePath2DB, sFP, sNewS);
+                            }
+                            else
+                            {
+                                nfilePath = ReplaceCS(FilePath2DB, OldPath, NewPath);
+                            }
+                            // Each row is written on its own, so a failure in one row is swallowed and
+                            // the remaining rows still run.
+                            Administrative.UpdateFilePath(System.Convert.ToInt32(ds.Tables[0].Rows[i]["id_doc"]), nfilePath, FPNewS);
                         }
-                        else
+                        catch (Exception)
                         {
-                            nfilePath = ReplaceCS(FilePath2DB, OldPath, NewPath);
                         }
-                        // Each row is written on its own, so a failure in one row is swallowed and
-                        // the remaining rows still run.
-                        Administrative.UpdateFilePath(System.Convert.ToInt32(ds.Tables[0].Rows[i]["id_doc"]), nfilePath, FPNewS);
                     }
-                    catch (Exception)
-                    {
-                    }
+
+
+                    // The stored path entries are moved only after every document row has been
+                    // rewritten, and the rows were selected by the old path text.
+                    Administrative.admin_updatePath(newForm.cmbOld.Text, newForm.brsNew.Text);
                 }
-
-
-                // The stored path entries are moved only after every document row has been
-                // rewritten, and the rows were selected by the old path text.
-                Administrative.admin_updatePath(newForm.cmbOld.Text, newForm.brsNew.Text);
-                newForm.Dispose();
-
-                frmWait.Hide();
-
-                frmWait.Dispose();
-                Cursor = Cursors.Default;
+                finally
+                {
+                    frmWait.Hide();
+                    frmWait.Dispose();
+                    Cursor = Cursors.Default;
+                }
                 System.Windows.Forms.Application.DoEvents();
                 ctrSTD.Bind();
                 if (ctrSTD != null && ctrSTD.SelectedIDCat != null)
                     ctrSTD.LoadCatNode(ctrSTD.SelectedIDCat);
             }
+            newForm.Dispose();
         }
 
         //priority
