@@ -1360,7 +1360,7 @@ namespace AlleVia.SMAP.DBAdmin
 
 				resetPreview();
 
-				previewTab.Document = (DBDocument)doc;
+				previewTab.Document = doc;
 				grpPreview.Controls.Add(previewTab.PreviewControl);
 				previewTab.PreviewControl.Dock = DockStyle.Fill;
 
