@@ -289,6 +289,7 @@ namespace Tests
 					u.rdbAllDB.Checked = true;
 					u.rdbAllStd.Checked = true;
 					Assert.True(u.btnUpdateAll.Enabled);
+					Assert.True(u.chkCheckVer.Enabled);   // the user chooses whether versions are checked
 					u.btnUpdateAll.PerformClick();
 				}
 				else Answer(d);

@@ -554,7 +554,7 @@ public class UpdateForm : FormC
         ((System.Windows.Forms.Control)paCategories).Enabled = (int)mUpdateType > 0;
         // This reads mAdmin without a null check, so AdminInstance must be set before the form
         // loads. It is also needed for any UpdateType change, including the reset in OnClosing.
-        CheckVerBehavior = ((mUpdateType == UpdateTypeEnum.USER_ALL) | (mAdmin.StdDocCount == 0) ? CheckState.Unchecked : CheckState.Checked);
+        CheckVerBehavior = ((mUpdateType == UpdateTypeEnum.USER_ALL) | (mAdmin.StdDocCount == 0) ? CheckState.Unchecked : CheckState.Indeterminate);
         switch (mUpdateType)
         {
         case UpdateTypeEnum.ALL_DB:
