@@ -52,16 +52,18 @@ Public Class frmLog
                 e.Cancel = True
             Else
                 Cursor = Cursors.WaitCursor
+                ' An existing log is kept: the probe is only written where there is no file yet.
+                Dim bExisted As Boolean = FileServer.FileExists(CtrBrowsePath1.txtPath.Text)
                 Try
                     ' Errors are ignored here; whether the file now exists decides success.
-                    FileServer.WriteToTextFile(CtrBrowsePath1.txtPath.Text, "blank file", False, 8)
+                    If Not bExisted Then FileServer.WriteToTextFile(CtrBrowsePath1.txtPath.Text, "blank file", False, 8)
                 Catch ex As Exception
 
                 End Try
                 If Not FileServer.FileExists(CtrBrowsePath1.txtPath.Text) Then
                     MessageBox.Show(LRS.Instance("dbaCannotcreateLog", "#<dbaCannotcreateLog>"), LogMan.strApp, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, CType(262144, MessageBoxOptions))
                     e.Cancel = True
-                Else
+                ElseIf Not bExisted Then
                     Try
                         ' The probe file is removed again, so only the ability to create it is
                         ' tested.
