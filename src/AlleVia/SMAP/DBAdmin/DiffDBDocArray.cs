@@ -90,8 +90,8 @@ namespace AlleVia.SMAP.DBAdmin
 
         /// <summary>
         /// Returns null for excluded extensions, for link files whose target already sits beside
-        /// them, and for paths already registered; otherwise a new document that is also added to
-        /// this array.
+        /// them, and for paths already registered; otherwise a new document, which Rebind adds to
+        /// this array once it is fully read.
         /// </summary>
         protected virtual I_Document GetDoc(string fPath)
         {
@@ -120,9 +120,9 @@ namespace AlleVia.SMAP.DBAdmin
             {
                 return null;
             }
-            // getNew also adds the document to this array, so it is in the collection before the
-            // caller's Contains check.
-            MultiDATDocument LDoc = (MultiDATDocument)this.getNew();
+            // Not added here: a read that fails leaves no half-built document, and the caller's
+            // Contains check keeps an entry already listed for this path.
+            MultiDATDocument LDoc = new MultiDATDocument(this.Properties);
             LDoc.ReadDATFPaths(filePath);
             bool IsLNK = FileServer.IsLinkData(fPath);
             bool IsLINK2 = FileServer.IsLinkLink(fPath);
